@@ -1,9 +1,10 @@
 #Region " Libraries "
 
 Imports System.Reflection
+Imports System.Runtime.InteropServices
 
-Imports FirebirdSql.Data.Firebird
-Imports FirebirdSql.Data.Firebird.Isql
+Imports FirebirdSql.Data.FirebirdClient
+Imports FirebirdSql.Data.Isql
 Imports System.Threading
 Imports log4net
 
@@ -46,15 +47,8 @@ Public Class FirebirdProvider
 		MyBase.New(Nothing)
 		Me.handleExceptions = handleExceptions
 
-		Dim connStr As String
-
-		' ServerType=1 selects the embedded server of the Firebird .NET provider, which opens the
-		' file in-process rather than through a network server. Dialect 3 fixes the SQL dialect
-		' the stored procedures are parsed in.
-		connStr = "ServerType=1;User=SYSDBA;Password=masterkey;Dialect=3;" + _
-		"Database=" + filename
-
-		fbConn = New FbConnection(connStr)
+		fbConn = New FbConnection(ConnectionString(filename))
+		ClearErrno()
 		fbConn.Open()
 
 		' The lock object must exist before any method runs, because Monitor.Enter throws on
@@ -66,6 +60,49 @@ Public Class FirebirdProvider
 		logger.Debug("Firebird provider instantiated, version=" + GetVersion().ToString())
 	End Sub
 
+	''' <summary>
+	''' Creates a missing database file and gives it script "1" of fb-upgrade, the base schema, which
+	''' ends with version 1, so DBUpgrader.RunUpgrade then runs only the later scripts. Errors of
+	''' the script are not swallowed.
+	''' </summary>
+	Public Shared Sub CreateDatabase(ByVal filename As String)
+		ClearErrno()
+		FbConnection.CreateDatabase(ConnectionString(filename), 16384, True, False)
+		Dim p As New FirebirdProvider(filename, True)
+		p.handleExceptions = False
+		Try
+			p.UpdateDatabase(p.GetUpdateManager().GetString("1"))
+		Finally
+			p.Close()
+		End Try
+	End Sub
+
+	''' <summary>
+	''' ServerType=1 selects the embedded server of the Firebird .NET provider, which opens the
+	''' file in-process rather than through a network server. Dialect 3 fixes the SQL dialect
+	''' the stored procedures are parsed in. Outside Windows the embedded engine is Firebird 3's
+	''' libfbclient.so.2; the client's default library name, fbembed, exists only on Windows.
+	''' </summary>
+	Private Shared Function ConnectionString(ByVal filename As String) As String
+		Dim connStr As String = "ServerType=1;User=SYSDBA;Password=masterkey;Dialect=3;" + _
+		"Database=" + filename
+		If Environment.OSVersion.Platform = PlatformID.Unix Then connStr += ";ClientLibrary=libfbclient.so.2;Pooling=false"
+		Return connStr
+	End Function
+
+	<DllImport("libc")> Private Shared Function __errno_location() As IntPtr
+	End Function
+
+	''' <summary>
+	''' Firebird 3.0.11 loops forever when it opens its shared lock files while errno already holds
+	''' EINTR, which Mono's own waits often leave on a thread. errno is therefore cleared before
+	''' each attach and detach, and pooling is off outside Windows, so that detaching happens in
+	''' Close on the calling thread rather than on thread-pool threads.
+	''' </summary>
+	Private Shared Sub ClearErrno()
+		If Environment.OSVersion.Platform = PlatformID.Unix Then Marshal.WriteInt32(__errno_location(), 0)
+	End Sub
+
 #End Region
 
 	''' <summary>
@@ -74,6 +111,7 @@ Public Class FirebirdProvider
 	''' provider before closing it.
 	''' </summary>
 	Public Overrides Sub Close()
+		ClearErrno()
 		fbConn.Close()
 		fbConn = Nothing
 

@@ -65,6 +65,9 @@ Public Class GSMCorrecter
             End If
             gsmc.NetworkPrefixes.Add(dr(1))
         Loop
+        If gsmc.NetworkPrefixes.Count > 0 Then
+            Countries.Add(gsmc)
+        End If
         dr.Close()
         dr = Nothing
     End Sub

@@ -24,7 +24,7 @@ Public Class GridUtils
             Dim pos As Integer
             colKey = gridId & "_" & col.Key
             Try
-                str = Global.Properties.LoadKey(colKey, Nothing)
+                str = Properties.LoadKey(colKey, Nothing)
                 If str <> "" Then
                     pos = CInt(str)
                     col.Header.VisiblePosition = pos
@@ -34,7 +34,7 @@ Public Class GridUtils
             End Try
 
             Try
-                str = Global.Properties.LoadKey(colKey & "Width", Nothing)
+                str = Properties.LoadKey(colKey & "Width", Nothing)
                 If str <> "" Then
                     pos = CInt(str)
                     col.Width = pos
@@ -55,9 +55,9 @@ Public Class GridUtils
             Dim colKey, str As String
             colKey = gridId & "_" & col.Key
             str = CStr(col.Header.VisiblePosition)
-            Global.Properties.SaveKey(colKey, str)
+            Properties.SaveKey(colKey, str)
             str = CStr(col.Width)
-            Global.Properties.SaveKey(colKey & "Width", str)
+            Properties.SaveKey(colKey & "Width", str)
         Next
     End Sub
 

@@ -601,15 +601,16 @@ Public Class Properties
     End Sub
 
     ''' <summary>
-    ''' Returns the text "RK_NULL" when the BradeTra key does not exist, not DefaultValue, so
-    ''' callers must handle that value themselves. When the key exists, a missing value and an empty
-    ''' string both yield DefaultValue, because in VB comparing Nothing = "" is True.
+    ''' Creates the BradeTra key when it does not exist yet (a fresh install), so the text "RK_NULL"
+    ''' comes back only if that fails. A missing value and an empty string both yield DefaultValue,
+    ''' because in VB comparing Nothing = "" is True.
     ''' </summary>
     Public Shared Function LoadKey(ByVal name As String, Optional ByVal DefaultValue As String = Nothing) As String
         Dim files As RegistryKey = Registry.CurrentUser.OpenSubKey("SOFTWARE", True)
         Dim sValue As String
         Dim subkey As RegistryKey = files.OpenSubKey("BradeTra", True)
         sValue = DefaultValue
+        If subkey Is Nothing Then subkey = files.CreateSubKey("BradeTra")
         If subkey Is Nothing Then
             sValue = "RK_NULL"
         Else
@@ -622,27 +623,25 @@ Public Class Properties
     End Function
 
     ''' <summary>
-    ''' Runs regedit.exe /e "SupportData\IBReg.txt" "HKEY_CURRENT_USER\SOFTWARE\BradeTra" with a
-    ''' hidden window. Both paths are quoted, and the output path is relative to the current
-    ''' directory.
+    ''' Writes the values of HKEY_CURRENT_USER\SOFTWARE\BradeTra to SupportData\InfoBipReg.txt
+    ''' beside the program, where the About window attaches it, one "name"="value" line each
+    ''' after the key's name in brackets, as regedit /e writes them.
     ''' </summary>
     Public Shared Sub ExportRegData()
         Dim sSource As String
         Dim sDestination As String
-        Dim sCommand As String
-        Dim sSwicthE As String = "/e "
         Dim sCharacter As String = """"
         sSource = "HKEY_CURRENT_USER\SOFTWARE\BradeTra"
-        sSource = sCharacter + sSource + sCharacter
-        sDestination = "SupportData\IBReg.txt"
-        sDestination = sCharacter + sDestination + sCharacter
+        sDestination = Path.Combine(Application.StartupPath, "SupportData")
         ' Does nothing if the folder already exists.
-        Directory.CreateDirectory("SupportData")
-        sCommand = "regedit.exe " + sSwicthE + sDestination + " "
-        sCommand = sCommand + sSource
-        ' Shell returns without waiting for regedit, so the export file may not be complete when
-        ' this method returns.
-        Shell(sCommand, AppWinStyle.Hide)
+        Directory.CreateDirectory(sDestination)
+        Dim key As RegistryKey = Registry.CurrentUser.OpenSubKey("SOFTWARE\BradeTra")
+        Using writer As New StreamWriter(Path.Combine(sDestination, "InfoBipReg.txt"))
+            writer.WriteLine("[" + sSource + "]")
+            For Each name As String In If(key Is Nothing, New String() {}, key.GetValueNames())
+                writer.WriteLine(sCharacter + name + sCharacter + "=" + sCharacter + CStr(key.GetValue(name)) + sCharacter)
+            Next
+        End Using
     End Sub
 #End Region
 
@@ -746,8 +745,7 @@ Public Class Properties
 
     Public ReadOnly Property ApplicationName() As String
         Get
-            ' Read from the registry on each access rather than cached by Load. If the BradeTra
-            ' key is missing, LoadKey returns "RK_NULL" instead of this default.
+            ' Read from the registry on each access rather than cached by Load.
             Dim sName As String = LoadKey("ApplicationName", "XXX_ApplicationName")
             Return sName
         End Get

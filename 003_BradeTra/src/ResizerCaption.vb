@@ -137,7 +137,7 @@ Public Class ResizerCaption
         NonCaptionRegionPath.StartFigure()
         ' The top edge starts one caption height plus 4 below the window top. If the metric were
         ' 20, the edge would sit at y = 24.
-        Dim vertical As Integer = GetSystemMetrics(SM_CYCAPTION) + 4
+        Dim vertical As Integer = SystemInformation.CaptionHeight + 4
         Dim horizontal As Integer = 4
 
         If (applyNonrectangularRegion) Then

@@ -7,7 +7,7 @@ Public Class frmInputBox : Inherits frmBaseForm
     Public Shared Function InputBox(ByVal Prompt As String, Optional ByVal Title As String = "SMS Messenger", Optional ByVal DefaultResponse As String = "") As String
         Dim f As New frmInputBox
         f.UltraLabel1.Text = Prompt
-        f.Text = Global.Properties.Container.ApplicationName
+        f.Text = Properties.Container.ApplicationName
         ' An empty title counts as Nothing and keeps the application name.
         If Title = Nothing Then
         Else

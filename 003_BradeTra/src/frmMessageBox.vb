@@ -11,7 +11,7 @@ Public Class frmMessageBox : Inherits frmBaseForm
     Public Shared Function MsgBox(ByVal Prompt As String, Optional ByVal Buttons As MsgBoxStyle = MsgBoxStyle.OKOnly, Optional ByVal Title As String = "SMS Messenger", Optional ByVal useTranslator As Boolean = True) As MsgBoxResult
         Dim f As New frmMessageBox
         f.UltraLabel1.Text = Prompt
-        f.Text = Global.Properties.Container.ApplicationName
+        f.Text = Properties.Container.ApplicationName
         ' VB string equality treats Nothing and "" alike, so an empty title also keeps the
         ' application name.
         If Title = Nothing Then

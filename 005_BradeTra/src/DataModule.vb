@@ -5,7 +5,7 @@ Imports Infragistics.Win.UltraWinGrid
 Imports Infragistics.Win.UltraWinTree
 Imports Infragistics.Win.UltraWinDataSource
 Imports Infragistics.Win.UltraWinTabControl
-Imports FirebirdSql.Data.Firebird
+Imports FirebirdSql.Data.FirebirdClient
 Imports log4net.Config
 Imports System.Threading
 
@@ -41,13 +41,16 @@ Public Module DataModule
 
         Public Sub Init()
 
-                XmlConfigurator.Configure(New FileInfo("logger.xml"))
+                XmlConfigurator.Configure(New FileInfo(System.IO.Path.Combine(Application.StartupPath, "logger.xml")))
                 ' SetupLogger runs after Configure so that its threshold overrides the one
                 ' read from logger.xml.
                 SetupLogger()
 
                 Dim path As String
-                path = Application.StartupPath + "\firebird.fdb"
+                ' Combined rather than joined with a backslash: the embedded server opens the
+                ' path natively, where MONO_IOMAP does not apply.
+                path = System.IO.Path.Combine(Application.StartupPath, "firebird.fdb")
+                If Not File.Exists(path) Then FirebirdProvider.CreateDatabase(path)
 
                 provider = New FirebirdProvider(path, False)
 

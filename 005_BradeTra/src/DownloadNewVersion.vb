@@ -29,10 +29,13 @@ Module DownloadNewVersion
 
                 Try
                     ' Non-production servers start the upgrader with the "debug" argument.
+                    ' Combined rather than joined with a backslash, which Mono would take as part of
+                    ' the file name, so the upgrader would not find its own folder.
+                    Dim upgrader As String = System.IO.Path.Combine(Application.StartupPath, "IBUpgrade.exe")
                     If GUICommunicator.IsProductionUrl = True Then
-                        Process.Start(Application.StartupPath & "\IBUpgrade.exe")
+                        Process.Start(upgrader)
                     Else
-                        Process.Start(Application.StartupPath & "\IBUpgrade.exe", "debug")
+                        Process.Start(upgrader, "debug")
                     End If
                 Catch ex As Exception
                     logger.Error(ex)

@@ -132,7 +132,7 @@ Public Class frmAbout
 
                     buff = startUpPath & "\SupportData\InfoBipReg.txt"
                     buff2 = startUpPath & "\SupportData\InfoBipLog.txt"
-                    buff3 = startUpPath & "\Firebird.fdb"
+                    buff3 = startUpPath & "\firebird.fdb"
 
                     ' Errors from recipients, attachments or Send are only logged here. The outer
                     ' handler's message appears only for a Logon failure.
@@ -200,7 +200,7 @@ Public Class frmAbout
                 ' Keeps SupportData matching the choice: a database copy left from an earlier
                 ' request is deleted when it is not wanted.
                 If dlg.SendDatabase Then
-                    System.IO.File.Copy(startUpPath & "\Firebird.fdb", startUpPath & "\SupportData\Firebird.fdb", True)
+                    System.IO.File.Copy(startUpPath & "\firebird.fdb", startUpPath & "\SupportData\Firebird.fdb", True)
                 Else
                     If System.IO.File.Exists(startUpPath & "\SupportData\Firebird.fdb") Then
                         System.IO.File.Delete(startUpPath & "\SupportData\Firebird.fdb")
@@ -212,7 +212,7 @@ Public Class frmAbout
                     midmail.Write(bodymsg)
                     midmail.Close()
                     ' Opens the folder so the user can mail its files to SupportAddress.
-                    System.Diagnostics.Process.Start("explorer.exe", startUpPath & "\SupportData")
+                    OpenWithDesktop(System.IO.Path.Combine(startUpPath, "SupportData"))
                     frmMessageBox.MsgBox(Translator.GetExternalString("send_mail_manual") & " " & Properties.Container.SupportAddress, MsgBoxStyle.OkOnly, "SMS Messenger", True)
                 Catch ex As Exception
                     logger.Error(ex)
@@ -235,15 +235,15 @@ Public Class frmAbout
                     ' Started before the address dialog, so every path that ends without a
                     ' connection calls KillProcess.
                     remoteServerProcess = New Process()
-                    remoteServerProcess.StartInfo.FileName = "InfoBipVncServer.exe"
+                    remoteServerProcess.StartInfo.FileName = System.IO.Path.Combine(Application.StartupPath, "InfoBipVncServer.exe")
                     remoteServerProcess.StartInfo.Arguments = "-noconsole"
                     remoteServerProcess.StartInfo.UseShellExecute = False
                     remoteServerProcess.StartInfo.CreateNoWindow = True
                     remoteServerProcess.Start()
                     If rcd.ShowRemoteConnDialog() = Windows.Forms.DialogResult.OK Then
-                        args = args & rcd.ServerAddress
+                        args = args & rcd.ServerAddress & ":" & rcd.ServerPort
                         connect = New Process()
-                        connect.StartInfo.FileName = "InfoBipVncServer.exe"
+                        connect.StartInfo.FileName = System.IO.Path.Combine(Application.StartupPath, "InfoBipVncServer.exe")
                         connect.StartInfo.Arguments = args
                         connect.StartInfo.UseShellExecute = False
                         ' Standard error is redirected so its text can be read once the process

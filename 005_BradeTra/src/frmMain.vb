@@ -13,6 +13,7 @@ Public Class frmMain
     ''' and CloseSplash.
     ''' </summary>
     Public Shared splash As frmSplash = Nothing
+    Private Shared splashStarted As DateTime
 
     Private Const kSplashUpdateInterval_ms As Integer = 200
     Private Const kMinAmountOfSplashTime_ms As Integer = 400
@@ -112,9 +113,8 @@ Public Class frmMain
                 ' Wait for the splash to signal that it's loaded before processing.
                 splashResetEvent.WaitOne()
 
-                ' logger.xml is resolved against the current working directory, unlike the style
-                ' file, which uses StartupPath.
-                log4net.Config.XmlConfigurator.Configure(New System.IO.FileInfo("logger.xml"))
+                ' logger.xml ships beside the program, like the style file.
+                log4net.Config.XmlConfigurator.Configure(New System.IO.FileInfo(System.IO.Path.Combine(Application.StartupPath, "logger.xml")))
                 Me.splash.ShowStatus("Initializing database")
                 DataModule.Init()
             End If
@@ -346,8 +346,9 @@ Public Class frmMain
         provider.AddMessage(Me.currentMessage)
 
         If vanjski Then
-            Me.ShowSimpleRecipients(False)
+            ' Shown before ShowSimpleRecipients selects it: a hidden tab can't be selected.
             Me.tabControl.Tabs("outer1").Visible = True
+            Me.ShowSimpleRecipients(False)
         Else
             Me.ShowSimpleRecipients(True)
             Me.tabControl.Tabs("outer1").Visible = False
@@ -817,7 +818,7 @@ Public Class frmMain
                 Me.ShowNews()
 
             Case "help"
-                Process.Start(Application.StartupPath & "\IBHelp.pdf")
+                OpenWithDesktop(System.IO.Path.Combine(Application.StartupPath, "IBHelp.pdf"))
 
         End Select
 
@@ -1154,9 +1155,27 @@ Public Class frmMain
         ' Application.Run gives the splash a message loop on this thread, and it returns only when
         ' the splash closes.
         splash = New frmSplash(kSplashUpdateInterval_ms)
+        splashStarted = DateTime.Now
 
         ' Show our splash screen and start our message loop.
         System.Windows.Forms.Application.Run(splash)
+    End Sub
+
+    ''' <summary>
+    ''' Closes the splash on its own thread once it has been shown for at least
+    ''' kMinAmountOfSplashTime_ms; later calls find it gone and do nothing.
+    ''' </summary>
+    Public Shared Sub CloseSplash()
+        Dim s As frmSplash = splash
+        If s Is Nothing Then Return
+        splash = Nothing
+        Dim shown As Integer = CInt((DateTime.Now - splashStarted).TotalMilliseconds)
+        If shown < kMinAmountOfSplashTime_ms Then
+            System.Threading.Thread.Sleep(kMinAmountOfSplashTime_ms - shown)
+        End If
+        If s.IsHandleCreated AndAlso Not s.IsDisposed Then
+            s.Invoke(New EventHandler(AddressOf s.KillMe), New Object() {Nothing, EventArgs.Empty})
+        End If
     End Sub
     ''' <summary>
     ''' Assumes a message is being composed; each selected contact row is added by its Id.
@@ -1464,7 +1483,7 @@ Public Class frmMain
 
     Private Sub ShowNews()
         Dim newsFile As String = Translator.GetExternalString("news_file", "")
-        Process.Start("http://www.infobip.com/downloads/" & newsFile & ".aspx")
+        OpenWithDesktop("http://www.infobip.com/downloads/" & newsFile & ".aspx")
     End Sub
     ''' <summary>
     ''' A deletion in one archive flags the other one for reload; a sender of type SentItems means

@@ -43,7 +43,8 @@ Partial Class frmOptions
         'btnCommit
         '
         Me.btnCommit.Anchor = System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right
-        Me.btnCommit.DialogResult = System.Windows.Forms.DialogResult.OK
+        ' No DialogResult of its own: the Click handler sets OK once ValidateData passed, so an
+        ' invalid entry keeps the dialog open.
         Me.btnCommit.Location = New System.Drawing.Point(152, 408)
         Me.btnCommit.Name = "btnCommit"
         Me.btnCommit.Size = New System.Drawing.Size(75, 24)

@@ -22,7 +22,8 @@ Public Class frmOptions
         If UcOptions1.ValidateData Then
             Me.Cursor = Cursors.WaitCursor
             UcOptions1.SaveData()
-            Me.Close()
+            ' Set only once the data is valid and saved; it closes the dialog with OK.
+            Me.DialogResult = DialogResult.OK
             Me.Cursor = Cursors.Default
         End If
     End Sub
@@ -30,5 +31,12 @@ Public Class frmOptions
     Private Sub btnRollback_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnRollback.Click
         ' Writes that snapshot back, discarding any settings changes stored since the form opened.
         DataModule.provider.UpdateInternal(internalStart)
+    End Sub
+
+    ''' <summary>
+    ''' Closing by the window's close box discards the changes as Cancel does.
+    ''' </summary>
+    Private Sub frmOptions_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles MyBase.FormClosed
+        If Me.DialogResult <> DialogResult.OK AndAlso Not internalStart Is Nothing Then DataModule.provider.UpdateInternal(internalStart)
     End Sub
 End Class

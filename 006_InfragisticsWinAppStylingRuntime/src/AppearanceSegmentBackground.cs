@@ -1023,7 +1023,7 @@ namespace Infragistics.Win.AppStyling.Runtime
             {
                 // set it back to its actual state of the image, so they can cancel out without
                 // effecting the actual image value
-                if (this.Appearance != null && this.Appearance.HasPropertyBeenSet(AppearancePropFlags.Image))
+                if (this.Appearance != null && this.Appearance.HasPropertyBeenSet(AppearancePropFlags.ImageBackground))
                 {
                     eddImage.Value = ImageType.File;
                 }
@@ -1102,7 +1102,7 @@ namespace Infragistics.Win.AppStyling.Runtime
             {
                 // set it back to its actual state of the image, so they can cancel out without
                 // effecting the actual image value
-                if (this.Appearance != null && this.Appearance.HasPropertyBeenSet(AppearancePropFlags.ImageDisabled))
+                if (this.Appearance != null && this.Appearance.HasPropertyBeenSet(AppearancePropFlags.ImageBackgroundDisabled))
                 {
                     eddImageDisabled.Value = ImageType.File;
                 }

@@ -53,7 +53,7 @@ namespace Infragistics.Win.AppStyling.Runtime
         private UltraTreeNode componentRolesNode = null;
         private UltraTreeNode sharedObjectRolesNode = null;
         private ComponentRoleInfo[] componentRolesForCurrentStyleSet = null;
-        private Appearance uiRoleNodeDefaultAppearance = null;
+        private Infragistics.Win.Appearance uiRoleNodeDefaultAppearance = null;
         private bool hasPopulated = false;
         internal static readonly string ShowAllItemKey = "Show All";
         #endregion Member Variables
@@ -449,13 +449,13 @@ namespace Infragistics.Win.AppStyling.Runtime
             }
         }
 
-        private Appearance UiRoleNodeDefaultAppearance 
+        private Infragistics.Win.Appearance UiRoleNodeDefaultAppearance 
         {
             get
             {
                 if (this.uiRoleNodeDefaultAppearance == null)
                 {
-                    this.uiRoleNodeDefaultAppearance = new Appearance();
+                    this.uiRoleNodeDefaultAppearance = new Infragistics.Win.Appearance();
                     this.uiRoleNodeDefaultAppearance.Image = Utils.GetImage(EnumImage.GenericNode);
                 }
                 return this.uiRoleNodeDefaultAppearance;

@@ -12,7 +12,7 @@ namespace Infragistics.Win.AppStyling.Runtime
 	{
 
 		#region Constructor
-		internal StyleSetCustomTypeDescriptor( Infragistics.Win.AppStyling.Runtime.StyleSetSettings styleSet )
+		internal StyleSetCustomTypeDescriptor( Infragistics.Win.AppStyling.StyleSetSettings styleSet )
 			: base( styleSet ) 
 		{
 		}

@@ -1,16 +1,15 @@
-Imports System.Data.OleDb
 Imports System.IO
 
 Namespace ImportData
 
     ''' <summary>
-    ''' Reads contacts from an .xls worksheet through Jet OLE DB. The five step controls are listed
-    ''' in wizard order, and only the first starts visible.
+    ''' Reads contacts from an .xls worksheet through ExcelSheetReader. The five step controls are
+    ''' listed in wizard order, and only the first starts visible.
     ''' </summary>
     Public Class ExcelImport
         Inherits ImportSourceBase
 
-        Private ExcelConnection As OleDbConnection
+        Private ExcelFile As String
         Private Columns As ArrayList
         Private ExcelSheets As ArrayList
         Private ExcelColumns As ArrayList
@@ -46,9 +45,6 @@ Namespace ImportData
 
         Public Overrides Sub OpenSource(ByVal sourceName As String)
 
-            Dim tmpDatatable As DataTable
-            Dim tmpRow As DataRow
-
             Try
                 ' An empty name raises an IOException with a translated message, and a missing
                 ' file raises a FileNotFoundException. Both reach the caller.
@@ -60,27 +56,11 @@ Namespace ImportData
                     Throw New FileNotFoundException()
                 End If
 
-                ' HDR=Yes makes Jet treat the first sheet row as column names. SetHeaderRow
-                ' switches it to HDR=No when Header is False.
-                ConnectionString = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & sourceName & ";Extended Properties=""Excel 8.0; HDR=Yes;"""
-                SetHeaderRow()
-
                 'Vidi koje tabele ima prvi table bi mogli ucitati
-                ExcelConnection = New OleDbConnection(ConnectionString)
-                ExcelConnection.Open()
-
-                ' Only schema rows of type TABLE are kept. Each TABLE_NAME is later used unchanged
-                ' inside the brackets of the SELECT.
-                tmpDatatable = ExcelConnection.GetOleDbSchemaTable(System.Data.OleDb.OleDbSchemaGuid.Tables, New Object() {Nothing, Nothing, Nothing, "TABLE"})
-                ExcelSheets = New ArrayList()
-
-                For Each tmpRow In tmpDatatable.Rows
-
-                    ExcelSheets.Add(tmpRow("TABLE_NAME"))
-                Next
-
-                ' The connection is left closed, and every later read reopens it.
-                ExcelConnection.Close()
+                ' Each sheet is listed under its table name (Sheet1$), which later reads take
+                ' unchanged.
+                ExcelFile = sourceName
+                ExcelSheets = ExcelSheetReader.ListSheets(sourceName)
 
             Catch ex As Exception
                 Throw ex
@@ -148,7 +128,7 @@ Namespace ImportData
             If LoadAllRows = True Then
                 OpenWorkSheet()
             Else
-                OpenWorkSheet(" TOP 50")
+                OpenWorkSheet(50)
             End If
 
             SetColums()
@@ -159,39 +139,17 @@ Namespace ImportData
 #Region "Private methods"
 
         ''' <summary>
-        ''' NumberOfRows goes right after SELECT and must start with a space, e.g. " TOP 50" gives
-        ''' "SELECT TOP 50 * FROM [Sheet1$]". Nothing happens when no table has been chosen.
+        ''' Reads at most NumberOfRows rows, e.g. 50, or every row when it is 0. Nothing happens
+        ''' when no table has been chosen.
         ''' </summary>
-        Private Sub OpenWorkSheet(Optional ByVal NumberOfRows As String = "")
-            Dim da As OleDbDataAdapter
-            Dim cmd As OleDbCommand
-
+        Private Sub OpenWorkSheet(Optional ByVal NumberOfRows As Integer = 0)
             Try
                 If (Not SourceTable Is Nothing AndAlso SourceTable.Length > 0) Then
-                    ' The connection is closed first so the Open below is not called on a
-                    ' connection that is already open.
-                    If ExcelConnection.State = ConnectionState.Open Then
-                        ExcelConnection.Close()
-                    End If
-
-                    cmd = New OleDbCommand
-                    cmd.Connection = ExcelConnection
-
-                    da = New OleDbDataAdapter(cmd)
-
-                    ExcelConnection.Open()
-
-                    SourceData = New DataTable("SourceData")
-
-                    cmd.CommandText = "SELECT" & NumberOfRows & " * FROM [" & SourceTable & "]"
-
-                    da.Fill(SourceData)
+                    SourceData = ExcelSheetReader.ReadSheet(ExcelFile, SourceTable, HeaderRow, NumberOfRows)
 
                     ' Deleted rows stay in the table with state Deleted. ApplyMappings takes only
                     ' Unchanged rows, so these are skipped.
                     RemoveEmptyRows()
-
-                    ExcelConnection.Close()
                 End If
             Catch ex As System.Exception
                 Throw ex
@@ -225,7 +183,7 @@ Namespace ImportData
             DestinationData.Rows.Clear()
 
             Dim newRow As DataRow
-            Dim GSMC As New ImportData.GSMCorrecter(Me.Provider, False)
+            Dim GSMC As New GSMCorrecter(Me.Provider, False)
 
             Dim importCounter As Integer = 0
 
@@ -289,7 +247,7 @@ Namespace ImportData
         ''' </summary>
         Private Sub SaveData(ByVal sender As Object)
             Dim Progress As IProgressCallback = CType(sender, IProgressCallback)
-            Dim GSMC As New ImportData.GSMCorrecter(Me.Provider, False)
+            Dim GSMC As New GSMCorrecter(Me.Provider, False)
 
             Try
 
@@ -416,34 +374,18 @@ Namespace ImportData
                 Return HeaderRow
             End Get
             Set(ByVal Value As Boolean)
-                ' Changing Header rewrites HDR and creates a new connection. The preview is reread
-                ' only when LoadAllRows is False.
+                ' The preview is reread only when LoadAllRows is False.
                 If Value <> HeaderRow Then
                     HeaderRow = Value
-                    SetHeaderRow()
-                    ExcelConnection = New OleDbConnection(Me.ConnectionString)
 
                     If LoadAllRows = False Then
-                        OpenWorkSheet(" TOP 50")
+                        OpenWorkSheet(50)
 
                         SetColums()
                     End If
                 End If
             End Set
         End Property
-
-        ''' <summary>
-        ''' Does nothing before OpenSource has set ConnectionString.
-        ''' </summary>
-        Private Sub SetHeaderRow()
-            If (Not ConnectionString Is Nothing) Then
-                If (HeaderRow = True) Then
-                    ConnectionString = ConnectionString.Replace("HDR=No;", "HDR=Yes;")
-                Else
-                    ConnectionString = ConnectionString.Replace("HDR=Yes;", "HDR=No;")
-                End If
-            End If
-        End Sub
 
         Private Sub SetColums()
             Dim tmpColumn As DataColumn

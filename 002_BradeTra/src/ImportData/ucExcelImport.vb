@@ -14,7 +14,7 @@ Namespace ImportData
 		''' PushSender and SenderEnter both use this name, so they read and write the same
 		''' recent-file list.
 		''' </summary>
-		Const ExcelRegistryName = "MRUExcelOuter"
+		Const ExcelRegistryName As String = "MRUExcelOuter"
 
 		Public Sub New()
 			MyBase.New()

@@ -2,7 +2,7 @@ Imports BradeTra.DBLayer
 
 Namespace ImportData
 	Partial Class ucPreview
-		Inherits DBLayer.Util.ucImportWizardControl
+		Inherits ucImportWizardControl
 
 		'UserControl overrides dispose to clean up the component list.
 		Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)

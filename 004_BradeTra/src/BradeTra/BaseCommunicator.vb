@@ -14,6 +14,12 @@ Public Enum CommunicatorState
     ErrorCannotAuthenticate
     ServerError
     InvalidVersionError
+    ''' <summary>The gateway's host can't be found: no connection to the Internet.</summary>
+    NoInternet
+    ''' <summary>The gateway refuses this version of the program; a newer one must be installed.</summary>
+    DifferentVersion
+    ''' <summary>The exchange went well but carried no message: nothing sent, no report, nothing incoming.</summary>
+    NoCommunication
 End Enum
 
 Public Enum CommunicationType
@@ -22,6 +28,12 @@ Public Enum CommunicationType
     Refresh
     SendAndReceive
     DownloadRoutes
+    ''' <summary>Sends the outbox and receives, as SendAndReceive (the send/receive button).</summary>
+    all
+    ''' <summary>Receives the delivery reports and incoming messages (the timer and the receive button).</summary>
+    LiveUpdate
+    ''' <summary>Sends the prepared messages of the outbox, as Send (the status bar button).</summary>
+    SyncPrepared
 End Enum
 
 Public Delegate Function ContinueProcessing() As Boolean
@@ -286,9 +298,9 @@ Public MustInherit Class BaseCommunicator
             SyncLock Me
                 Dim msgToWrite As String = "[" & Now.ToString() & "]" & _CommInfo.ToString()
                 Dim objWriter As StreamWriter
-                ' The relative path resolves against the current working directory, and the file
-                ' is created if it does not exist.
-                objWriter = File.AppendText("commlog.txt")
+                ' The file sits beside the program, where frmAbout reads it, and is created if it
+                ' does not exist.
+                objWriter = File.AppendText(Path.Combine(System.Windows.Forms.Application.StartupPath, "commlog.txt"))
                 objWriter.WriteLine(msgToWrite)
                 objWriter.Flush()
                 objWriter.Close()
@@ -302,15 +314,15 @@ Public MustInherit Class BaseCommunicator
         Select Case State
             Case CommunicatorState.ErrorCannotAuthenticate
                 returnVal = Translator.GetExternalString("state_auth", "Greška prilikom autorizacije - pogrešno korisničko ime ili lozinka")
-            Case CommunicatorState.ErrorCommunicationProblem
+            Case CommunicatorState.ErrorCommunicationProblem, CommunicatorState.NoInternet
                 returnVal = Translator.GetExternalString("state_commerror", "Greška prilikom komunikacije sa serverom")
-            Case CommunicatorState.OK
+            Case CommunicatorState.OK, CommunicatorState.NoCommunication
                 returnVal = Translator.GetExternalString("state_ok", "Zahtjev je uspješno izvršen")
             Case CommunicatorState.WarnPartiallySend
                 returnVal = Translator.GetExternalString("state_warn", "Upozorenje, nisu poslane sve poruke")
             Case CommunicatorState.ServerError
                 returnVal = Translator.GetExternalString("state_servererror", "Greška prilikom obrade zahtjeva na serveru, molim pokušati ponovo")
-            Case CommunicatorState.InvalidVersionError
+            Case CommunicatorState.InvalidVersionError, CommunicatorState.DifferentVersion
                 returnVal = Translator.GetExternalString("state_newversion", "Upozorenje, potrebno je koristiti noviju verziju aplikacije")
         End Select
 

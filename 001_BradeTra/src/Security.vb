@@ -1,0 +1,49 @@
+Imports System.Security.Cryptography
+Imports System.Text
+
+Namespace Global.JalnoVan
+
+	''' <summary>
+	''' The company's encryption helper: short texts, such as the account password kept in
+	''' INTERNALS, are stored in encrypted form. Triple DES in CBC mode with a fixed key; the
+	''' result is Base64 text.
+	''' </summary>
+	Public Class Security
+
+		Public Enum ECryptoType
+			DES3
+		End Enum
+
+		Private Shared ReadOnly Key As Byte() = {&H31, &HB7, &HDD, &H91, &H6, &H28, &H24, &H8F, &H4D, &H5B, &H6, &HDD, &H17, &H6E, &H19, &H4C, &H1A, &H95, &HBE, &H39, &H15, &H5A, &H1A, &HBF}
+		Private Shared ReadOnly IV As Byte() = {&HA, &H6D, &H71, &H4A, &H8D, &H6E, &H4E, &HAC}
+
+		''' <summary>Encrypts value; Nothing and "" are returned as they are.</summary>
+		Public Shared Function DESEncryptData(ByVal value As String, ByVal type As ECryptoType) As String
+			If String.IsNullOrEmpty(value) Then Return value
+			Dim data As Byte() = Encoding.UTF8.GetBytes(value)
+			Return Convert.ToBase64String(Transform(data, True))
+		End Function
+
+		''' <summary>Gives back the text that DESEncryptData encrypted.</summary>
+		Public Shared Function DESDecryptData(ByVal value As String, ByVal type As ECryptoType) As String
+			If String.IsNullOrEmpty(value) Then Return value
+			Return Encoding.UTF8.GetString(Transform(Convert.FromBase64String(value), False))
+		End Function
+
+		Private Shared Function Transform(ByVal data As Byte(), ByVal encrypt As Boolean) As Byte()
+			Using des As TripleDES = TripleDES.Create()
+				Dim t As ICryptoTransform
+				If encrypt Then
+					t = des.CreateEncryptor(Key, IV)
+				Else
+					t = des.CreateDecryptor(Key, IV)
+				End If
+				Using t
+					Return t.TransformFinalBlock(data, 0, data.Length)
+				End Using
+			End Using
+		End Function
+
+	End Class
+
+End Namespace

@@ -1,0 +1,222 @@
+Imports System.Net
+Imports System.Net.Sockets
+Imports System.Reflection
+Imports System.Threading
+Imports Microsoft.Win32
+
+''' <summary>
+''' Runs in a copy of the program's folder, started by AboutTests as "About.Tests.exe scenario":
+''' sets the registry as an installer would, opens frmMain as the program does, runs the scenario
+''' (a method of Scenarios) on the UI thread and writes SCENARIO PASSED, or FAIL and the reason, as
+''' its last line. A timer plays the user: message boxes are answered Yes or OK (their texts kept in
+''' Messages), the other dialogs by the steps queued for them with Expect.
+''' </summary>
+Public Module Driver
+
+	Public Form As frmMain
+	Public ReadOnly Messages As New List(Of String)
+	Private ReadOnly steps As New List(Of KeyValuePair(Of Type, Action(Of Form)))
+	Private ReadOnly acting As New List(Of Form)
+
+	Public Function Main(ByVal args As String()) As Integer
+		Dim settings As RegistryKey = Registry.CurrentUser.CreateSubKey("SOFTWARE\BradeTra")
+		settings.SetValue("ApplicationAffiliateData", "SMS Messenger#$for Example Ltd")
+		settings.SetValue("AffiliateName", "Example Ltd")
+		settings.SetValue("AffiliateWeb", "www.example.com")
+		settings.SetValue("SupportMailAddress", "support@example.com")
+		settings.SetValue("RemoteControl", "True")
+		settings.SetValue("SupportControl", (args(0) <> "AboutBox").ToString())
+		settings.Close()
+
+		Form = New frmMain()
+		Dim dialogs As New System.Windows.Forms.Timer With {.Interval = 50}
+		AddHandler dialogs.Tick, AddressOf Drive
+		dialogs.Start()
+		Dim starter As New System.Windows.Forms.Timer With {.Interval = 200}
+		AddHandler starter.Tick, Sub()
+									 If Form.Visible AndAlso frmMain.splash Is Nothing Then
+										 starter.Stop()
+										 RunScenario(args(0))
+									 End If
+								 End Sub
+		starter.Start()
+		Application.Run(Form)
+		Return 0
+	End Function
+
+	Private Sub RunScenario(ByVal name As String)
+		Dim code As Integer = 0
+		Dim watchdog As New Thread(Sub()
+									   Thread.Sleep(150000)
+									   Console.WriteLine("FAIL: timed out; message boxes: " & String.Join(" | ", Messages))
+									   Console.Out.Flush()
+									   Process.GetCurrentProcess().Kill()
+								   End Sub)
+		watchdog.IsBackground = True
+		watchdog.Start()
+		Try
+			GetType(Scenarios).GetMethod(name).Invoke(Nothing, Nothing)
+			Assert.Empty(steps)
+			Console.WriteLine("SCENARIO PASSED")
+		Catch ex As Exception
+			If TypeOf ex Is TargetInvocationException Then ex = ex.InnerException
+			Console.WriteLine("FAIL: " & ex.ToString())
+			Console.WriteLine("message boxes: " & String.Join(" | ", Messages))
+			code = 1
+		End Try
+		Console.Out.Flush()
+		' Ends at once: Mono's Windows Forms can fail in finalizers while a process exits.
+		If code = 0 Then Process.GetCurrentProcess().Kill()
+		Environment.Exit(code)
+	End Sub
+
+	''' <summary>The next time a dialog of this type is on top, the user does this in it.</summary>
+	Public Sub Expect(Of T As Form)(ByVal action As Action(Of T))
+		steps.Add(New KeyValuePair(Of Type, Action(Of Form))(GetType(T), Sub(f) action(CType(f, T))))
+	End Sub
+
+	''' <summary>
+	''' Answers the message box on top, or runs the first step queued for the dialog on top. A step runs
+	''' after the tick, so that the dialogs it opens get answered too; while it runs, its own dialog
+	''' gets no further step.
+	''' </summary>
+	Private Sub Drive(ByVal sender As Object, ByVal e As EventArgs)
+		Dim top As Form = Application.OpenForms.Cast(Of Form)().Reverse().FirstOrDefault(Function(f) f.Visible AndAlso f.Modal AndAlso Not TypeOf f Is ProgressDialog)
+		If top Is Nothing OrElse acting.Contains(top) Then Return
+		If TypeOf top Is frmMessageBox Then
+			Messages.Add(top.Controls.Find("UltraLabel1", True)(0).Text)
+			Dim yes As Button = CType(top.Controls.Find("btn2", True)(0), Button)
+			CType(If(yes.Visible, yes, top.Controls.Find("btn3", True)(0)), Button).PerformClick()
+		ElseIf steps.Any(Function(s) s.Key Is top.GetType()) Then
+			Dim [step] As KeyValuePair(Of Type, Action(Of Form)) = steps.First(Function(s) s.Key Is top.GetType())
+			steps.Remove([step])
+			Dim act As Action(Of Form) = [step].Value
+			acting.Add(top)
+			top.BeginInvoke(New MethodInvoker(Sub()
+												  Try
+													  act(top)
+												  Finally
+													  acting.Remove(top)
+												  End Try
+											  End Sub))
+		End If
+	End Sub
+
+	''' <summary>Lets the program work (and the dialogs be answered) until the condition holds.</summary>
+	Public Sub WaitFor(ByVal condition As Func(Of Boolean), ByVal what As String)
+		Dim until As DateTime = DateTime.Now.AddSeconds(60)
+		While Not condition()
+			If DateTime.Now > until Then Throw New TimeoutException("waiting for " & what)
+			Application.DoEvents()
+			Thread.Sleep(20)
+		End While
+	End Sub
+
+	Public Sub Tool(ByVal key As String)
+		Form.utManager.PerformToolClick(Form.utManager.Tools(key))
+	End Sub
+
+End Module
+
+''' <summary>The user's part in each test of AboutTests; checks what only the program can see.</summary>
+Public Class Scenarios
+
+	Public Shared Sub AboutBox()
+		Dim texts As String() = Nothing
+		Dim buttons As Boolean() = Nothing
+		Expect(Of frmAbout)(Sub(a)
+								texts = {a.lblApp.Text, a.lblProvider.Text, a.lblAppName.Text, a.lblAppCopyRight.Text, a.lnkAffiliate.Text}
+								buttons = {a.ubDebug IsNot Nothing, a.ubRemote IsNot Nothing}
+								a.ubOk.PerformClick()
+							End Sub)
+		Tool("menuAbout")
+		Assert.Equal({Application.ProductVersion, "DatabaseLayer v1", "SMS Messenger" & vbLf & "for Example Ltd", "© 2006 Example Ltd", "www.example.com"}, texts)
+		' Support data is off in this installation.
+		Assert.Equal({False, True}, buttons)
+	End Sub
+
+	''' <summary>A receive where no gateway answers writes the comm log; then support data is sent twice.</summary>
+	Public Shared Sub SupportData()
+		Tool("receive")
+		WaitFor(Function() Not GUICommunicator.getInstance().IsExecuting, "the exchange")
+		Expect(Of frmAbout)(Sub(a) a.ubDebug.PerformClick())
+		Expect(Of frpSupportData)(Sub(d)
+									  d.utSupportExplanation.Text = "Messages stay in the outbox."
+									  d.ucbSendDatabase.Checked = True
+									  d.ubSendOK.PerformClick()
+								  End Sub)
+		Expect(Of frmAbout)(Sub(a) a.ubDebug.PerformClick())
+		Expect(Of frpSupportData)(Sub(d)
+									  d.utSupportExplanation.Text = "Sent by hand."
+									  d.uoSetMode.CheckedIndex = 1
+									  d.ubSendOK.PerformClick()
+								  End Sub)
+		Expect(Of frmAbout)(Sub(a) a.ubOk.PerformClick())
+		Tool("menuAbout")
+	End Sub
+
+	''' <summary>
+	''' A support viewer listens on this machine. An address elsewhere is refused; a session to the
+	''' viewer is stopped with the button, and another one by leaving the program.
+	''' </summary>
+	Public Shared Sub RemoteSupport()
+		Dim viewer As New TcpListener(IPAddress.Loopback, 0)
+		viewer.Start()
+		Dim port As Integer = CType(viewer.LocalEndpoint, IPEndPoint).Port
+		Dim seen As New List(Of String)
+		Dim session As Tasks.Task(Of TcpClient) = Nothing
+		' The first line the viewer gets, or Nothing when the session has ended.
+		Dim screen As Func(Of String) = Function()
+											If Not session.Wait(20000) Then Return "no session"
+											session.Result.ReceiveTimeout = 20000
+											Return New StreamReader(session.Result.GetStream()).ReadLine()
+										End Function
+		Dim connect As Func(Of String, Action(Of frmAbout)) = Function(host) Sub(a)
+																				 Expect(Of frmRemoteConn)(Sub(d)
+																											  d.ServerAddress = host
+																											  d.ServerPort = port
+																											  d.ubOK.PerformClick()
+																										  End Sub)
+																				 If session Is Nothing OrElse session.IsCompleted Then session = viewer.AcceptTcpClientAsync()
+																				 a.ubRemote.PerformClick()
+																				 seen.Add(host & ": " & a.ProcesRunning() & ", " & a.ubRemote.Text)
+																			 End Sub
+
+		Expect(Of frmAbout)(connect("support.example"))
+		Expect(Of frmAbout)(connect("127.0.0.1"))
+		Expect(Of frmAbout)(Sub(a)
+								seen.Add(screen())
+								a.ubRemote.PerformClick()
+								seen.Add("stopped: " & a.ProcesRunning() & ", " & a.ubRemote.Text)
+								seen.Add(screen())
+							End Sub)
+		Expect(Of frmAbout)(connect("127.0.0.1"))
+		Expect(Of frmAbout)(Sub(a)
+								seen.Add(screen())
+								a.ubOk.PerformClick()
+							End Sub)
+		Tool("menuAbout")
+		Tool("menuExit")
+		seen.Add(screen())
+		viewer.Stop()
+
+		Dim connectText As String = Translator.GetExternalString("button_remoteConn")
+		Dim disconnectText As String = Translator.GetExternalString("button_remoteDisconn")
+		Assert.Equal(New String() {
+			"support.example: False, " & connectText,
+			"127.0.0.1: True, " & disconnectText,
+			"InfoBipVncServer session " & Environment.MachineName & " " & Environment.UserName,
+			"stopped: False, " & connectText,
+			Nothing,
+			"127.0.0.1: True, " & disconnectText,
+			"InfoBipVncServer session " & Environment.MachineName & " " & Environment.UserName,
+			Nothing}, seen.ToArray())
+		Assert.Contains("Neuspjeli pokušaj spajanja!", Messages)
+	End Sub
+
+	Public Shared Sub HelpAndNews()
+		Tool("help")
+		Tool("news")
+	End Sub
+
+End Class
