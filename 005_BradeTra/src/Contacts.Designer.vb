@@ -78,7 +78,6 @@ Partial Class Contacts
         Me.ugContacts.DisplayLayout.Override.AllowAddNew = Infragistics.Win.UltraWinGrid.AllowAddNew.Yes
         Me.ugContacts.DisplayLayout.Override.AllowDelete = Infragistics.Win.DefaultableBoolean.True
         Me.ugContacts.DisplayLayout.Override.AllowUpdate = Infragistics.Win.DefaultableBoolean.True
-        Me.ugContacts.DisplayLayout.Override.AllowColMoving = Infragistics.Win.UltraWinGrid.AllowColMoving.WithinBand
         Me.ugContacts.DisplayLayout.Override.AllowRowFiltering = Infragistics.Win.DefaultableBoolean.False
         Me.ugContacts.DisplayLayout.Override.CellClickAction = Infragistics.Win.UltraWinGrid.CellClickAction.RowSelect
         Me.ugContacts.DisplayLayout.Override.RowSelectors = Infragistics.Win.DefaultableBoolean.False

@@ -3,8 +3,8 @@ Imports BradeTra.DataModule
 
 ''' <summary>
 ''' The contacts grid of the address book: the contacts of the node chosen in the groups tree.
-''' Contacts are added in a new row and edited in place; a row is stored when it is left, and one
-''' without a name or number is refused with a message. Deleting rows of a group removes them from
+''' Contacts are added in a new row and edited in place; a row is stored when it is left or Enter
+''' is pressed, and one without a name or number is refused with a message. Deleting rows of a group removes them from
 ''' the group only. Rows are dragged to the recipients or to a group; a double-click adds the chosen
 ''' contacts to the message, a header double-click the column's placeholder to its text.
 ''' </summary>
@@ -64,12 +64,6 @@ Public Class Contacts
         Reload()
     End Sub
 
-    Public ReadOnly Property CurrentNode() As GroupNode
-        Get
-            Return _node
-        End Get
-    End Property
-
     Public Sub Reload()
         If provider Is Nothing Then Return
         If _node Is Nothing Then
@@ -95,7 +89,7 @@ Public Class Contacts
     ''' <summary>
     ''' Opens a new row, for a contact of the chosen group when a group is chosen.
     ''' </summary>
-    Public Function NewContact() As UltraGridRow
+    Private Function NewContact() As UltraGridRow
         Dim row As UltraGridRow = ugContacts.DisplayLayout.Bands(0).AddNew()
         If row Is Nothing Then Return Nothing
         _newRowGroupId = 0

@@ -42,11 +42,15 @@ Public Class GroupsTree
         miNewGroup.Text = Translator.GetExternalString("new_group", "Nova grupa")
         miRename.Text = Translator.GetExternalString("rename_group", "Preimenuj")
         miDelete.Text = Translator.GetExternalString("delete_group", "Obriši")
+        If tree.Nodes.Count > 0 Then
+            tree.Nodes(0).Text = Translator.GetExternalString("all_contacts", "Svi kontakti")
+            tree.Nodes(1).Text = Translator.GetExternalString("contacts_without_group", "Kontakti bez grupe")
+        End If
     End Sub
 
     ''' <summary>
     ''' Builds the nodes again from the database and chooses the node chosen before (or "all
-    ''' contacts" when it is gone). Group nodes may be renamed and deleted.
+    ''' contacts" when it is gone). Group nodes may be deleted.
     ''' </summary>
     Public Sub Reload()
         If provider Is Nothing Then Return
@@ -62,7 +66,6 @@ Public Class GroupsTree
         If Not tree.SelectedNode Is Nothing Then selectedKey = tree.SelectedNode.Name
         DataModule.loadGroupsInTree(tree, _groupImage)
         For Each node As UltraTreeNode In tree.Nodes(0).Nodes
-            node.Override.LabelEdit = Infragistics.Win.DefaultableBoolean.True
             node.Override.AllowDelete = Infragistics.Win.DefaultableBoolean.True
         Next
         tree.Nodes(0).Expand()
@@ -134,7 +137,7 @@ Public Class GroupsTree
     ''' <summary>
     ''' The chosen node of the tree, or Nothing.
     ''' </summary>
-    Public ReadOnly Property SelectedGroupNode() As GroupNode
+    Private ReadOnly Property SelectedGroupNode() As GroupNode
         Get
             Dim node As TreeNode = tree.SelectedNode
             If Not node Is Nothing AndAlso TypeOf node.Tag Is GroupNode Then Return CType(node.Tag, GroupNode)
@@ -145,7 +148,7 @@ Public Class GroupsTree
     ''' <summary>
     ''' Asks for a name and stores the group; a name already used is refused with a message.
     ''' </summary>
-    Public Sub AddGroup()
+    Private Sub AddGroup()
         Dim name As String = frmInputBox.InputBox(Translator.GetExternalString("enter_group_name", "Unesite ime nove grupe"), "SMS Messenger", "").Trim()
         If name = "" Then Return
         Try
@@ -157,6 +160,25 @@ Public Class GroupsTree
         Reload()
         SelectGroup(provider.GetGroupByName(name).Id)
         RaiseEvent GroupsChanged(Me)
+    End Sub
+
+    ''' <summary>
+    ''' Lets the chosen group's name be edited (F2, the menu); a click on a chosen group, as when it
+    ''' is dragged, does not open it.
+    ''' </summary>
+    Private Sub AllowRename()
+        Dim node As UltraTreeNode = TryCast(tree.SelectedNode, UltraTreeNode)
+        If Not node Is Nothing AndAlso TypeOf node.Tag Is GroupNode AndAlso CType(node.Tag, GroupNode).AllowedRename() Then
+            node.Override.LabelEdit = Infragistics.Win.DefaultableBoolean.True
+        End If
+    End Sub
+
+    Private Sub tree_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles tree.KeyDown
+        If e.KeyCode = Keys.F2 Then AllowRename()
+    End Sub
+
+    Private Sub tree_AfterLabelEdit(ByVal sender As Object, ByVal e As NodeLabelEditEventArgs) Handles tree.AfterLabelEdit
+        CType(e.Node, UltraTreeNode).Override.LabelEdit = Infragistics.Win.DefaultableBoolean.Default
     End Sub
 
     ''' <summary>
@@ -227,6 +249,7 @@ Public Class GroupsTree
     End Sub
 
     Private Sub miRename_Click(ByVal sender As Object, ByVal e As EventArgs) Handles miRename.Click
+        AllowRename()
         tree.PerformAction(UltraTreeAction.EnterEditMode, False, False)
     End Sub
 

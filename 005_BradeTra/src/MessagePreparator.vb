@@ -10,7 +10,6 @@ Public Class MessagePreparator
     Public Shared GSMFieldIndex As Integer = 0
     Public Shared TextFieldIndex As Integer = 1
 
-    Private _sender As String
     Private _table As DataTable
     Private _maxLength As Integer = 0
 
@@ -19,11 +18,9 @@ Public Class MessagePreparator
     ''' is cut down to the GSM alphabet.
     ''' </summary>
     Public Sub New(ByVal sender As String, ByVal text As String, ByVal source As DataTable, ByVal gsmColumnIndex As Integer, ByVal removeSpecialCharacters As Boolean)
-        _sender = sender
         _table = New DataTable("PreparedMessages")
         _table.Columns.Add("GSM", GetType(String))
         _table.Columns.Add("TEXT", GetType(String))
-        If source Is Nothing Then Return
 
         Dim hasIds As Boolean = source.Columns.Contains("CONTACT_ID") AndAlso source.Columns.Contains("GROUP_ID")
         If hasIds Then
@@ -32,11 +29,8 @@ Public Class MessagePreparator
         End If
 
         For Each row As DataRow In source.Rows
-            If row.RowState = DataRowState.Deleted Then Continue For
             Dim gsm As String = ""
-            If gsmColumnIndex >= 0 AndAlso gsmColumnIndex < source.Columns.Count AndAlso Not IsDBNull(row(gsmColumnIndex)) Then
-                gsm = CStr(row(gsmColumnIndex)).Trim()
-            End If
+            If Not IsDBNull(row(gsmColumnIndex)) Then gsm = CStr(row(gsmColumnIndex)).Trim()
             If gsm = "" Then Continue For
 
             Dim formed As String = Merge(text, row)
@@ -47,8 +41,8 @@ Public Class MessagePreparator
             newRow(GSMFieldIndex) = gsm
             newRow(TextFieldIndex) = formed
             If hasIds Then
-                newRow("CONTACT_ID") = If(IsDBNull(row("CONTACT_ID")), 0, row("CONTACT_ID"))
-                newRow("GROUP_ID") = If(IsDBNull(row("GROUP_ID")), 0, row("GROUP_ID"))
+                newRow("CONTACT_ID") = row("CONTACT_ID")
+                newRow("GROUP_ID") = row("GROUP_ID")
             End If
             _table.Rows.Add(newRow)
         Next
@@ -58,14 +52,13 @@ Public Class MessagePreparator
     ''' A placeholder naming no column of the row stays as written; a null value becomes "".
     ''' Dates are written without their time when the time is midnight.
     ''' </summary>
-    Public Shared Function Merge(ByVal text As String, ByVal row As DataRow) As String
-        If text Is Nothing Then Return ""
+    Private Shared Function Merge(ByVal text As String, ByVal row As DataRow) As String
         Return Regex.Replace(text, "<([^<>\r\n]+)>", _
             Function(m As Match) As String
                 Dim name As String = m.Groups(1).Value
                 If Not row.Table.Columns.Contains(name) Then Return m.Value
                 Dim value As Object = row(name)
-                If IsDBNull(value) OrElse value Is Nothing Then Return ""
+                If IsDBNull(value) Then Return ""
                 If TypeOf value Is DateTime Then
                     Dim d As DateTime = CType(value, DateTime)
                     If d.TimeOfDay = TimeSpan.Zero Then Return d.ToShortDateString()
@@ -86,12 +79,6 @@ Public Class MessagePreparator
     Public ReadOnly Property MaxLength() As Integer
         Get
             Return _maxLength
-        End Get
-    End Property
-
-    Public ReadOnly Property Sender() As String
-        Get
-            Return _sender
         End Get
     End Property
 End Class

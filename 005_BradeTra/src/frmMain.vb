@@ -37,8 +37,8 @@ Public Class frmMain
 
     Private TrayIcon As HansBlomme.Windows.Forms.NotifyIcon
     ''' <summary>
-    ''' Set at the end of AfterLoad; OnSMSFormResize checks it so size changes made during loading,
-    ''' including the stored height applied there, are not saved back.
+    ''' Set at the end of AfterLoad, which then runs only once; OnSMSFormResize checks it so size
+    ''' changes made during loading, including the stored height applied there, are not saved back.
     ''' </summary>
     Private _isLoaded As Boolean = False
     ''' <summary>
@@ -133,7 +133,9 @@ Public Class frmMain
 
     Private Sub AfterLoad(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         logger.Debug("Main form, ver=" & Application.ProductVersion)
-        If Not DesignMode Then
+        ' Mono raises Load again when ShowInTaskbar re-creates the window (tray open); the form
+        ' is set up once.
+        If Not DesignMode And Not _isLoaded Then
             AddHandler UcSimpleRecipients1.MessageIdNeeded, AddressOf OnMessageIDNeeded
             AddHandler UcSimpleRecipients1.RecipientCountChanged, AddressOf OnSimpleRecipientChanged
             AddHandler UcComplexRecipients1.RowCountChanged, AddressOf OnSimpleRecipientChanged

@@ -51,13 +51,10 @@ Public Class ucComplexRecipients
 
     Public ReadOnly Property RecipientCount() As Integer
         Get
+            ' Rows are never accepted, so a deleted one leaves the table.
             Dim table As DataTable = TryCast(ugRecipients.DataSource, DataTable)
             If table Is Nothing Then Return 0
-            Dim count As Integer = 0
-            For Each row As DataRow In table.Rows
-                If row.RowState <> DataRowState.Deleted Then count += 1
-            Next
-            Return count
+            Return table.Rows.Count
         End Get
     End Property
 
@@ -83,20 +80,11 @@ Public Class ucComplexRecipients
         End If
         _gsmColumnIndex = table.Columns.IndexOf(container.GSMColumn)
 
-        Dim rows As New ArrayList
-        If container.Selected Then
-            For Each row As UltraGridRow In container.Grid.Selected.Rows
-                rows.Add(row)
-            Next
-        Else
-            For Each row As UltraGridRow In container.Grid.Rows
-                rows.Add(row)
-            Next
-        End If
+        Dim rows As IEnumerable = container.Grid.Rows
+        If container.Selected Then rows = container.Grid.Selected.Rows
 
         Dim known As New Hashtable
         For Each existing As DataRow In table.Rows
-            If existing.RowState = DataRowState.Deleted Then Continue For
             known(CStr(existing(_gsmColumnIndex))) = True
         Next
         For Each row As UltraGridRow In rows

@@ -69,7 +69,8 @@ Public Class ucRouteOptions
             row = ugRoutes.ActiveRow
         End If
         If Not row Is Nothing Then
-            _DefaultRoute = CType(row.Cells("code").Value, String)
+            ' The current default's cell holds its code behind the prefix GridRowInit put there.
+            _DefaultRoute = CType(row.Cells("code").Value, String).Replace("(Default) ", "")
             ' LoadData rebuilds the rows, so the selection is restored by position, not by row
             ' object.
             oldIndex = row.Index

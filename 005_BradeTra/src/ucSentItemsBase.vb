@@ -70,12 +70,12 @@ Public Class ucSentItemsBase
 
         For Each grid As UltraGrid In GetOptionGrids()
             If grid Is Nothing Then Continue For
+            Dim filtering As DefaultableBoolean = DefaultableBoolean.False
+            If Properties.Container.ShowSentItemsFilter Then filtering = DefaultableBoolean.True
+            ' The layout's setting too: the advanced archive's designer switches filtering on there.
+            grid.DisplayLayout.Override.AllowRowFiltering = filtering
             With grid.DisplayLayout.Bands(0)
-                If Properties.Container.ShowSentItemsFilter Then
-                    .Override.AllowRowFiltering = DefaultableBoolean.True
-                Else
-                    .Override.AllowRowFiltering = DefaultableBoolean.False
-                End If
+                .Override.AllowRowFiltering = filtering
                 For Each col As UltraGridColumn In .Columns.All
                     If String.Compare(col.Key, "price", True) = 0 OrElse String.Compare(col.Key, "total_price", True) = 0 Then
                         col.Hidden = Not Properties.Container.ShowPrice

@@ -7,26 +7,10 @@ using System.Drawing;
 
 namespace Infragistics.Win
 {
-	/// <summary>Look of an element; every value is only stored.</summary>
+	/// <summary>Look of an element; every value is only stored. The look properties come from AppearanceBase; these set the alignments by name.</summary>
 	public partial class Appearance
 	{
-		private FontData _fontData;
-
 		public Appearance() { }
-
-		public Color BackColor { get; set; }
-		public Color BackColor2 { get; set; }
-		public GradientStyle BackGradientStyle { get; set; }
-		public Color BorderColor { get; set; }
-		public Color ForeColor { get; set; }
-		public FontData FontData { get { return _fontData ?? (_fontData = new FontData()); } }
-		/// <summary>An Image, or an index into the owner's image list.</summary>
-		public object Image { get; set; }
-		public HAlign ImageHAlign { get; set; }
-		public VAlign ImageVAlign { get; set; }
-		public HAlign TextHAlign { get; set; }
-		public VAlign TextVAlign { get; set; }
-		public TextTrimming TextTrimming { get; set; }
 
 		public string TextHAlignAsString
 		{

@@ -45,6 +45,7 @@ Public Class AboutTests
 		info.WorkingDirectory = root
 		info.UseShellExecute = False
 		info.RedirectStandardOutput = True
+		info.RedirectStandardError = True
 		info.EnvironmentVariables("HOME") = home
 		info.EnvironmentVariables("MONO_IOMAP") = "all"
 		info.EnvironmentVariables("FIREBIRD_LOCK") = Path.Combine(home, "firebird")
@@ -53,12 +54,16 @@ Public Class AboutTests
 		info.EnvironmentVariables("PATH") = bin & ":" & Environment.GetEnvironmentVariable("PATH")
 		Dim driver As Process = Process.Start(info)
 		Dim output As String = ""
+		Dim errors As String = ""
 		Dim reader As New Thread(Sub() output = driver.StandardOutput.ReadToEnd())
+		Dim errorReader As New Thread(Sub() errors = driver.StandardError.ReadToEnd())
 		reader.Start()
+		errorReader.Start()
 		Dim ended As Boolean = driver.WaitForExit(240000)
 		If Not ended Then driver.Kill()
 		reader.Join(10000)
-		Assert.True(ended AndAlso output.Contains("SCENARIO PASSED"), scenario & ": " & output)
+		errorReader.Join(10000)
+		Assert.True(ended AndAlso output.Contains("SCENARIO PASSED"), scenario & ": " & output & errors)
 	End Sub
 
 	''' <summary>What the desktop's opener was given, once count targets have come (two may run at once).</summary>

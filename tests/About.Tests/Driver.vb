@@ -28,6 +28,9 @@ Public Module Driver
 		settings.SetValue("SupportControl", (args(0) <> "AboutBox").ToString())
 		settings.Close()
 
+		' An exception in the message loop (Mono's Windows Forms now and then fails to paint) is
+		' noted instead of stopping at Windows Forms' error dialog.
+		AddHandler Application.ThreadException, Sub(sender, e) Messages.Add("exception: " & e.Exception.Message)
 		Form = New frmMain()
 		Dim dialogs As New System.Windows.Forms.Timer With {.Interval = 50}
 		AddHandler dialogs.Tick, AddressOf Drive

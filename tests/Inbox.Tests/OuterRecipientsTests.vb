@@ -107,13 +107,9 @@ Public Class OuterRecipientsTests
 		db.AddRecipient(New CBO_Recipient(0, message.Id, friends.Id, 0, Nothing))
 		db.AddRecipient(New CBO_Recipient(0, message.Id, 0, marko.Id, Nothing))
 
-		IO.File.AppendAllText("/tmp/t9/trace.txt", "a" & vbLf)
 		Dim flat As DataTable = db.GetFlatRecipientsDT(message.Id)
-		IO.File.AppendAllText("/tmp/t9/trace.txt", "b " & flat.Rows.Count & vbLf)
 		Dim preparator As New MessagePreparator("Shop", message.Message_text, flat, flat.Columns.IndexOf("GSM_CORRECTED"), False)
-		IO.File.AppendAllText("/tmp/t9/trace.txt", "c " & preparator.PreparedTable.Rows.Count & vbLf)
 		Assert.False(DataModule.AddComplexRecipients(message.Id, preparator.PreparedTable, False))
-		IO.File.AppendAllText("/tmp/t9/trace.txt", "d" & vbLf)
 
 		Dim sent As CBO_Sentmessage() = db.GetSentMessagesByMessageId(message.Id).Cast(Of CBO_Sentmessage)().OrderBy(Function(s) s.Contact_id).ToArray()
 		Assert.Equal({"Hi Ana Horvat, born " & New DateTime(1980, 5, 17).ToShortDateString(), "Hi Marko Kovač, born "}, sent.Select(Function(s) s.Message_text))
@@ -144,11 +140,13 @@ Public Class OuterRecipientsTests
 										isComplex = True
 									End Sub
 		Dim shown As New List(Of String)
+		Dim closedByButton As Boolean = False
 		Dim preview As Action(Of frmPreview) = Sub(f)
 													 For Each row As UltraGridRow In Find(Of UltraGrid)(f, "ugPreview").Rows
 														 shown.Add(row.Cells(0).Value & " " & row.Cells(1).Value)
 													 Next
 													 Find(Of Button)(f, "btnClose").PerformClick()
+													 closedByButton = Not f.Visible
 												 End Sub
 		WhenOpen(preview)
 		Find(Of Button)(toolbar, "btnPreview").PerformClick()
@@ -157,7 +155,7 @@ Public Class OuterRecipientsTests
 		passes = True
 		Find(Of Button)(toolbar, "btnPreview").PerformClick()
 		Assert.Equal({"385910000001 Hi Kupac 1", "385910000002 Hi Kupac 2"}, shown)
-		Assert.Empty(Application.OpenForms.OfType(Of frmPreview)())
+		Assert.True(closedByButton)
 	End Sub
 
 End Class

@@ -79,7 +79,8 @@ Public MustInherit Class TestProgram
 	End Function
 
 	''' <summary>
-	''' Runs answer on the first form of type TForm to open (a modal dialog) and closes it.
+	''' Runs answer on the first form of type TForm to open (a modal dialog), then closes it if the
+	''' answer did not.
 	''' </summary>
 	Protected Shared Sub WhenOpen(Of TForm As Form)(ByVal answer As Action(Of TForm))
 		Dim timer As New Timer With {.Interval = 200}
@@ -88,7 +89,7 @@ Public MustInherit Class TestProgram
 								   If f Is Nothing Then Return
 								   timer.Stop()
 								   answer(f)
-								   f.Close()
+								   If f.Visible Then f.Close()
 							   End Sub
 		timer.Start()
 	End Sub

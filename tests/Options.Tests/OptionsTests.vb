@@ -1,10 +1,5 @@
-Imports System.Configuration
 Imports System.IO
-Imports System.Net
-Imports System.Net.Sockets
-Imports Infragistics.Win.UltraWinEditors
 Imports Infragistics.Win.UltraWinGrid
-Imports Infragistics.Win.UltraWinTabControl
 
 ''' <summary>
 ''' The options dialog as the program opens it: a fresh database, a fresh settings key (the tests'
@@ -28,60 +23,32 @@ Public Class OptionsTests
 		DataModule.InitLanguage()
 	End Sub
 
-	Public Shared Sub Tr(ByVal s As String)
-		IO.File.AppendAllText("/tmp/opt/trace.txt", DateTime.Now.ToString("HH:mm:ss.fff") & " " & s & vbLf)
-	End Sub
 	Public Sub Dispose() Implements IDisposable.Dispose
-		Tr("dispose")
 		For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
-			Tr("dispose form " & f.Name)
 			f.Dispose()
 		Next
-		Tr("db close")
 		db.Close()
-		Tr("delete")
 		Directory.Delete(folder, True)
-		Tr("disposed")
 	End Sub
 
-	Private Shared Function Find(Of T As Control)(ByVal root As Control, ByVal name As String) As T
-		Return CType(root.Controls.Find(name, True)(0), T)
-	End Function
-
 	Private Shared Function Open() As frmOptions
-		Tr("open")
 		Dim f As New frmOptions
-		Tr("new")
 		f.Show()
-		Tr("shown")
 		Application.DoEvents()
-		Tr("events")
 		Return f
 	End Function
 
-	Private Shared Sub ShowTab(ByVal f As frmOptions, ByVal key As String)
-		Find(Of UltraTabControl)(f, "tabOptions").Tabs(key).Selected = True
-		Application.DoEvents()
-	End Sub
-
-	Private Shared Sub Click(ByVal f As Control, ByVal button As String)
-		Find(Of Button)(f, button).PerformClick()
-		Application.DoEvents()
-	End Sub
-
 	''' <summary>
-	''' Runs one step per timer tick, also while a step waits in a modal dialog.
+	''' Runs the steps one after another, also while a step waits in a modal dialog. Each has a
+	''' timer of its own, since Mono does not tick a timer again while its Tick is running.
 	''' </summary>
 	Private Shared Sub Drive(ByVal ParamArray steps As Action())
+		If steps.Length = 0 Then Return
 		Dim timer As New Timer With {.Interval = 300}
-		Dim i As Integer = 0
 		AddHandler timer.Tick, Sub()
-								   If i >= steps.Length Then
-									   timer.Stop()
-									   Return
-								   End If
-								   i += 1
-								   steps(i - 1)()
+								   timer.Stop()
+								   Drive(steps.Skip(1).ToArray())
+								   steps(0)()
 							   End Sub
 		timer.Start()
 	End Sub
@@ -95,20 +62,22 @@ Public Class OptionsTests
 			.NotifyOnDR = False
 		End With
 		Dim f As frmOptions = Open()
-		Assert.Equal("Shop", Find(Of UltraTextEditor)(f, "txtDefaultSender").Text)
-		Assert.Equal("proxy.local", Find(Of UltraTextEditor)(f, "txtProxyHost").Text)
-		Assert.False(Find(Of UltraCheckEditor)(f, "chkNotifyDR").Checked)
-		Assert.True(Find(Of UltraCheckEditor)(f, "chkSecure").Checked)
+		With f.UcOptions1
+			Assert.Equal("Shop", .txtDefaultSender.Text)
+			Assert.Equal("proxy.local", .txtProxyHost.Text)
+			Assert.False(.chkNotifyDR.Checked)
+			Assert.True(.chkSecure.Checked)
 
-		Find(Of UltraTextEditor)(f, "txtDefaultSender").Text = "Office"
-		Find(Of UltraCheckEditor)(f, "chkFastSending").Checked = False
-		Find(Of UltraCheckEditor)(f, "chkSentItemsFilter").Checked = True
-		Find(Of UltraCheckEditor)(f, "chkConnect").Checked = True
-		Find(Of UltraTextEditor)(f, "txtInterval").Text = "15"
-		Find(Of UltraTextEditor)(f, "txtProxyPort").Text = "3128"
-		Find(Of UltraCheckEditor)(f, "chkMsgSound").Checked = False
-		Find(Of UltraCheckEditor)(f, "chkIncomingPanel").Checked = False
-		Click(f, "btnCommit")
+			.txtDefaultSender.Text = "Office"
+			.chkFastSending.Checked = False
+			.chkSentItemsFilter.Checked = True
+			.chkConnect.Checked = True
+			.txtInterval.Text = "15"
+			.txtProxyPort.Text = "3128"
+			.chkMsgSound.Checked = False
+			.chkIncomingPanel.Checked = False
+		End With
+		f.btnCommit.PerformClick()
 		Assert.Equal(DialogResult.OK, f.DialogResult)
 
 		' A settings object made anew reads what the dialog wrote.
@@ -126,23 +95,19 @@ Public Class OptionsTests
 
 	<Fact>
 	Public Sub IntervalAndProxyFieldsAreEditableOnlyWhenSwitchedOn()
-		Dim f As frmOptions = Open()
-		Tr("enable test")
-		Dim connect As UltraCheckEditor = Find(Of UltraCheckEditor)(f, "chkConnect")
-		Dim proxy As UltraCheckEditor = Find(Of UltraCheckEditor)(f, "chkProxyUse")
-		Dim defaults As UltraCheckEditor = Find(Of UltraCheckEditor)(f, "chkProxyDefaultCredentials")
-		Assert.False(Find(Of UltraTextEditor)(f, "txtInterval").Enabled)
-		connect.Checked = True
-		Assert.True(Find(Of UltraTextEditor)(f, "txtInterval").Enabled)
+		With Open().UcOptions1
+			Assert.False(.txtInterval.Enabled)
+			.chkConnect.Checked = True
+			Assert.True(.txtInterval.Enabled)
 
-		Assert.False(Find(Of UltraTextEditor)(f, "txtProxyHost").Enabled)
-		proxy.Checked = True
-		Assert.True(Find(Of UltraTextEditor)(f, "txtProxyHost").Enabled)
-		Assert.True(defaults.Checked)
-		Assert.False(Find(Of UltraTextEditor)(f, "txtProxyUsername").Enabled)
-		defaults.Checked = False
-		Assert.True(Find(Of UltraTextEditor)(f, "txtProxyUsername").Enabled)
-		Tr("enable done")
+			Assert.False(.txtProxyHost.Enabled)
+			.chkProxyUse.Checked = True
+			Assert.True(.txtProxyHost.Enabled)
+			Assert.True(.chkProxyDefaultCredentials.Checked)
+			Assert.False(.txtProxyUsername.Enabled)
+			.chkProxyDefaultCredentials.Checked = False
+			Assert.True(.txtProxyUsername.Enabled)
+		End With
 	End Sub
 
 	<Fact>
@@ -152,26 +117,26 @@ Public Class OptionsTests
 		Dim openAfterRefusal As New List(Of Boolean)
 		Dim answerMessage As Action = Sub()
 										  Dim box As frmMessageBox = Application.OpenForms.OfType(Of frmMessageBox)().First()
-										  messages.Add(Find(Of Label)(box, "UltraLabel1").Text)
-										  Find(Of Button)(box, "btn3").PerformClick()
+										  messages.Add(box.Controls.Find("UltraLabel1", True)(0).Text)
+										  box.DialogResult = DialogResult.OK
 									  End Sub
 		Drive(Sub()
-				  Find(Of UltraCheckEditor)(f, "chkConnect").Checked = True
-				  Find(Of UltraTextEditor)(f, "txtInterval").Text = "0"
-				  Click(f, "btnCommit")
+				  f.UcOptions1.chkConnect.Checked = True
+				  f.UcOptions1.txtInterval.Text = "0"
+				  f.btnCommit.PerformClick()
 			  End Sub,
 			  answerMessage,
 			  Sub()
 				  openAfterRefusal.Add(f.Visible)
-				  Find(Of UltraTextEditor)(f, "txtInterval").Text = "5"
-				  Find(Of UltraCheckEditor)(f, "chkProxyUse").Checked = True
-				  Find(Of UltraTextEditor)(f, "txtProxyPort").Text = "eighty"
-				  Click(f, "btnCommit")
+				  f.UcOptions1.txtInterval.Text = "5"
+				  f.UcOptions1.chkProxyUse.Checked = True
+				  f.UcOptions1.txtProxyPort.Text = "eighty"
+				  f.btnCommit.PerformClick()
 			  End Sub,
 			  answerMessage,
 			  Sub()
 				  openAfterRefusal.Add(f.Visible)
-				  Click(f, "btnRollback")
+				  f.btnRollback.PerformClick()
 			  End Sub)
 
 		Assert.Equal(DialogResult.Cancel, f.ShowDialog())
@@ -186,70 +151,28 @@ Public Class OptionsTests
 	<Fact>
 	Public Sub AccountIsStoredEncryptedAndCancelRestoresIt()
 		Dim f As frmOptions = Open()
-		Find(Of UltraTextEditor)(f, "txtUsername").Text = "demo"
-		Find(Of UltraTextEditor)(f, "txtPassword").Text = "secret"
-		Click(f, "btnCommit")
+		f.UcOptions1.txtUsername.Text = "demo"
+		f.UcOptions1.txtPassword.Text = "secret"
+		f.btnCommit.PerformClick()
 		f.Close()
 		Dim account As CBO_Internal = db.GetInternal(1)
 		Assert.Equal("demo", account.Username)
 		Assert.NotEqual("secret", account.Pass)
 		Assert.Equal("secret", JalnoVan.Security.DESDecryptData(account.Pass, JalnoVan.Security.ECryptoType.DES3))
 
-		' The routes page stores the account typed for the download; Cancel writes the one back
-		' that was stored when the dialog opened.
+		' The routes page stores the account typed, for the route download; Cancel writes back the
+		' one stored when the dialog opened.
 		f = Open()
-		Assert.Equal("demo", Find(Of UltraTextEditor)(f, "txtUsername").Text)
-		Assert.Equal("", Find(Of UltraTextEditor)(f, "txtPassword").Text)
-		Find(Of UltraTextEditor)(f, "txtUsername").Text = "other"
-		Find(Of UltraTextEditor)(f, "txtPassword").Text = "guess"
-		ShowTab(f, "routes")
+		Assert.Equal("demo", f.UcOptions1.txtUsername.Text)
+		Assert.Equal("", f.UcOptions1.txtPassword.Text)
+		f.UcOptions1.txtUsername.Text = "other"
+		f.UcOptions1.txtPassword.Text = "guess"
+		f.UcOptions1.tabOptions.Tabs("routes").Selected = True
 		Assert.Equal("other", db.GetInternal(1).Username)
-		Click(f, "btnRollback")
+		f.btnRollback.PerformClick()
 		account = db.GetInternal(1)
 		Assert.Equal("demo", account.Username)
 		Assert.Equal("secret", JalnoVan.Security.DESDecryptData(account.Pass, JalnoVan.Security.ECryptoType.DES3))
-	End Sub
-
-	<Fact>
-	Public Sub RoutesAreDownloadedWithTheAccountTypedAndTheDefaultRouteIsSaved()
-		File.WriteAllText(Path.Combine(folder, "gateway.cfg"), "username=demo" & vbLf & "password=secret" & vbLf & "cash=1.00" & vbLf & "price=0.10" & vbLf & "route=R1;First" & vbLf & "route=R2;Second" & vbLf)
-		Using server As Gateway.GatewayServer = Gateway.GatewayServer.Load(Path.Combine(folder, "gateway.cfg"))
-			Dim listener As New TcpListener(IPAddress.Loopback, 0)
-			listener.Start()
-			Dim port As Integer = CType(listener.LocalEndpoint, IPEndPoint).Port
-			listener.Stop()
-			server.Start(port)
-			' The program's setting GatewayUrl, in this test assembly's configuration.
-			Dim config As Configuration = ConfigurationManager.OpenExeConfiguration(ConfigurationUserLevel.None)
-			config.AppSettings.Settings.Remove("GatewayUrl")
-			config.AppSettings.Settings.Add("GatewayUrl", "http://127.0.0.1:" & port & "/")
-			config.Save()
-			ConfigurationManager.RefreshSection("appSettings")
-			' The stand-in speaks plain HTTP; the user switched the secure connection off before.
-			Properties.Container.UseSecureConnection = False
-
-			Dim f As frmOptions = Open()
-			Dim routing As UltraCheckEditor = Find(Of UltraCheckEditor)(f, "chkUseRouting")
-			Assert.False(routing.Enabled)
-			ShowTab(f, "connection")
-			Find(Of UltraTextEditor)(f, "txtUsername").Text = "demo"
-			Find(Of UltraTextEditor)(f, "txtPassword").Text = "secret"
-			ShowTab(f, "routes")
-			Click(f, "btnLoadRoutes")
-
-			Dim grid As UltraGrid = Find(Of UltraGrid)(f, "ugRoutes")
-			Assert.Equal(2, grid.Rows.Count)
-			Assert.True(routing.Enabled)
-			routing.Checked = True
-			grid.ActiveRow = grid.Rows(1)
-			Click(f, "btnSetDefaultRoute")
-			' Set again on the row now marked as the default.
-			Click(f, "btnSetDefaultRoute")
-			Click(f, "btnCommit")
-		End Using
-		Assert.True(Properties.Container.UseRouting)
-		Assert.Equal("R2", Properties.Container.DefaultRouteCode)
-		Assert.Equal("R2", Properties.LoadKey("LastRoute"))
 	End Sub
 
 	<Fact>
@@ -258,39 +181,38 @@ Public Class OptionsTests
 		DataModule.InitLanguage()
 		Dim f As frmOptions = Open()
 		Assert.Equal("Opcije", f.Text)
-		Assert.Equal("Općenito", Find(Of UltraTabControl)(f, "tabOptions").Tabs("general").Text)
-		Dim languages As UltraComboEditor = Find(Of UltraComboEditor)(f, "cmbLanguage")
-		languages.SelectedIndex = languages.Items.Cast(Of Infragistics.Win.ValueListItem)().ToList().FindIndex(Function(i) CInt(i.DataValue) = DictionaryLanguageEnum.LANGUAGE_EN)
-		Click(f, "btnCommit")
+		Assert.Equal("Općenito", f.UcOptions1.tabOptions.Tabs("general").Text)
+		With f.UcOptions1.cmbLanguage
+			.SelectedIndex = .Items.Cast(Of Infragistics.Win.ValueListItem)().ToList().FindIndex(Function(i) CInt(i.DataValue) = DictionaryLanguageEnum.LANGUAGE_EN)
+		End With
+		f.btnCommit.PerformClick()
 		f.Close()
+		Assert.Equal("0", Properties.LoadKey("Language"))
 
 		' As the main window does after OK.
 		DataModule.InitLanguage()
 		f = Open()
 		Assert.Equal("Options", f.Text)
-		Assert.Equal("General", Find(Of UltraTabControl)(f, "tabOptions").Tabs("general").Text)
-		Assert.Equal("Send messages at once", Find(Of UltraCheckEditor)(f, "chkSendImmediately").Text)
-		Assert.Equal("Cancel", Find(Of Button)(f, "btnRollback").Text)
-		Assert.Equal("0", Properties.LoadKey("Language"))
+		Assert.Equal("General", f.UcOptions1.tabOptions.Tabs("general").Text)
+		Assert.Equal("Send messages at once", f.UcOptions1.chkSendImmediately.Text)
+		Assert.Equal("Cancel", f.btnRollback.Text)
 	End Sub
 
 	<Fact>
 	Public Sub CountryMovedToTheTopAndTheCountAreSavedOnOK()
 		Dim f As frmOptions = Open()
-		ShowTab(f, "countries")
-		Dim grid As UltraGrid = Find(Of UltraGrid)(f, "ugCountries")
-		' Croatia (priority 1) first, then the others in stored order.
-		Assert.Equal("Croatia", grid.Rows(0).Cells(0).Value)
-		Dim germany As UltraGridRow = grid.Rows.Cast(Of UltraGridRow)().First(Function(r) CStr(r.Cells(0).Value) = "Germany")
-		grid.ActiveRow = germany
-		Click(f, "btnTop")
-		Find(Of UltraComboEditor)(f, "ucbCount").SelectedIndex = 1
-		Click(f, "btnCommit")
+		f.UcOptions1.tabOptions.Tabs("countries").Selected = True
+		With f.UcOptions1.UcCountryPriority1
+			' Croatia (priority 1) first, then the others in stored order.
+			Assert.Equal("Croatia", .ugCountries.Rows(0).Cells(0).Value)
+			.ugCountries.ActiveRow = .ugCountries.Rows.Cast(Of UltraGridRow)().First(Function(r) CStr(r.Cells(0).Value) = "Germany")
+			.btnTop.PerformClick()
+			.ucbCount.SelectedIndex = 1
+		End With
+		f.btnCommit.PerformClick()
 
 		Dim priority = db.GetAllAo_countries().Cast(Of CBO_Ao_countrie)().ToDictionary(Function(c) c.Code, Function(c) c.Priority)
-		Assert.Equal(1, priority("DE"))
-		Assert.Equal(2, priority("HR"))
-		Assert.Equal(0, priority("SI"))
+		Assert.Equal({1, 2, 0}, {priority("DE"), priority("HR"), priority("SI")})
 		Assert.Equal("1", Properties.LoadKey("CountryCorrectionCount"))
 		' Corrected with the new priority: a German network before the Croatian ones.
 		Assert.Equal("4915112345678", DataModule.gsmCorrecter.getCorrectedNumber("0151 1234 5678"))
@@ -301,23 +223,77 @@ Public Class OptionsTests
 		Dim countries As New ucCountryPriority
 		Dim host As New Form
 		host.Controls.Add(countries)
-		' The templates of the program's countries.cfg (the control reads it beside the program).
-		Dim templates As UltraComboEditor = Find(Of UltraComboEditor)(countries, "ucbTemplates")
+		' The templates of the program's countries.cfg (the control reads it beside the program, here
+		' the test host).
 		For Each t As CountryTemplate In New CountryTemplator(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "countries.cfg")).Templates
-			templates.Items.Add(t, t.CountryName)
+			countries.ucbTemplates.Items.Add(t, t.CountryName)
 		Next
 		countries.loadCountries()
 		host.Show()
 		Assert.Equal("", DataModule.gsmCorrecter.getCorrectedNumber("064 123 456"))
 
-		templates.SelectedIndex = 1
-		Click(countries, "btnApply")
+		countries.ucbTemplates.SelectedIndex = 1
+		countries.btnApply.PerformClick()
 
 		Dim priority = db.GetAllAo_countries().Cast(Of CBO_Ao_countrie)().ToDictionary(Function(c) c.Code, Function(c) c.Priority)
 		Assert.Equal({1, 2, 3, 4, 5, 0}, {priority("SI"), priority("HR"), priority("AT"), priority("IT"), priority("DE"), priority("BA")})
 		Assert.Equal(4, Properties.Container.CountryCorrectionCount)
-		Assert.Equal("Slovenia", Find(Of UltraGrid)(countries, "ugCountries").Rows(0).Cells(0).Value)
+		Assert.Equal("Slovenia", countries.ugCountries.Rows(0).Cells(0).Value)
 		Assert.Equal("38664123456", DataModule.gsmCorrecter.getCorrectedNumber("064 123 456"))
+	End Sub
+
+End Class
+
+''' <summary>
+''' The options as the program opens them from its main window: each test copies the program (this
+''' folder holds it, with the driver) to a fresh folder with a fresh home (registry, Firebird's
+''' locks), picks a free loopback port for the gateway stand-in and runs one scenario of Driver.
+''' </summary>
+Public Class MainWindowTests
+
+	Private Shared Sub Run(ByVal scenario As String)
+		Dim root As String = Path.Combine(Path.GetTempPath(), "bradetra-options-" & Guid.NewGuid().ToString("N"))
+		Dim app As String = Path.Combine(root, "app")
+		Dim home As String = Path.Combine(root, "home")
+		Directory.CreateDirectory(app)
+		Directory.CreateDirectory(home)
+		For Each file As String In Directory.GetFiles(AppDomain.CurrentDomain.BaseDirectory)
+			If Not file.EndsWith(".fdb") And Not file.EndsWith(".log") Then IO.File.Copy(file, Path.Combine(app, Path.GetFileName(file)))
+		Next
+		Dim listener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+		listener.Start()
+		Dim port As Integer = CType(listener.LocalEndpoint, Net.IPEndPoint).Port
+		listener.Stop()
+		Dim config As String = Path.Combine(app, "Options.Tests.exe.config")
+		IO.File.WriteAllText(config, IO.File.ReadAllText(config).Replace("key=""GatewayUrl"" value=""""", "key=""GatewayUrl"" value=""http://127.0.0.1:" & port & "/"""))
+		IO.File.WriteAllText(Path.Combine(app, "gateway.cfg"), "username=demo" & vbLf & "password=demo" & vbLf & "cash=10.00" & vbLf & "price=0.10" & vbLf & "route=DEFAULT;Default" & vbLf & "route=PREMIUM;Premium" & vbLf)
+
+		Dim info As New ProcessStartInfo("mono", "Options.Tests.exe " & scenario & " " & port)
+		info.WorkingDirectory = app
+		info.UseShellExecute = False
+		info.RedirectStandardOutput = True
+		info.EnvironmentVariables("HOME") = home
+		info.EnvironmentVariables("MONO_IOMAP") = "all"
+		info.EnvironmentVariables("FIREBIRD_LOCK") = Path.Combine(home, "firebird")
+		Dim driver As Process = Process.Start(info)
+		Dim output As String = ""
+		Dim reader As New Threading.Thread(Sub() output = driver.StandardOutput.ReadToEnd())
+		reader.Start()
+		Dim ended As Boolean = driver.WaitForExit(240000)
+		If Not ended Then driver.Kill()
+		reader.Join(10000)
+		Assert.True(ended AndAlso output.Contains("SCENARIO PASSED"), scenario & ": " & output)
+		Directory.Delete(root, True)
+	End Sub
+
+	<Fact>
+	Public Sub OptionsAreAppliedByTheMainWindowWithRoutesFromTheGateway()
+		Run("MainWindow")
+	End Sub
+
+	<Fact>
+	Public Sub CountryTemplateStoredIsAppliedAtTheNextStart()
+		Run("TemplateAtStart")
 	End Sub
 
 End Class

@@ -7,8 +7,8 @@ Imports Infragistics.Win.UltraWinGrid
 ''' <summary>
 ''' Runs in a copy of the program's folder, started by SendTests as "Send.Tests.exe scenario port":
 ''' starts the gateway stand-in on the port, opens frmMain as the program does, then runs the
-''' scenario (a method of Scenarios) on the UI thread and writes PASS, or FAIL and the reason, as its
-''' last line. Message boxes are answered from Answers (OK when it is empty) and their texts kept in
+''' scenario (a method of Scenarios) on the UI thread and writes SCENARIO PASSED, or FAIL and the
+''' reason. Message boxes are answered from Answers (OK when it is empty) and their texts kept in
 ''' Messages; the texts of Notifier popups are kept in Notes.
 ''' </summary>
 Public Module Driver

@@ -277,7 +277,8 @@ Public Class Scenarios
 		Assert.True(Form.tabControl.Tabs("advancedSent").Visible And Not Form.tabControl.Tabs("simpleSent").Visible)
 		Assert.Equal(3, advanced.ugSent.Rows.Count)
 		Application.DoEvents()
-		Console.WriteLine("PROBE " & advanced.Bounds.ToString() & " loaded? pnl=" & advanced.pnlBottom.Bounds.ToString() & " vis=" & advanced.pnlBottom.Visible & " grid=" & advanced.ugSent.Bounds.ToString() & " order=" & String.Join(",", advanced.Controls.Cast(Of Control)().Select(Function(c) c.Name & ":" & c.Dock.ToString() & ":" & c.Bounds.ToString())))
+		Assert.Equal(Infragistics.Win.DefaultableBoolean.False, advanced.ugSent.DisplayLayout.Override.AllowRowFiltering)
+		Assert.Equal("3 / 3", advanced.lblCount.Text)
 		Assert.Equal(T("msgstatus_5") & " (bold)", Status(Row(advanced.ugSent, "destination_address", "385913333333")))
 
 		' Deleting in the advanced archive lowers the simple archive's count.

@@ -10,7 +10,7 @@ Imports System.Net.Sockets
 ''' </summary>
 Public Class SendTests
 
-	Private Shared Sub Run(ByVal scenario As String, Optional ByVal gatewayConfig As String = "")
+	Private Shared Sub Run(ByVal scenario As String)
 		Dim root As String = Path.Combine(Path.GetTempPath(), "bradetra-send-" & Guid.NewGuid().ToString("N"))
 		Dim app As String = Path.Combine(root, "app")
 		Dim home As String = Path.Combine(root, "home")
@@ -25,7 +25,7 @@ Public Class SendTests
 		listener.Stop()
 		Dim config As String = Path.Combine(app, "Send.Tests.exe.config")
 		IO.File.WriteAllText(config, IO.File.ReadAllText(config).Replace("key=""GatewayUrl"" value=""""", "key=""GatewayUrl"" value=""http://127.0.0.1:" & port & "/"""))
-		IO.File.WriteAllText(Path.Combine(app, "gateway.cfg"), "username=demo" & vbLf & "password=demo" & vbLf & "cash=10.00" & vbLf & "price=0.10" & vbLf & "route=DEFAULT;Default" & vbLf & "route=PREMIUM;Premium" & vbLf & gatewayConfig)
+		IO.File.WriteAllText(Path.Combine(app, "gateway.cfg"), "username=demo" & vbLf & "password=demo" & vbLf & "cash=10.00" & vbLf & "price=0.10" & vbLf & "route=DEFAULT;Default" & vbLf & "route=PREMIUM;Premium" & vbLf)
 
 		Dim info As New ProcessStartInfo("mono", "Send.Tests.exe " & scenario & " " & port)
 		info.WorkingDirectory = app

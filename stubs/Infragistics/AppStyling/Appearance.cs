@@ -134,15 +134,8 @@ namespace Infragistics.Win
 		}
 	}
 
-	/// <summary>Adds the appearance base and a copy that does not share its font data.</summary>
 	public partial class Appearance : AppearanceBase
 	{
-		public override object Clone()
-		{
-			Appearance copy = (Appearance)base.Clone();
-			copy._fontData = _fontData == null ? null : _fontData.Clone();
-			return copy;
-		}
 	}
 
 	public partial class FontData

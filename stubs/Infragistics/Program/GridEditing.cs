@@ -1,11 +1,9 @@
 // Plain stand-in for the Infragistics control library (namespace Infragistics.Win.UltraWinGrid):
 // editing the rows of an UltraGrid. The changes made to a row are committed when the user leaves
-// the row or the grid, presses Enter, or the code calls Row.Update(): BeforeRowUpdate may refuse
-// them, AfterRowUpdate follows a commit. A row refused on Enter or Update() stays in edit; one
-// refused while the user leaves it is restored. Escape (outside a cell editor) or CancelUpdate()
-// restores the row, and removes a row added by UltraGridBand.AddNew. Also double-clicks on a row
-// (DoubleClickRow) and on a header (DoubleClickHeader), and columns moved by the user
-// (AllowColMoving), whose new places the headers' VisiblePosition then gives.
+// the row or the grid, or presses Enter: BeforeRowUpdate may refuse them, AfterRowUpdate follows a
+// commit. A row refused on Enter stays in edit; one refused while the user leaves it is restored.
+// Escape (outside a cell editor) restores the row, and removes a row added by UltraGridBand.AddNew.
+// Also double-clicks on a row (DoubleClickRow) and on a header (DoubleClickHeader).
 using System;
 using System.Collections.Generic;
 using System.ComponentModel;
@@ -46,8 +44,6 @@ namespace Infragistics.Win.UltraWinGrid
 			return row;
 		}
 
-		internal bool IsEditRow(UltraGridRow row) { return row == _editRow; }
-
 		private void BeginRowEdit(UltraGridRow row)
 		{
 			if (_editRow == row || !CommitEditRow())
@@ -58,7 +54,7 @@ namespace Infragistics.Win.UltraWinGrid
 				_editOriginal[c] = row.Cells[c.Key].Value;
 		}
 
-		internal bool IsRowChanged(UltraGridRow row)
+		private bool IsRowChanged(UltraGridRow row)
 		{
 			if (row != _editRow)
 				return false;
@@ -71,7 +67,7 @@ namespace Infragistics.Win.UltraWinGrid
 		}
 
 		/// <summary>Commits the row in edit, if any; false when BeforeRowUpdate refused it.</summary>
-		internal bool CommitEditRow()
+		private bool CommitEditRow()
 		{
 			if (_committing)
 				return false;
@@ -103,7 +99,7 @@ namespace Infragistics.Win.UltraWinGrid
 		}
 
 		/// <summary>Restores the row in edit to its values before the edit; an added row is removed.</summary>
-		internal void CancelEditRow()
+		private void CancelEditRow()
 		{
 			UltraGridRow row = _editRow;
 			_editRow = null;
@@ -210,21 +206,6 @@ namespace Infragistics.Win.UltraWinGrid
 					DoubleClickHeader?.Invoke(this, new DoubleClickHeaderEventArgs(column.Header));
 			}
 		}
-
-		protected override void OnCreateControl()
-		{
-			base.OnCreateControl();
-			AllowUserToOrderColumns = DisplayLayout.Override.AllowColMoving == AllowColMoving.WithinBand || Band0.Override.AllowColMoving == AllowColMoving.WithinBand;
-		}
-
-		protected override void OnColumnDisplayIndexChanged(DataGridViewColumnEventArgs e)
-		{
-			base.OnColumnDisplayIndexChanged(e);
-			if (!_syncing)
-				foreach (UltraGridColumn c in Band0.Columns.List)
-					if (c.View != null)
-						c.Header.TakePositionFromView();
-		}
 	}
 
 	public partial class UltraGridBand
@@ -237,27 +218,11 @@ namespace Infragistics.Win.UltraWinGrid
 	{
 		/// <summary>True for a row added by AddNew until it is committed.</summary>
 		public bool IsAddRow { get; internal set; }
-
-		public bool DataChanged { get { return Grid.IsRowChanged(this); } }
-
-		/// <summary>Commits the row's changes; false when BeforeRowUpdate refused them.</summary>
-		public bool Update()
-		{
-			return Grid.IsEditRow(this) ? Grid.CommitEditRow() : true;
-		}
-
-		public void CancelUpdate()
-		{
-			if (Grid.IsEditRow(this))
-				Grid.CancelEditRow();
-		}
 	}
 
 	public partial class ColumnHeader
 	{
 		public UltraGridColumn Column { get { return _column; } }
-
-		internal void TakePositionFromView() { _visiblePosition = _column.View.DisplayIndex; }
 	}
 
 	public partial class CancelableRowEventArgs : CancelEventArgs

@@ -43,7 +43,8 @@ namespace Infragistics.Win.UltraWinGrid
 				_plainHeaderHeight = ColumnHeadersHeight;
 				_plainHeaderAlignment = ColumnHeadersDefaultCellStyle.Alignment;
 				ColumnHeadersHeightSizeMode = DataGridViewColumnHeadersHeightSizeMode.DisableResizing;
-				ColumnHeadersHeight = _plainHeaderHeight * 2;
+				using (var sample = new TextBox { BorderStyle = BorderStyle.FixedSingle })
+					ColumnHeadersHeight = _plainHeaderHeight + sample.PreferredHeight + 2;
 				ColumnHeadersDefaultCellStyle.Alignment = DataGridViewContentAlignment.TopLeft;
 				InitializeRow += FilterInitializedRow;
 				PlaceFilterBoxes();
@@ -81,7 +82,8 @@ namespace Infragistics.Win.UltraWinGrid
 				}
 				Rectangle r = shown ? GetCellDisplayRectangle(c.View.Index, -1, true) : Rectangle.Empty;
 				bool visible = r.Width > 0;
-				var bounds = new Rectangle(r.X + 1, r.Y + r.Height / 2, Math.Max(0, r.Width - 2), r.Height / 2 - 1);
+				// A text box keeps its own height.
+				var bounds = new Rectangle(r.X + 1, r.Bottom - box.Height - 1, Math.Max(0, r.Width - 2), box.Height);
 				if (box.Visible != visible)
 					box.Visible = visible;
 				if (visible && box.Bounds != bounds)
