@@ -199,8 +199,12 @@ namespace Infragistics.Win.UltraWinToolbars
 			ToolStripItem item;
 			if (shared is PopupMenuTool popup)
 			{
-				ToolStripDropDownItem drop = bar.IsMainMenuBar ? (ToolStripDropDownItem)new ToolStripMenuItem() : new ToolStripDropDownButton();
+				ToolStripDropDownItem drop = bar.IsMainMenuBar ? (ToolStripDropDownItem)new ToolStripMenuItem()
+					: popup.DropDownArrowStyle == DropDownArrowStyle.Segmented ? new ToolStripSplitButton() : (ToolStripDropDownItem)new ToolStripDropDownButton();
 				_manager.AddItems(drop.DropDownItems, popup);
+				// A segmented tool's button part clicks the tool itself; its arrow opens the menu.
+				if (drop is ToolStripSplitButton split)
+					split.ButtonClick += (s, e) => _manager.PerformToolClick(tool);
 				item = drop;
 			}
 			else if (bar.IsMainMenuBar)
