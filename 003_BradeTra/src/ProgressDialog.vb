@@ -153,6 +153,9 @@ Public Class ProgressDialog
     Public Shared Sub Start(ByVal method As WaitCallback, ByVal title As String)
         Dim pd As New ProgressDialog
         pd.Text = title
+        ' Set again once the title is there: Mono sized this form without a control box as one without
+        ' a caption and would take the caption's height from its client area.
+        pd.ClientSize = pd.ClientSize
         ' The dialog is the worker's state object. ShowDialog blocks the caller until the dialog
         ' closes.
         Threading.ThreadPool.QueueUserWorkItem(method, pd)

@@ -97,6 +97,9 @@ Partial Class frmRemoteConn
         '
         'frmRemoteConn
         '
+        ' The title comes before the size: Mono would take the caption's height from the client area of a
+        ' form without a control box that was sized while it had no title.
+        Me.Text = "Remote Server"
         Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
         Me.ClientSize = New System.Drawing.Size(322, 72)
         Me.ControlBox = False
@@ -109,7 +112,6 @@ Partial Class frmRemoteConn
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
         Me.Name = "frmRemoteConn"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
-        Me.Text = "Remote Server"
         CType(Me.utbSupport, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.utbSupportPort, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ResumeLayout(False)

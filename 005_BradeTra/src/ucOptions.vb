@@ -14,21 +14,20 @@ Public Class ucOptions
     Public Sub New()
         MyBase.New()
         InitializeComponent()
-        AddLanguage(DictionaryLanguageEnum.LANGUAGE_EN, "en", "English")
-        AddLanguage(DictionaryLanguageEnum.LANGUAGE_HR, "hr", "Hrvatski")
-        AddLanguage(DictionaryLanguageEnum.LANGUAGE_RU, "ru", "Русский")
-        AddLanguage(DictionaryLanguageEnum.LANGUAGE_IT, "it", "Italiano")
-        AddLanguage(DictionaryLanguageEnum.LANGUAGE_FR, "fr", "Français")
-        AddLanguage(DictionaryLanguageEnum.LANGUAGE_FI, "fi", "Suomi")
-        AddLanguage(DictionaryLanguageEnum.LANGUAGE_UA, "ua", "Українська")
+        AddLanguage(DictionaryLanguageEnum.LANGUAGE_EN, "English")
+        AddLanguage(DictionaryLanguageEnum.LANGUAGE_HR, "Hrvatski")
+        AddLanguage(DictionaryLanguageEnum.LANGUAGE_RU, "Русский")
+        AddLanguage(DictionaryLanguageEnum.LANGUAGE_IT, "Italiano")
+        AddLanguage(DictionaryLanguageEnum.LANGUAGE_FR, "Français")
+        AddLanguage(DictionaryLanguageEnum.LANGUAGE_FI, "Suomi")
+        AddLanguage(DictionaryLanguageEnum.LANGUAGE_UA, "Українська")
     End Sub
 
     ''' <summary>
-    ''' A language is offered only when the program holds its locale file (the one InitLanguage
-    ''' loads for it).
+    ''' Every language InitLanguage knows is offered; one without its locale file falls back to the
+    ''' code's own texts (Translator keeps the file loaded before until the next start).
     ''' </summary>
-    Private Sub AddLanguage(ByVal language As DictionaryLanguageEnum, ByVal code As String, ByVal name As String)
-        If GetType(ucOptions).Assembly.GetManifestResourceInfo("locales-" & code & ".ini") Is Nothing Then Return
+    Private Sub AddLanguage(ByVal language As DictionaryLanguageEnum, ByVal name As String)
         Dim item As New ValueListItem
         item.DataValue = CInt(language)
         item.DisplayText = name

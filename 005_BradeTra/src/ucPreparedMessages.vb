@@ -30,9 +30,11 @@ Public Class ucPreparedMessages
 
     Public Sub Reload()
         If provider Is Nothing Then Return
+        Dim chosen As Boolean = ugMessages.Selected.Rows.Count > 0
         DataModule.loadMessagesHeaders(dsPrepared, MessageTypes.PreparedMessage)
-        ' The rows are read again, so none stays chosen: choosing any one then shows it.
-        If ugMessages.Selected.Rows.Count > 0 Then ugMessages.Selected.Rows.Clear()
+        ' The rows are read again, so none stays chosen, also when the chosen one is gone (sent):
+        ' choosing any one then shows it.
+        If chosen Then ugMessages.Selected.Rows.Clear()
         UcFramedPreview1.UcPreview1.SetData(Nothing)
         CountChanged()
     End Sub

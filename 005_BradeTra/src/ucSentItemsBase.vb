@@ -115,6 +115,15 @@ Public Class ucSentItemsBase
         Next
     End Sub
 
+    ''' <summary>
+    ''' The archive shown again after the other one switched the kind shows the current kind.
+    ''' </summary>
+    Private Sub OnVisibleChanged(ByVal sender As Object, ByVal e As EventArgs) Handles Me.VisibleChanged
+        _settingUp = True
+        chkAdvanced.Checked = Properties.Container.AdvancedArchive
+        _settingUp = False
+    End Sub
+
     Private Sub chkAdvanced_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles chkAdvanced.CheckedChanged
         If _settingUp Then Return
         Properties.Container.AdvancedArchive = chkAdvanced.Checked

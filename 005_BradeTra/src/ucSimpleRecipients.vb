@@ -63,20 +63,23 @@ Public Class ucSimpleRecipients
     End Sub
 
     ''' <summary>
-    ''' Adds the typed number, corrected to its international form, as a recipient.
+    ''' Adds the contact of the typed name from the address book, else the typed number, corrected
+    ''' to its international form, as a recipient.
     ''' </summary>
     Private Sub btnAdd_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnAdd.Click
         Dim typed As String = cmbGsm.Text.Trim()
         If typed = "" Then Return
-        Dim gsm As String = DataModule.gsmCorrecter.getCorrectedNumber(typed)
-        If gsm = "" Then
+        Dim contact As CBO_Contact = provider.GetContactByName(typed)
+        Dim gsm As String = ""
+        If contact Is Nothing Then gsm = DataModule.gsmCorrecter.getCorrectedNumber(typed)
+        If contact Is Nothing And gsm = "" Then
             frmMessageBox.MsgBox(Translator.GetExternalString("wrong_gsm_number", "Neispravan GSM broj"), MsgBoxStyle.OkOnly, "SMS Messenger", True)
             Return
         End If
         Dim msg As CBO_Message = Nothing
         RaiseEvent MessageIdNeeded(msg, True)
         If msg Is Nothing Then Return
-        DataModule.AddRecipient(Nothing, msg.Id, 0, 0, gsm)
+        DataModule.AddRecipient(Nothing, msg.Id, If(contact Is Nothing, 0, contact.Id), 0, gsm)
         _numbers.PushValue(typed)
         _numbers.FillCombo(cmbGsm)
         cmbGsm.Text = ""

@@ -314,10 +314,11 @@ namespace Infragistics.Win.AppStyling.Runtime
 			this.Invalidate();
 		}
 
-		/// <summary>Repaints whenever a segment of the same editor changes the appearance.</summary>
-		protected override void OnParentChanged(EventArgs e)
+		/// <summary>Repaints whenever a segment of the same editor changes the appearance. The editor
+		/// is looked up once the handle exists: chunks get their controls before joining the editor.</summary>
+		protected override void OnHandleCreated(EventArgs e)
 		{
-			base.OnParentChanged(e);
+			base.OnHandleCreated(e);
 			if (this.editor != null)
 				this.editor.RolePropertyChanged -= new RolePropertyChangedEventHandler(this.editor_RolePropertyChanged);
 			this.editor = null;

@@ -147,7 +147,8 @@ namespace Infragistics.Win.UltraWinEditors
 				var rb = new RadioButton { Text = _items[i].DisplayText, Left = 0, Top = y, AutoSize = true, Checked = i == _checkedIndex, Tag = i };
 				rb.CheckedChanged += (s, e) => { if (((RadioButton)s).Checked) _checkedIndex = (int)((RadioButton)s).Tag; };
 				Controls.Add(rb);
-				y += rb.Height;
+				// The height the button needs: its default height is more than the line of a designed set.
+				y += rb.PreferredSize.Height;
 			}
 		}
 

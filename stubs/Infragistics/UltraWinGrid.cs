@@ -28,6 +28,7 @@ namespace Infragistics.Win.UltraWinGrid
 		private bool _dirty, _columnsDirty, _rebuilding, _syncing, _refreshPending;
 		private Point _dragStart = Point.Empty;
 		private bool _dragRaised;
+		private MouseEventArgs _pressOnSelected;
 
 		public UltraGrid()
 		{
@@ -347,10 +348,13 @@ namespace Infragistics.Win.UltraWinGrid
 				for (int i = 0; i < _rows.Count && i < base.RowCount; i++)
 					if (_rows[i].Hidden)
 						base.Rows[i].Visible = false;
-				ApplySelection();
+				// The active row gets the current cell here (ActiveRow's setter leaves the view alone while
+				// syncing); the selection comes after, as a current cell selects its row.
 				CurrentCell = null;
-				if (_activeRow != null)
-					ActiveRow = _activeRow;
+				int first = FirstVisibleColumn();
+				if (_activeRow != null && first >= 0 && _activeRow.Index < base.RowCount && base.Rows[_activeRow.Index].Visible)
+					CurrentCell = base.Rows[_activeRow.Index].Cells[first];
+				ApplySelection();
 				Invalidate();
 			});
 		}
@@ -428,11 +432,31 @@ namespace Infragistics.Win.UltraWinGrid
 			base.OnKeyDown(e);
 		}
 
+		/// <summary>As in the library, a press on a selected row keeps the selection: the right button
+		/// opens the context menu for all the selected rows, the left one may drag them (a click
+		/// without a drag takes effect on release).</summary>
 		protected override void OnMouseDown(MouseEventArgs e)
 		{
-			base.OnMouseDown(e);
 			_dragStart = e.Location;
 			_dragRaised = false;
+			_pressOnSelected = null;
+			HitTestInfo hit = HitTest(e.X, e.Y);
+			if (hit.Type == DataGridViewHitTestType.Cell && hit.RowIndex < _rows.Count && _selected.Rows.Contains(_rows[hit.RowIndex])
+				&& ModifierKeys == Keys.None && (e.Button == MouseButtons.Left || e.Button == MouseButtons.Right))
+			{
+				if (e.Button == MouseButtons.Left)
+					_pressOnSelected = e;
+				return;
+			}
+			base.OnMouseDown(e);
+		}
+
+		protected override void OnMouseUp(MouseEventArgs e)
+		{
+			if (_pressOnSelected != null && !_dragRaised)
+				base.OnMouseDown(_pressOnSelected);
+			_pressOnSelected = null;
+			base.OnMouseUp(e);
 		}
 
 		protected override void OnMouseMove(MouseEventArgs e)
@@ -450,9 +474,18 @@ namespace Infragistics.Win.UltraWinGrid
 
 		protected override void OnHandleCreated(EventArgs e)
 		{
-			base.OnHandleCreated(e);
+			RunSyncing(() => base.OnHandleCreated(e));
 			_dirty = true;
 			EnsureRows();
+		}
+
+		/// <summary>Mono makes the first row current and selected when the grid is first shown (its
+		/// handle made, its binding context set); as in the library, the grid's selection and active
+		/// row stay.</summary>
+		protected override void OnBindingContextChanged(EventArgs e)
+		{
+			RunSyncing(() => base.OnBindingContextChanged(e));
+			ApplySelection();
 		}
 
 		protected override void OnDataError(bool displayErrorDialogIfNoHandler, DataGridViewDataErrorEventArgs e)

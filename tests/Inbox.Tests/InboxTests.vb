@@ -26,8 +26,9 @@ Public Class InboxTests
 		Dim saved As New List(Of String)
 		AddHandler inbox.AddRecipients, Sub(list As ArrayList) answered.AddRange(list.Cast(Of CBO_Recipient)())
 		AddHandler inbox.AddContact, Sub(contact As CBO_Contact, groupId As Integer) saved.Add(contact.Gsm & " " & groupId)
-		Show(inbox)
+		' Read before the inbox is first shown, as frmMain reads what a receive brings.
 		inbox.Reload()
+		Show(inbox)
 
 		' Newest first, with the contact's name where the number is a contact's; new ones bold.
 		Dim grid As UltraGrid = Find(Of UltraGrid)(inbox, "ugIncoming")
@@ -35,6 +36,7 @@ Public Class InboxTests
 		Assert.Equal({"385914445566 Hello", "385981112233 Hi, who is this?"}, rows.Select(Function(r) r.Cells("SENDER").Value & " " & r.Cells("MESSAGE_TEXT").Value))
 		Assert.Equal({"", "Maja"}, rows.Select(Function(r) r.Cells("SENDER_NAME").Value.ToString()))
 		Assert.All(rows, Sub(r) Assert.Equal(DefaultableBoolean.True, r.Appearance.FontData.Bold))
+		Assert.Equal({1, 1}, db.GetAllIncomingMessages().Rows.Cast(Of DataRow)().Select(Function(r) CInt(r("IS_NEW"))))
 
 		' The notifier's click selects the newest, which is then read.
 		grid.Selected.Rows.Clear()

@@ -103,7 +103,9 @@ Public Class Scenarios
 		send.txtSender.SelectedIndex = 0
 		Assert.Equal("Shop", send.txtSender.Text)
 		send.txtText.Text = "Čestitka ✓"
-		AddRecipients({"Ana"}, {})
+		' A contact's name typed in the recipients box adds the contact.
+		Form.UcSimpleRecipients1.cmbGsm.Text = "Ana"
+		Form.UcSimpleRecipients1.btnAdd.PerformClick()
 		Form.SmsToolbar.btnSend.PerformClick()
 		msg = provider.GetMessagesByMessageTypeId(MessageTypes.PreparedMessage).Cast(Of CBO_Message)().Single(Function(m) m.Id <> msg.Id)
 		Assert.Equal("Čestitka ✓", msg.Message_text)
@@ -168,9 +170,13 @@ Public Class Scenarios
 		Assert.Equal(1, outbox.ugMessages.Rows.Count)
 		Assert.Equal(1, provider.GetMessagesByMessageTypeId(MessageTypes.PreparedMessage).Count)
 
-		' The status bar's "R" sends the outbox.
+		' The status bar's "R" sends the outbox, the message chosen there too; then the sent archive
+		' shows.
+		Row(outbox.ugMessages, "MESSAGE_TEXT", "Later").Selected = True
 		PanelItem("button").PerformClick()
 		WaitForExchange()
+		Assert.Equal("", Form.SmsSend1.txtText.Text)
+		Assert.True(Form.tabControl.Tabs("simpleSent").Selected)
 		Assert.Equal(5, Server.TotalSent)
 		Assert.EndsWith(vbTab & "Later", GatewayLines().Last())
 		Assert.Equal(0, outbox.ugMessages.Rows.Count)
@@ -286,6 +292,11 @@ Public Class Scenarios
 		Raise(advanced.ugSent, "OnKeyDown", New KeyEventArgs(Keys.Delete))
 		Assert.Equal(2, advanced.ugSent.Rows.Count)
 		Assert.Equal(2, CInt(simple.ugMessages.Rows(0).Cells("recipient_count").Value))
+
+		' Switched back, the simple archive shows the kind in use.
+		advanced.chkAdvanced.Checked = False
+		Assert.True(Form.tabControl.Tabs("simpleSent").Selected)
+		Assert.False(simple.chkAdvanced.Checked)
 	End Sub
 
 End Class

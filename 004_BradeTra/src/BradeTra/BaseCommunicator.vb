@@ -32,8 +32,8 @@ Public Enum CommunicationType
     all
     ''' <summary>Receives the delivery reports and incoming messages (the timer and the receive button).</summary>
     LiveUpdate
-    ''' <summary>Sends the prepared messages of the outbox, as Send (the status bar button).</summary>
-    SyncPrepared
+    ''' <summary>Sends the prepared messages of the outbox: it is Send (the status bar button).</summary>
+    SyncPrepared = Send
 End Enum
 
 Public Delegate Function ContinueProcessing() As Boolean

@@ -17,6 +17,7 @@ namespace Infragistics.Win.UltraWinGrid
 		private UltraGridRow _editRow;
 		private Dictionary<UltraGridColumn, object> _editOriginal;
 		private bool _committing, _holdingReload;
+		private UltraGridRow _refusedOnEnter;
 
 		public event EventHandler<CancelableRowEventArgs> BeforeRowUpdate;
 		public event EventHandler<RowEventArgs> AfterRowUpdate;
@@ -172,17 +173,25 @@ namespace Infragistics.Win.UltraWinGrid
 				CommitOrRestoreEditRow();
 		}
 
+		/// <summary>
+		/// Mono raises Leave also when the form is activated again after the message of a row refused
+		/// on Enter, though the focus comes back to the grid: that row is left only if the focus is elsewhere.
+		/// </summary>
 		protected override void OnLeave(EventArgs e)
 		{
 			base.OnLeave(e);
-			CommitOrRestoreEditRow();
+			if (_editRow != null && _editRow == _refusedOnEnter && IsHandleCreated)
+				BeginInvoke((MethodInvoker)(() => { if (!IsDisposed && !ContainsFocus) CommitOrRestoreEditRow(); }));
+			else
+				CommitOrRestoreEditRow();
 		}
 
 		protected override bool ProcessDialogKey(Keys keyData)
 		{
 			if (_editRow != null && keyData == Keys.Enter)
 			{
-				CommitEditRow();
+				if (!CommitEditRow())
+					_refusedOnEnter = _editRow;
 				return true;
 			}
 			if (_editRow != null && keyData == Keys.Escape && !IsCurrentCellInEditMode)
