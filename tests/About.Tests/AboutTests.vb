@@ -1,10 +1,8 @@
-Imports System.Net
-Imports System.Net.Sockets
 Imports System.Threading
 
 ''' <summary>
-''' Each test copies the program (this folder holds it, with the driver) to a fresh folder, with a
-''' fresh home (registry, Firebird's locks), and runs one scenario of Scenarios there (see Driver).
+''' Each test runs one scenario of Scenarios (see Driver) in a fresh copy of the program (see
+''' ProgramCopy).
 ''' Mail goes to an outbox folder of the test's own; the desktop's opener is a script that writes
 ''' down what it is given; the remote-support server listens on a free loopback port; the gateway's
 ''' address is a loopback port where nothing answers.
@@ -12,58 +10,27 @@ Imports System.Threading
 Public Class AboutTests
 	Implements IDisposable
 
-	Private ReadOnly root As String = Path.Combine(Path.GetTempPath(), "bradetra-about-" & Guid.NewGuid().ToString("N"))
-	Private ReadOnly app As String = Path.Combine(root, "app")
+	Private ReadOnly copy As New ProgramCopy(False)
+	Private ReadOnly root As String = copy.Root
+	Private ReadOnly app As String = copy.App
 
 	Public Sub Dispose() Implements IDisposable.Dispose
 		Directory.Delete(root, True)
 	End Sub
 
-	Private Shared Function FreePort() As Integer
-		Dim listener As New TcpListener(IPAddress.Loopback, 0)
-		listener.Start()
-		FreePort = CType(listener.LocalEndpoint, IPEndPoint).Port
-		listener.Stop()
-	End Function
-
 	Private Sub Run(ByVal scenario As String)
-		Dim home As String = Path.Combine(root, "home")
 		Dim bin As String = Path.Combine(root, "bin")
-		Directory.CreateDirectory(app)
-		Directory.CreateDirectory(home)
 		Directory.CreateDirectory(bin)
-		For Each file As String In Directory.GetFiles(AppDomain.CurrentDomain.BaseDirectory)
-			If Not file.EndsWith(".fdb") And Not file.EndsWith(".log") Then IO.File.Copy(file, Path.Combine(app, Path.GetFileName(file)))
-		Next
-		Dim config As String = Path.Combine(app, "About.Tests.exe.config")
-		IO.File.WriteAllText(config, IO.File.ReadAllText(config).Replace("key=""GatewayUrl"" value=""""", "key=""GatewayUrl"" value=""http://127.0.0.1:" & FreePort() & "/"""))
 		IO.File.WriteAllText(Path.Combine(bin, "xdg-open"), "#!/bin/sh" & vbLf & "echo ""$1"" >> " & Path.Combine(root, "opened.txt") & vbLf)
 		Process.Start("chmod", "+x " & Path.Combine(bin, "xdg-open")).WaitForExit()
 
 		' Started from elsewhere, as start.sh starts the program.
-		Dim info As New ProcessStartInfo("mono", Path.Combine(app, "About.Tests.exe") & " " & scenario)
-		info.WorkingDirectory = root
-		info.UseShellExecute = False
-		info.RedirectStandardOutput = True
-		info.RedirectStandardError = True
-		info.EnvironmentVariables("HOME") = home
-		info.EnvironmentVariables("MONO_IOMAP") = "all"
-		info.EnvironmentVariables("FIREBIRD_LOCK") = Path.Combine(home, "firebird")
-		info.EnvironmentVariables("BRADETRA_OUTBOX") = Path.Combine(root, "outbox")
-		info.EnvironmentVariables("INFOBIP_VNC_PORT") = FreePort().ToString()
-		info.EnvironmentVariables("PATH") = bin & ":" & Environment.GetEnvironmentVariable("PATH")
-		Dim driver As Process = Process.Start(info)
-		Dim output As String = ""
-		Dim errors As String = ""
-		Dim reader As New Thread(Sub() output = driver.StandardOutput.ReadToEnd())
-		Dim errorReader As New Thread(Sub() errors = driver.StandardError.ReadToEnd())
-		reader.Start()
-		errorReader.Start()
-		Dim ended As Boolean = driver.WaitForExit(240000)
-		If Not ended Then driver.Kill()
-		reader.Join(10000)
-		errorReader.Join(10000)
-		Assert.True(ended AndAlso output.Contains("SCENARIO PASSED"), scenario & ": " & output & errors)
+		copy.Run(scenario, Sub(info)
+							   info.WorkingDirectory = root
+							   info.EnvironmentVariables("BRADETRA_OUTBOX") = Path.Combine(root, "outbox")
+							   info.EnvironmentVariables("INFOBIP_VNC_PORT") = ProgramCopy.FreePort().ToString()
+							   info.EnvironmentVariables("PATH") = bin & ":" & Environment.GetEnvironmentVariable("PATH")
+						   End Sub)
 	End Sub
 
 	''' <summary>What the desktop's opener was given, once count targets have come (two may run at once).</summary>

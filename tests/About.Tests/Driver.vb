@@ -1,20 +1,16 @@
 Imports System.Net
 Imports System.Net.Sockets
-Imports System.Reflection
 Imports System.Threading
 Imports Microsoft.Win32
 
 ''' <summary>
-''' Runs in a copy of the program's folder, started by AboutTests as "About.Tests.exe scenario":
-''' sets the registry as an installer would, opens frmMain as the program does, runs the scenario
-''' (a method of Scenarios) on the UI thread and writes SCENARIO PASSED, or FAIL and the reason, as
-''' its last line. A timer plays the user: message boxes are answered Yes or OK (their texts kept in
-''' Messages), the other dialogs by the steps queued for them with Expect.
+''' Runs in a copy of the program's folder, started by AboutTests as "About.Tests.exe scenario port":
+''' sets the registry as an installer would, then runs the scenario (a method of Scenarios) in the
+''' program (see ScenarioHost). A timer plays the user: message boxes are answered Yes or OK (their
+''' texts kept in Messages), the other dialogs by the steps queued for them with Expect.
 ''' </summary>
 Public Module Driver
 
-	Public Form As frmMain
-	Public ReadOnly Messages As New List(Of String)
 	Private ReadOnly steps As New List(Of KeyValuePair(Of Type, Action(Of Form)))
 	Private ReadOnly acting As New List(Of Form)
 
@@ -31,47 +27,11 @@ Public Module Driver
 		' An exception in the message loop (Mono's Windows Forms now and then fails to paint) is
 		' noted instead of stopping at Windows Forms' error dialog.
 		AddHandler Application.ThreadException, Sub(sender, e) Messages.Add("exception: " & e.Exception.Message)
-		Form = New frmMain()
-		Dim dialogs As New System.Windows.Forms.Timer With {.Interval = 50}
-		AddHandler dialogs.Tick, AddressOf Drive
-		dialogs.Start()
-		Dim starter As New System.Windows.Forms.Timer With {.Interval = 200}
-		AddHandler starter.Tick, Sub()
-									 If Form.Visible AndAlso frmMain.splash Is Nothing Then
-										 starter.Stop()
-										 RunScenario(args(0))
-									 End If
-								 End Sub
-		starter.Start()
-		Application.Run(Form)
-		Return 0
+		Return StartProgram(AddressOf Drive, Sub()
+												 GetType(Scenarios).GetMethod(args(0)).Invoke(Nothing, Nothing)
+												 Assert.Empty(steps)
+											 End Sub)
 	End Function
-
-	Private Sub RunScenario(ByVal name As String)
-		Dim code As Integer = 0
-		Dim watchdog As New Thread(Sub()
-									   Thread.Sleep(150000)
-									   Console.WriteLine("FAIL: timed out; message boxes: " & String.Join(" | ", Messages))
-									   Console.Out.Flush()
-									   Process.GetCurrentProcess().Kill()
-								   End Sub)
-		watchdog.IsBackground = True
-		watchdog.Start()
-		Try
-			GetType(Scenarios).GetMethod(name).Invoke(Nothing, Nothing)
-			Assert.Empty(steps)
-			Console.WriteLine("SCENARIO PASSED")
-		Catch ex As Exception
-			If TypeOf ex Is TargetInvocationException Then ex = ex.InnerException
-			Console.WriteLine("FAIL: " & ex.ToString())
-			Console.WriteLine("message boxes: " & String.Join(" | ", Messages))
-			code = 1
-		End Try
-		Console.Out.Flush()
-		' Ends at once: Mono's Windows Forms can fail in finalizers while a process exits.
-		If code = 0 Then Process.GetCurrentProcess().Kill()
-		Environment.Exit(code)
-	End Sub
 
 	''' <summary>The next time a dialog of this type is on top, the user does this in it.</summary>
 	Public Sub Expect(Of T As Form)(ByVal action As Action(Of T))
@@ -103,20 +63,6 @@ Public Module Driver
 												  End Try
 											  End Sub))
 		End If
-	End Sub
-
-	''' <summary>Lets the program work (and the dialogs be answered) until the condition holds.</summary>
-	Public Sub WaitFor(ByVal condition As Func(Of Boolean), ByVal what As String)
-		Dim until As DateTime = DateTime.Now.AddSeconds(60)
-		While Not condition()
-			If DateTime.Now > until Then Throw New TimeoutException("waiting for " & what)
-			Application.DoEvents()
-			Thread.Sleep(20)
-		End While
-	End Sub
-
-	Public Sub Tool(ByVal key As String)
-		Form.utManager.PerformToolClick(Form.utManager.Tools(key))
 	End Sub
 
 End Module

@@ -1,36 +1,15 @@
 Imports System.Collections.Generic
-Imports System.IO
 Imports System.Linq
 
 ''' <summary>
-''' One fresh embedded database, made by FirebirdProvider.CreateDatabase in a temporary folder and
-''' shared by the tests of DataLayerTests; each test uses its own names.
+''' The tests share one fresh embedded database (TestDatabase); each test uses its own names.
 ''' </summary>
-Public Class DatabaseFixture
-	Implements IDisposable
-
-	Public ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "bradetra-" & Guid.NewGuid().ToString("N"))
-	Public ReadOnly Provider As FirebirdProvider
-
-	Public Sub New()
-		Directory.CreateDirectory(Folder)
-		Dim file As String = Path.Combine(Folder, "firebird.fdb")
-		FirebirdProvider.CreateDatabase(file)
-		Provider = New FirebirdProvider(file, False)
-	End Sub
-
-	Public Sub Dispose() Implements IDisposable.Dispose
-		Provider.Close()
-		Directory.Delete(Folder, True)
-	End Sub
-End Class
-
 Public Class DataLayerTests
-	Implements IClassFixture(Of DatabaseFixture)
+	Implements IClassFixture(Of TestDatabase)
 
 	Private ReadOnly p As FirebirdProvider
 
-	Public Sub New(ByVal fixture As DatabaseFixture)
+	Public Sub New(ByVal fixture As TestDatabase)
 		p = fixture.Provider
 	End Sub
 

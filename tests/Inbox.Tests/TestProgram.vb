@@ -14,16 +14,14 @@ Imports Infragistics.Win.UltraWinGrid
 Public MustInherit Class TestProgram
 	Implements IDisposable
 
-	Protected ReadOnly folder As String = Path.Combine(Path.GetTempPath(), "bradetra-inbox-" & Guid.NewGuid().ToString("N"))
-	Protected ReadOnly db As FirebirdProvider
+	Private ReadOnly database As New TestDatabase()
+	Protected ReadOnly folder As String = database.Folder
+	Protected ReadOnly db As FirebirdProvider = database.Provider
 	Protected ReadOnly server As Global.Gateway.GatewayServer
 	Protected ReadOnly host As New Form With {.Size = New Drawing.Size(1000, 700)}
 	Private ReadOnly url As String
 
 	Public Sub New()
-		Directory.CreateDirectory(folder)
-		FirebirdProvider.CreateDatabase(Path.Combine(folder, "firebird.fdb"))
-		db = New FirebirdProvider(Path.Combine(folder, "firebird.fdb"), False)
 		DataModule.provider = db
 		DataModule.gsmCorrecter = New GSMCorrecter(db, False)
 		Microsoft.Win32.Registry.CurrentUser.CreateSubKey("SOFTWARE").Close()
@@ -51,8 +49,7 @@ Public MustInherit Class TestProgram
 		Next
 		host.Dispose()
 		server.Dispose()
-		db.Close()
-		Directory.Delete(folder, True)
+		database.Dispose()
 	End Sub
 
 	''' <summary>

@@ -1,59 +1,26 @@
 Imports System.IO
 Imports System.Linq
-Imports System.Reflection
 
 ''' <summary>
 ''' Runs in a copy of the program's folder, started by MainWindowTests as "Options.Tests.exe
-''' scenario port": starts the gateway stand-in on the port, opens frmMain as the program does,
-''' runs the scenario (a method of this module) on the UI thread and writes SCENARIO PASSED, or FAIL
-''' and the reason, as its last line. Message boxes are answered with OK and their texts kept.
+''' scenario port": starts the gateway stand-in on the port, then runs the scenario (a method of
+''' this module) in the program (see ScenarioHost). Message boxes are answered with OK and their
+''' texts kept.
 ''' </summary>
 Public Module Driver
-
-	Private Form As frmMain
-	Private ReadOnly Messages As New List(Of String)
 
 	Public Function Main(ByVal args As String()) As Integer
 		Dim server As Gateway.GatewayServer = Gateway.GatewayServer.Load(Path.Combine(Application.StartupPath, "gateway.cfg"))
 		server.Start(CInt(args(1)))
 		' Set as an installer sets it, for the next start.
 		If args(0) = "TemplateAtStart" Then Properties.SaveKey("CountryTemplate", "2")
-		Form = New frmMain()
-		Dim boxes As New Timer With {.Interval = 50}
-		AddHandler boxes.Tick, Sub()
-								   For Each box As frmMessageBox In Application.OpenForms.OfType(Of frmMessageBox)().Where(Function(b) b.Visible AndAlso b.DialogResult = DialogResult.None).ToArray()
-									   Messages.Add(box.Controls.Find("UltraLabel1", True)(0).Text)
-									   box.DialogResult = DialogResult.OK
-								   Next
-							   End Sub
-		boxes.Start()
-		Dim starter As New Timer With {.Interval = 200}
-		AddHandler starter.Tick, Sub()
-									 If Form.Visible AndAlso frmMain.splash Is Nothing Then
-										 starter.Stop()
-										 RunScenario(args(0))
-									 End If
-								 End Sub
-		starter.Start()
-		Application.Run(Form)
-		Return 0
+		Return StartProgram(Sub()
+								For Each box As frmMessageBox In Application.OpenForms.OfType(Of frmMessageBox)().Where(Function(b) b.Visible AndAlso b.DialogResult = DialogResult.None).ToArray()
+									Messages.Add(box.Controls.Find("UltraLabel1", True)(0).Text)
+									box.DialogResult = DialogResult.OK
+								Next
+							End Sub, Sub() GetType(Driver).GetMethod(args(0)).Invoke(Nothing, Nothing))
 	End Function
-
-	Private Sub RunScenario(ByVal name As String)
-		Try
-			GetType(Driver).GetMethod(name).Invoke(Nothing, Nothing)
-			Console.WriteLine("SCENARIO PASSED")
-			Console.Out.Flush()
-			' Ends at once: Mono's Windows Forms can fail in finalizers while a process exits.
-			Process.GetCurrentProcess().Kill()
-		Catch ex As Exception
-			If TypeOf ex Is TargetInvocationException Then ex = ex.InnerException
-			Console.WriteLine("message boxes: " & String.Join(" | ", Messages))
-			Console.WriteLine("FAIL: " & ex.ToString())
-			Console.Out.Flush()
-			Environment.Exit(1)
-		End Try
-	End Sub
 
 	''' <summary>
 	''' Opens the options from the main window's toolbar and, once the dialog shows, works in it.
@@ -73,7 +40,7 @@ Public Module Driver
 								   End Try
 							   End Sub
 		timer.Start()
-		Form.utManager.PerformToolClick(Form.utManager.Tools("options"))
+		Tool("options")
 		If Not failure Is Nothing Then Throw New Exception("in the options", failure)
 	End Sub
 

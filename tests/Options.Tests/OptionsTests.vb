@@ -8,13 +8,10 @@ Imports Infragistics.Win.UltraWinGrid
 Public Class OptionsTests
 	Implements IDisposable
 
-	Private ReadOnly folder As String = Path.Combine(Path.GetTempPath(), "bradetra-options-" & Guid.NewGuid().ToString("N"))
-	Private ReadOnly db As FirebirdProvider
+	Private ReadOnly database As New TestDatabase()
+	Private ReadOnly db As FirebirdProvider = database.Provider
 
 	Public Sub New()
-		Directory.CreateDirectory(folder)
-		FirebirdProvider.CreateDatabase(Path.Combine(folder, "firebird.fdb"))
-		db = New FirebirdProvider(Path.Combine(folder, "firebird.fdb"), False)
 		DataModule.provider = db
 		DataModule.gsmCorrecter = New GSMCorrecter(db, False)
 		' No settings stored: Properties starts again from its defaults.
@@ -27,8 +24,7 @@ Public Class OptionsTests
 		For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
 			f.Dispose()
 		Next
-		db.Close()
-		Directory.Delete(folder, True)
+		database.Dispose()
 	End Sub
 
 	Private Shared Function Open() As frmOptions
@@ -245,45 +241,13 @@ Public Class OptionsTests
 End Class
 
 ''' <summary>
-''' The options as the program opens them from its main window: each test copies the program (this
-''' folder holds it, with the driver) to a fresh folder with a fresh home (registry, Firebird's
-''' locks), picks a free loopback port for the gateway stand-in and runs one scenario of Driver.
+''' The options as the program opens them from its main window: each test runs one scenario of
+''' Driver in a fresh copy of the program, with the gateway stand-in (see ProgramCopy).
 ''' </summary>
 Public Class MainWindowTests
 
 	Private Shared Sub Run(ByVal scenario As String)
-		Dim root As String = Path.Combine(Path.GetTempPath(), "bradetra-options-" & Guid.NewGuid().ToString("N"))
-		Dim app As String = Path.Combine(root, "app")
-		Dim home As String = Path.Combine(root, "home")
-		Directory.CreateDirectory(app)
-		Directory.CreateDirectory(home)
-		For Each file As String In Directory.GetFiles(AppDomain.CurrentDomain.BaseDirectory)
-			If Not file.EndsWith(".fdb") And Not file.EndsWith(".log") Then IO.File.Copy(file, Path.Combine(app, Path.GetFileName(file)))
-		Next
-		Dim listener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
-		listener.Start()
-		Dim port As Integer = CType(listener.LocalEndpoint, Net.IPEndPoint).Port
-		listener.Stop()
-		Dim config As String = Path.Combine(app, "Options.Tests.exe.config")
-		IO.File.WriteAllText(config, IO.File.ReadAllText(config).Replace("key=""GatewayUrl"" value=""""", "key=""GatewayUrl"" value=""http://127.0.0.1:" & port & "/"""))
-		IO.File.WriteAllText(Path.Combine(app, "gateway.cfg"), "username=demo" & vbLf & "password=demo" & vbLf & "cash=10.00" & vbLf & "price=0.10" & vbLf & "route=DEFAULT;Default" & vbLf & "route=PREMIUM;Premium" & vbLf)
-
-		Dim info As New ProcessStartInfo("mono", "Options.Tests.exe " & scenario & " " & port)
-		info.WorkingDirectory = app
-		info.UseShellExecute = False
-		info.RedirectStandardOutput = True
-		info.EnvironmentVariables("HOME") = home
-		info.EnvironmentVariables("MONO_IOMAP") = "all"
-		info.EnvironmentVariables("FIREBIRD_LOCK") = Path.Combine(home, "firebird")
-		Dim driver As Process = Process.Start(info)
-		Dim output As String = ""
-		Dim reader As New Threading.Thread(Sub() output = driver.StandardOutput.ReadToEnd())
-		reader.Start()
-		Dim ended As Boolean = driver.WaitForExit(240000)
-		If Not ended Then driver.Kill()
-		reader.Join(10000)
-		Assert.True(ended AndAlso output.Contains("SCENARIO PASSED"), scenario & ": " & output)
-		Directory.Delete(root, True)
+		ProgramCopy.RunFresh(scenario, True)
 	End Sub
 
 	<Fact>

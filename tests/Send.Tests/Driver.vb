@@ -1,21 +1,16 @@
 Imports System.IO
 Imports System.Linq
-Imports System.Reflection
-Imports System.Threading
 Imports Infragistics.Win.UltraWinGrid
 
 ''' <summary>
 ''' Runs in a copy of the program's folder, started by SendTests as "Send.Tests.exe scenario port":
-''' starts the gateway stand-in on the port, opens frmMain as the program does, then runs the
-''' scenario (a method of Scenarios) on the UI thread and writes SCENARIO PASSED, or FAIL and the
-''' reason. Message boxes are answered from Answers (OK when it is empty) and their texts kept in
-''' Messages; the texts of Notifier popups are kept in Notes.
+''' starts the gateway stand-in on the port, then runs the scenario (a method of Scenarios) in the
+''' program (see ScenarioHost). Message boxes are answered from Answers (OK when it is empty) and
+''' their texts kept in Messages; the texts of Notifier popups are kept in Notes.
 ''' </summary>
 Public Module Driver
 
 	Public Server As Global.Gateway.GatewayServer
-	Public Form As frmMain
-	Public ReadOnly Messages As New List(Of String)
 	Public ReadOnly Notes As New List(Of String)
 	Public ReadOnly Answers As New Queue(Of DialogResult)
 	''' <summary>The fields of the last frmMsgDetails shown: sender, recipient, text, status, price.</summary>
@@ -25,39 +20,11 @@ Public Module Driver
 	Public Function Main(ByVal args As String()) As Integer
 		Server = Global.Gateway.GatewayServer.Load(Path.Combine(Application.StartupPath, "gateway.cfg"))
 		Server.Start(CInt(args(1)))
-		Form = New frmMain()
-		Dim dialogs As New System.Windows.Forms.Timer With {.Interval = 50}
-		AddHandler dialogs.Tick, AddressOf AnswerDialogs
-		dialogs.Start()
-		Dim starter As New System.Windows.Forms.Timer With {.Interval = 200}
-		AddHandler starter.Tick, Sub()
-									 If Form.Visible AndAlso frmMain.splash Is Nothing Then
-										 starter.Stop()
-										 RunScenario(args(0))
-									 End If
-								 End Sub
-		starter.Start()
-		Application.Run(Form)
-		Return 0
+		Return StartProgram(AddressOf AnswerDialogs, Sub()
+														 Setup()
+														 GetType(Scenarios).GetMethod(args(0)).Invoke(New Scenarios, Nothing)
+													 End Sub)
 	End Function
-
-	Private Sub RunScenario(ByVal name As String)
-		Dim code As Integer = 0
-		Try
-			Setup()
-			GetType(Scenarios).GetMethod(name).Invoke(New Scenarios, Nothing)
-			Console.WriteLine("SCENARIO PASSED")
-		Catch ex As Exception
-			If TypeOf ex Is TargetInvocationException Then ex = ex.InnerException
-			Console.WriteLine("FAIL: " & ex.ToString())
-			Console.WriteLine("message boxes: " & String.Join(" | ", Messages))
-			code = 1
-		End Try
-		Console.Out.Flush()
-		' Ends at once: Mono's Windows Forms can fail in finalizers while a process exits.
-		If code = 0 Then Process.GetCurrentProcess().Kill()
-		Environment.Exit(code)
-	End Sub
 
 	''' <summary>
 	''' The gateway's account, a plain connection, and an address book: Ana and Ivo without a group,
@@ -113,28 +80,12 @@ Public Module Driver
 	End Sub
 
 	''' <summary>
-	''' Lets the program work (and the dialogs be answered) until the condition holds.
-	''' </summary>
-	Public Sub WaitFor(ByVal condition As Func(Of Boolean), ByVal what As String)
-		Dim until As DateTime = DateTime.Now.AddSeconds(60)
-		While Not condition()
-			If DateTime.Now > until Then Throw New TimeoutException("waiting for " & what)
-			Application.DoEvents()
-			Thread.Sleep(20)
-		End While
-	End Sub
-
-	''' <summary>
 	''' Waits for the running exchange with the gateway, and frmMain's handling of its result.
 	''' </summary>
 	Public Sub WaitForExchange()
 		WaitFor(Function() Not GUICommunicator.getInstance().IsExecuting, "the exchange")
 		Application.DoEvents()
 		AnswerDialogs(Nothing, EventArgs.Empty)
-	End Sub
-
-	Public Sub Tool(ByVal key As String)
-		Form.utManager.PerformToolClick(Form.utManager.Tools(key))
 	End Sub
 
 	''' <summary>
@@ -146,13 +97,6 @@ Public Module Driver
 		Next
 		Return Nothing
 	End Function
-
-	''' <summary>
-	''' Calls a protected On... method, as Windows Forms does for the user's action.
-	''' </summary>
-	Public Sub Raise(ByVal target As Object, ByVal method As String, ByVal e As EventArgs)
-		target.GetType().GetMethod(method, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public, Nothing, {e.GetType()}, Nothing).Invoke(target, {e})
-	End Sub
 
 	''' <summary>
 	''' Drags data over the control and drops it there.
