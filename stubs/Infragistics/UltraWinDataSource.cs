@@ -27,10 +27,10 @@ namespace Infragistics.Win.UltraWinDataSource
 		public UltraDataBand Band { get { return _band; } }
 		public UltraDataRowsCollection Rows { get { return _rows; } }
 
-		/// <summary>Raised when rows are added or removed (true) or a cell value changes (false).</summary>
-		internal event Action<bool> Changed;
+		/// <summary>Raised when columns or rows are added or removed or a cell value changes.</summary>
+		internal event Action Changed;
 
-		internal void OnChanged(bool structure) { Changed?.Invoke(structure); }
+		internal void OnChanged() { Changed?.Invoke(); }
 
 		public void BeginInit() { }
 		public void EndInit() { }
@@ -82,7 +82,7 @@ namespace Infragistics.Win.UltraWinDataSource
 		{
 			var c = new UltraDataColumn(key);
 			_list.Add(c);
-			_band.Source.OnChanged(true);
+			_band.Source.OnChanged();
 			return c;
 		}
 
@@ -90,7 +90,7 @@ namespace Infragistics.Win.UltraWinDataSource
 		{
 			foreach (UltraDataColumn c in columns)
 				_list.Add(c);
-			_band.Source.OnChanged(true);
+			_band.Source.OnChanged();
 		}
 
 		public IEnumerator GetEnumerator() { return _list.GetEnumerator(); }
@@ -136,7 +136,7 @@ namespace Infragistics.Win.UltraWinDataSource
 				catch (Exception) { }
 			}
 			_values[key] = value;
-			Source.OnChanged(false);
+			Source.OnChanged();
 		}
 	}
 
@@ -156,14 +156,14 @@ namespace Infragistics.Win.UltraWinDataSource
 		{
 			var row = new UltraDataRow(_source);
 			_list.Add(row);
-			_source.OnChanged(true);
+			_source.OnChanged();
 			return row;
 		}
 
 		public void Clear()
 		{
 			_list.Clear();
-			_source.OnChanged(true);
+			_source.OnChanged();
 		}
 
 		/// <summary>Adds empty rows or removes rows from the end until there are count rows.</summary>
@@ -173,13 +173,13 @@ namespace Infragistics.Win.UltraWinDataSource
 				_list.RemoveAt(_list.Count - 1);
 			while (_list.Count < count)
 				_list.Add(new UltraDataRow(_source));
-			_source.OnChanged(true);
+			_source.OnChanged();
 		}
 
 		public void Remove(UltraDataRow row)
 		{
 			_list.Remove(row);
-			_source.OnChanged(true);
+			_source.OnChanged();
 		}
 
 		public int IndexOf(UltraDataRow row) { return _list.IndexOf(row); }

@@ -98,8 +98,8 @@ namespace Infragistics.Win.UltraWinGrid
 			set
 			{
 				_activeRow = value;
-				if (!_syncing && !InvokeRequired && value != null && value.Index >= 0 && value.Index < base.RowCount)
-					RunSyncing(() => { var c = FirstVisibleColumn(); if (c >= 0 && base.Rows[value.Index].Visible) CurrentCell = base.Rows[value.Index].Cells[c]; });
+				if (!_syncing && !InvokeRequired)
+					RunSyncing(ShowActiveRow);
 			}
 		}
 
@@ -144,10 +144,10 @@ namespace Infragistics.Win.UltraWinGrid
 		{
 			if (e.ListChangedType == ListChangedType.PropertyDescriptorAdded || e.ListChangedType == ListChangedType.PropertyDescriptorDeleted || e.ListChangedType == ListChangedType.PropertyDescriptorChanged)
 				_columnsDirty = true;
-			OnSourceChanged(true);
+			OnSourceChanged();
 		}
 
-		private void OnSourceChanged(bool structure)
+		private void OnSourceChanged()
 		{
 			if (_rebuilding)
 				return;
@@ -232,8 +232,9 @@ namespace Infragistics.Win.UltraWinGrid
 					row.Index = _rows.Count;
 					_rows.Add(row);
 				}
-				_selected.Rows.List.RemoveAll(r => !_rows.Contains(r));
-				if (_activeRow != null && !_rows.Contains(_activeRow))
+				var shown = new HashSet<UltraGridRow>(_rows);
+				_selected.Rows.List.RemoveAll(r => !shown.Contains(r));
+				if (_activeRow != null && !shown.Contains(_activeRow))
 					_activeRow = null;
 				if (InvokeRequired)
 					BeginInvoke((MethodInvoker)SyncView);
@@ -316,6 +317,14 @@ namespace Infragistics.Win.UltraWinGrid
 			return -1;
 		}
 
+		/// <summary>Makes the first visible cell of the active row current, when the row shows.</summary>
+		private void ShowActiveRow()
+		{
+			int first = FirstVisibleColumn();
+			if (_activeRow != null && first >= 0 && _activeRow.Index >= 0 && _activeRow.Index < base.RowCount && base.Rows[_activeRow.Index].Visible)
+				CurrentCell = base.Rows[_activeRow.Index].Cells[first];
+		}
+
 		/// <summary>Shows the model: columns, row count, hidden rows, selection, active row and read-only state.</summary>
 		private void SyncView()
 		{
@@ -334,8 +343,14 @@ namespace Infragistics.Win.UltraWinGrid
 				{
 					base.RowCount = 0;
 					base.Columns.Clear();
+					// As in the library, which makes them on first use, the layout's Appearance and a
+					// column's CellAppearance are not Nothing once the grid shows its columns (code that
+					// reads or sets them, e.g. for a status icon column, then finds them).
+					if (columns.Count > 0)
+						DisplayLayout.Appearance ??= new Appearance();
 					foreach (UltraGridColumn c in Band0.Columns.List)
 					{
+						c.CellAppearance ??= new Appearance();
 						var view = new DataGridViewTextBoxColumn { Name = c.Key, SortMode = DataGridViewColumnSortMode.NotSortable };
 						c.View = view;
 						base.Columns.Add(view);
@@ -351,9 +366,7 @@ namespace Infragistics.Win.UltraWinGrid
 				// The active row gets the current cell here (ActiveRow's setter leaves the view alone while
 				// syncing); the selection comes after, as a current cell selects its row.
 				CurrentCell = null;
-				int first = FirstVisibleColumn();
-				if (_activeRow != null && first >= 0 && _activeRow.Index < base.RowCount && base.Rows[_activeRow.Index].Visible)
-					CurrentCell = base.Rows[_activeRow.Index].Cells[first];
+				ShowActiveRow();
 				ApplySelection();
 				Invalidate();
 			});
@@ -389,7 +402,7 @@ namespace Infragistics.Win.UltraWinGrid
 			base.OnCellValueNeeded(e);
 			if (e.RowIndex < _rows.Count && e.ColumnIndex < Band0.Columns.Count)
 			{
-				object v = _rows[e.RowIndex].Cells[e.ColumnIndex].Value;
+				object v = GetCellValue(_rows[e.RowIndex], Band0.Columns[e.ColumnIndex]);
 				e.Value = v is DBNull ? null : v;
 			}
 		}
@@ -887,6 +900,9 @@ namespace Infragistics.Win.UltraWinGrid
 
 		public Appearance Appearance { get { return _appearance ?? (_appearance = new Appearance()); } }
 
+		/// <summary>The appearance when one was made; reading it makes none.</summary>
+		internal Appearance AppearanceIfAny { get { return _appearance; } }
+
 		public bool Hidden
 		{
 			get { return _hidden; }
@@ -926,6 +942,13 @@ namespace Infragistics.Win.UltraWinGrid
 
 		public int Count { get { return Columns.Count; } }
 
+		/// <summary>The cell of the column when one was made; reading it makes none.</summary>
+		internal UltraGridCell IfAny(int index)
+		{
+			UltraGridCell cell;
+			return _cells.TryGetValue(Columns[index], out cell) ? cell : null;
+		}
+
 		private UltraGridCell Get(UltraGridColumn column)
 		{
 			UltraGridCell cell;
@@ -948,6 +971,7 @@ namespace Infragistics.Win.UltraWinGrid
 		public UltraGridRow Row { get; }
 		public UltraGridColumn Column { get; }
 		public Appearance Appearance { get { return _appearance ?? (_appearance = new Appearance()); } }
+		internal Appearance AppearanceIfAny { get { return _appearance; } }
 		public object Tag { get; set; }
 		public string ToolTipText { get; set; }
 

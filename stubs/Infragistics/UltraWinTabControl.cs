@@ -71,7 +71,7 @@ namespace Infragistics.Win.UltraWinTabControl
 		}
 
 		/// <summary>Keeps a visible tab selected after tabs were added or hidden.</summary>
-		internal void TabsChanged(UltraTab changed)
+		internal void TabsChanged()
 		{
 			if (_selected == null || !_selected.Visible)
 			{
@@ -83,13 +83,11 @@ namespace Infragistics.Win.UltraWinTabControl
 						break;
 					}
 				Select(next, _selected != null);
-				if (next == null)
-					_selected = null;
 			}
 			ShowPages();
 		}
 
-		private void ShowPages()
+		internal void ShowPages()
 		{
 			SuspendLayout();
 			foreach (var t in Tabs.List)
@@ -159,7 +157,7 @@ namespace Infragistics.Win.UltraWinTabControl
 		public void EndInit()
 		{
 			_initializing = false;
-			TabsChanged(null);
+			TabsChanged();
 		}
 	}
 
@@ -186,13 +184,13 @@ namespace Infragistics.Win.UltraWinTabControl
 		public UltraTabPageControl TabPage
 		{
 			get { return _page; }
-			set { _page = value; OwnerControl?.TabsChanged(this); }
+			set { _page = value; OwnerControl?.TabsChanged(); }
 		}
 
 		public bool Visible
 		{
 			get { return _visible; }
-			set { _visible = value; OwnerControl?.TabsChanged(this); }
+			set { _visible = value; OwnerControl?.TabsChanged(); }
 		}
 
 		/// <summary>Setting True shows this tab's page and raises ActiveTabChanged.</summary>
@@ -236,7 +234,7 @@ namespace Infragistics.Win.UltraWinTabControl
 				t.OwnerControl = _control;
 				List.Add(t);
 			}
-			_control.TabsChanged(null);
+			_control.TabsChanged();
 		}
 
 		public TabEnumerator GetEnumerator() { return new TabEnumerator(List.ToArray()); }

@@ -54,18 +54,11 @@ namespace Infragistics.Win.UltraWinToolbars
 
 		public event ToolClickEventHandler ToolClick;
 
-		/// <summary>Right-clicking control shows the tools of the popup menu tool with the given key.</summary>
+		/// <summary>Right-clicking the control opens the popup menu tool with the given key, after BeforeToolDropdown.</summary>
 		public void SetContextMenuUltra(Control control, string popupMenuKey)
 		{
 			var menu = new ContextMenuStrip();
-			menu.Opening += (s, e) =>
-			{
-				menu.Items.Clear();
-				var popup = Tools.Find(popupMenuKey) as PopupMenuTool;
-				if (popup != null)
-					AddItems(menu.Items, popup);
-				e.Cancel = menu.Items.Count == 0;
-			};
+			menu.Opening += (s, e) => e.Cancel = !FillPopupMenu(menu.Items, popupMenuKey);
 			control.ContextMenuStrip = menu;
 		}
 
@@ -97,27 +90,6 @@ namespace Infragistics.Win.UltraWinToolbars
 
 		/// <summary>The manager's own tool for an instance (the instance itself when there is none).</summary>
 		internal ToolBase RootOf(ToolBase tool) { return Tools.Find(tool.Key) ?? tool; }
-
-		internal void AddItems(ToolStripItemCollection items, PopupMenuTool popup)
-		{
-			var root = RootOf(popup) as PopupMenuTool ?? popup;
-			foreach (ToolBase tool in root.Tools)
-			{
-				var shared = RootOf(tool);
-				if (!shared.SharedProps.Visible)
-					continue;
-				if (tool.InstanceProps.IsFirstInGroup && items.Count > 0)
-					items.Add(new ToolStripSeparator());
-				var item = new ToolStripMenuItem(shared.SharedProps.Caption) { ShortcutKeys = (Keys)shared.SharedProps.Shortcut, Image = shared.SmallImage() };
-				if (shared is StateButtonTool state)
-					item.Checked = state.Checked;
-				if (shared is PopupMenuTool sub)
-					AddItems(item.DropDownItems, sub);
-				else
-					item.Click += (s, e) => PerformToolClick(tool);
-				items.Add(item);
-			}
-		}
 
 		public void BeginInit() { _initializing = true; }
 
@@ -201,7 +173,10 @@ namespace Infragistics.Win.UltraWinToolbars
 			{
 				ToolStripDropDownItem drop = bar.IsMainMenuBar ? (ToolStripDropDownItem)new ToolStripMenuItem()
 					: popup.DropDownArrowStyle == DropDownArrowStyle.Segmented ? new ToolStripSplitButton() : (ToolStripDropDownItem)new ToolStripDropDownButton();
-				_manager.AddItems(drop.DropDownItems, popup);
+				_manager.FillMenu(drop.DropDownItems, popup);
+				// Opening refills the menu, after BeforeToolDropdown.
+				if (_manager.Tools.Exists(popup.Key))
+					drop.DropDownOpening += (s, e) => _manager.FillPopupMenu(drop.DropDownItems, popup.Key);
 				// A segmented tool's button part clicks the tool itself; its arrow opens the menu.
 				if (drop is ToolStripSplitButton split)
 					split.ButtonClick += (s, e) => _manager.PerformToolClick(tool);
@@ -213,6 +188,7 @@ namespace Infragistics.Win.UltraWinToolbars
 				item = new ToolStripButton { Checked = shared is StateButtonTool st && st.Checked };
 			item.Text = shared.SharedProps.Caption;
 			item.ToolTipText = shared.SharedProps.ToolTipText;
+			item.Enabled = shared.SharedProps.Enabled;
 			item.Image = shared.SmallImage();
 			item.DisplayStyle = style == ToolDisplayStyle.TextOnlyAlways || item.Image == null ? ToolStripItemDisplayStyle.Text
 				: style == ToolDisplayStyle.ImageOnlyOnToolbars ? ToolStripItemDisplayStyle.Image : ToolStripItemDisplayStyle.ImageAndText;
@@ -240,10 +216,13 @@ namespace Infragistics.Win.UltraWinToolbars
 		{
 			get
 			{
-				var root = Manager?.Tools.Find(Key);
-				return root != null && root != this ? root.SharedProps : _sharedProps;
+				var root = Root;
+				return root != this ? root.SharedProps : _sharedProps;
 			}
 		}
+
+		/// <summary>The manager's tool with this key (this tool when there is none).</summary>
+		internal ToolBase Root => Manager?.RootOf(this) ?? this;
 
 		public InstanceProps InstanceProps { get; }
 
@@ -298,12 +277,12 @@ namespace Infragistics.Win.UltraWinToolbars
 		{
 			get
 			{
-				var root = Manager?.Tools.Find(Key) as StateButtonTool;
+				var root = Root as StateButtonTool;
 				return root != null && root != this ? root.Checked : _checked;
 			}
 			set
 			{
-				var root = Manager?.Tools.Find(Key) as StateButtonTool;
+				var root = Root as StateButtonTool;
 				if (root != null && root != this)
 					root.Checked = value;
 				else

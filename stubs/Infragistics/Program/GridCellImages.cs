@@ -15,8 +15,10 @@ namespace Infragistics.Win.UltraWinGrid
 			base.OnCellPainting(e);
 			if (e.Handled || e.RowIndex < 0 || e.RowIndex >= _rows.Count || e.ColumnIndex < 0 || e.ColumnIndex >= Band0.Columns.Count)
 				return;
-			UltraGridCell cell = _rows[e.RowIndex].Cells[e.ColumnIndex];
-			object source = cell.Appearance.Image;
+			UltraGridCell cell = _rows[e.RowIndex].Cells.IfAny(e.ColumnIndex);
+			if (cell == null)
+				return;
+			object source = cell.AppearanceIfAny?.Image;
 			Image image = source as Image;
 			if (source is int && ImageList != null && (int)source >= 0 && (int)source < ImageList.Images.Count)
 				image = ImageList.Images[(int)source];

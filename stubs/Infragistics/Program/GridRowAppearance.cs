@@ -16,9 +16,10 @@ namespace Infragistics.Win.UltraWinGrid
 			if (e.RowIndex < 0 || e.RowIndex >= _rows.Count || e.ColumnIndex < 0 || e.ColumnIndex >= Band0.Columns.Count)
 				return;
 			UltraGridRow row = _rows[e.RowIndex];
-			DefaultableBoolean bold = row.Cells[e.ColumnIndex].Appearance.FontData.Bold;
-			if (bold == DefaultableBoolean.Default)
-				bold = row.Appearance.FontData.Bold;
+			Appearance cell = row.Cells.IfAny(e.ColumnIndex)?.AppearanceIfAny;
+			DefaultableBoolean bold = cell == null ? DefaultableBoolean.Default : cell.FontData.Bold;
+			if (bold == DefaultableBoolean.Default && row.AppearanceIfAny != null)
+				bold = row.AppearanceIfAny.FontData.Bold;
 			if (bold != DefaultableBoolean.True)
 				return;
 			if (_boldFont == null || !_boldFont.FontFamily.Equals(Font.FontFamily) || _boldFont.Size != Font.Size)

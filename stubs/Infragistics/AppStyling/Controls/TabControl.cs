@@ -67,8 +67,6 @@ namespace Infragistics.Win.UltraWinTabControl
 			}
 		}
 
-		internal void RefreshPages() { ShowPages(); }
-
 		/// <summary>Makes sure there is a shared page, kept as a hidden child until it has controls.</summary>
 		internal void EnsureSharedPage()
 		{
@@ -129,7 +127,7 @@ namespace Infragistics.Win.UltraWinTabControl
 			for (Control parent = Parent; parent != null; parent = parent.Parent)
 				if (parent is UltraTabControl)
 				{
-					((UltraTabControl)parent).RefreshPages();
+					((UltraTabControl)parent).ShowPages();
 					return;
 				}
 		}

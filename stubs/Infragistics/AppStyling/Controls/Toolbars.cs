@@ -1,15 +1,14 @@
 // Plain stand-in for the Infragistics control library (namespace Infragistics.Win.UltraWinToolbars):
 // the toolbar members the styling editor uses: BeforeToolDropdown before a popup menu opens (its
 // listener may fill or cancel it), list tools whose items show as menu items, tools that can be
-// disabled, and popup menus for trees, list views and drop-down buttons. Styling values are only stored.
+// disabled, and the menu builder behind toolbar drop-downs, context menus and drop-down buttons.
+// Styling values are only stored.
 using System;
 using System.Collections;
 using System.Collections.Generic;
 using System.ComponentModel;
 using System.Drawing;
 using System.Windows.Forms;
-using Infragistics.Win.UltraWinListView;
-using Infragistics.Win.UltraWinTree;
 
 namespace Infragistics.Win.UltraWinToolbars
 {
@@ -34,18 +33,6 @@ namespace Infragistics.Win.UltraWinToolbars
 		/// <summary>Raised before the list of toolbars would drop down (the stand-in shows no such list).</summary>
 		public event BeforeToolbarListDropdownEventHandler BeforeToolbarListDropdown;
 
-		public void SetContextMenuUltra(UltraTree control, string popupMenuKey) { SetPopupMenu(control, popupMenuKey); }
-
-		public void SetContextMenuUltra(UltraListView control, string popupMenuKey) { SetPopupMenu(control, popupMenuKey); }
-
-		/// <summary>Right-clicking the control opens the popup menu tool, after BeforeToolDropdown.</summary>
-		private void SetPopupMenu(Control control, string popupMenuKey)
-		{
-			ContextMenuStrip menu = new ContextMenuStrip();
-			menu.Opening += (s, e) => e.Cancel = !FillPopupMenu(menu.Items, popupMenuKey);
-			control.ContextMenuStrip = menu;
-		}
-
 		/// <summary>
 		/// Fills the items with the tools of the popup menu tool, after BeforeToolDropdown; false when
 		/// there is no such tool, the dropdown was cancelled or there is nothing to show.
@@ -65,7 +52,8 @@ namespace Infragistics.Win.UltraWinToolbars
 			return items.Count > 0;
 		}
 
-		private void FillMenu(ToolStripItemCollection items, PopupMenuTool popup)
+		/// <summary>Fills the items with the tools of a popup menu tool (a toolbar's drop-down, a context menu).</summary>
+		internal void FillMenu(ToolStripItemCollection items, PopupMenuTool popup)
 		{
 			PopupMenuTool root = RootOf(popup) as PopupMenuTool ?? popup;
 			foreach (ToolBase tool in root.Tools)
@@ -105,40 +93,6 @@ namespace Infragistics.Win.UltraWinToolbars
 				items.Add(item);
 			}
 		}
-
-		/// <summary>The manager's tool with the caption, for the items of the built tool strips.</summary>
-		internal ToolBase FindByCaption(string caption)
-		{
-			return Tools.List.Find(t => t.SharedProps.Caption == caption);
-		}
-	}
-
-	public partial class UltraToolbarsDockArea
-	{
-		/// <summary>
-		/// Gives the items of a built tool strip their tool's enabled state, and has its popup menu
-		/// tools fill their menus when opening (BeforeToolDropdown first, list tools as items).
-		/// </summary>
-		protected override void OnControlAdded(ControlEventArgs e)
-		{
-			base.OnControlAdded(e);
-			ToolStrip strip = e.Control as ToolStrip;
-			if (strip == null || ToolbarsManager == null)
-				return;
-			foreach (ToolStripItem item in strip.Items)
-			{
-				ToolBase tool = ToolbarsManager.FindByCaption(item.Text);
-				if (tool == null)
-					continue;
-				item.Enabled = tool.SharedProps.Enabled;
-				ToolStripDropDownItem drop = item as ToolStripDropDownItem;
-				if (drop != null && tool is PopupMenuTool)
-				{
-					string key = tool.Key;
-					drop.DropDownOpening += (s, a) => ToolbarsManager.FillPopupMenu(drop.DropDownItems, key);
-				}
-			}
-		}
 	}
 
 	public partial class SharedProps
@@ -170,7 +124,7 @@ namespace Infragistics.Win.UltraWinToolbars
 
 		public ListTool(string key) : base(key) { }
 
-		private ListTool Root { get { return (Manager == null ? null : Manager.Tools.Find(Key) as ListTool) ?? this; } }
+		private new ListTool Root { get { return base.Root as ListTool ?? this; } }
 
 		public bool DisplayCheckmark { get; set; }
 

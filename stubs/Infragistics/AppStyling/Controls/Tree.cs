@@ -185,10 +185,9 @@ namespace Infragistics.Win.UltraWinTree
 		{
 			foreach (UltraTreeNode node in nodes)
 			{
-				DefaultableBoolean bold = ResolveOverride(node, o => o.NodeAppearanceIfAny == null ? DefaultableBoolean.Default : o.NodeAppearanceIfAny.FontData.Bold);
-				Font font = bold == DefaultableBoolean.True ? new Font(Font, FontStyle.Bold) : null;
-				if ((node.NodeFont == null) != (font == null))
-					node.NodeFont = font;
+				bool bold = ResolveOverride(node, o => o.NodeAppearanceIfAny == null ? DefaultableBoolean.Default : o.NodeAppearanceIfAny.FontData.Bold) == DefaultableBoolean.True;
+				if ((node.NodeFont != null) != bold)
+					node.NodeFont = bold ? new Font(Font, FontStyle.Bold) : null;
 				ShowNodeFonts(node.Nodes);
 			}
 		}
