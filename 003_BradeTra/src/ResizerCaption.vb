@@ -14,15 +14,12 @@ Imports Infragistics.Win.Misc
 Public Class ResizerCaption
     Inherits System.Windows.Forms.UserControl
 
-    Public Declare Function GetSystemMetrics Lib "user32.dll" (ByVal nIndex As Integer) As Integer
-
     Private Const WM_NCLBUTTONDOWN As Integer = &HA1
     Private newPoint As New Point()
     Private movingX, movingY As Integer
 	Private MyHeight As Integer
     Private applyNonrectangularRegion As Boolean = True
     Private _showButtons As Boolean = True
-    Protected Const SM_CYCAPTION = 4
 
     Public Sub New()
         MyBase.New()

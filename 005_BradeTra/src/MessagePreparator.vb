@@ -53,7 +53,7 @@ Public Class MessagePreparator
     ''' Dates are written without their time when the time is midnight.
     ''' </summary>
     Private Shared Function Merge(ByVal text As String, ByVal row As DataRow) As String
-        Return Regex.Replace(text, "<([^<>\r\n]+)>", _
+        Return Regex.Replace(text, Utils.PlaceholderPattern, _
             Function(m As Match) As String
                 Dim name As String = m.Groups(1).Value
                 If Not row.Table.Columns.Contains(name) Then Return m.Value

@@ -57,11 +57,16 @@ Public Module Utils
     End Function
 
     ''' <summary>
+    ''' A &lt;column&gt; placeholder, the column's name in group 1 (MessagePreparator fills it).
+    ''' </summary>
+    Friend Const PlaceholderPattern As String = "<([^<>\r\n]+)>"
+
+    ''' <summary>
     ''' True when the text holds a &lt;column&gt; placeholder to be filled per recipient.
     ''' </summary>
     Public Function IsMessageComplex(ByVal text As String) As Boolean
         If text Is Nothing Then Return False
-        Return Regex.IsMatch(text, "<[^<>\r\n]+>")
+        Return Regex.IsMatch(text, PlaceholderPattern)
     End Function
 
 End Module

@@ -27,7 +27,6 @@ Public Class ucAddressBook
                 pnlLeft.Width = Properties.Container.SplitterPosition1
             End If
             Reload()
-            GroupsTree1.SelectGroup(0)
         End If
     End Sub
 
@@ -36,7 +35,6 @@ Public Class ucAddressBook
     ''' </summary>
     Public Sub Reload()
         GroupsTree1.Reload()
-        Contacts1.Reload()
     End Sub
 
     Private Sub OnNodeSelected(ByVal node As GroupNode) Handles GroupsTree1.NodeSelected

@@ -74,14 +74,17 @@ Public Class ucSentItemsBase
             If Properties.Container.ShowSentItemsFilter Then filtering = DefaultableBoolean.True
             ' The layout's setting too: the advanced archive's designer switches filtering on there.
             grid.DisplayLayout.Override.AllowRowFiltering = filtering
+            Dim hasIsNew As Boolean = False
             With grid.DisplayLayout.Bands(0)
                 .Override.AllowRowFiltering = filtering
                 For Each col As UltraGridColumn In .Columns.All
                     If String.Compare(col.Key, "price", True) = 0 OrElse String.Compare(col.Key, "total_price", True) = 0 Then
                         col.Hidden = Not Properties.Container.ShowPrice
                     End If
+                    If String.Compare(col.Key, "IS_NEW", True) = 0 Then hasIsNew = True
                 Next
             End With
+            If Not hasIsNew Then Continue For
 
             If Not _hookedGrids.Contains(grid) Then
                 AddHandler grid.InitializeRow, AddressOf OnInitializeRow
@@ -98,15 +101,10 @@ Public Class ucSentItemsBase
     End Sub
 
     ''' <summary>
-    ''' A row whose IS_NEW is 1 is bold while BoldNewDRs is on; grids without IS_NEW are left alone.
+    ''' A row whose IS_NEW is 1 is bold while BoldNewDRs is on (SetupOptions hooks only grids with IS_NEW).
     ''' </summary>
     Private Sub ShowBold(ByVal row As UltraGridRow)
-        Dim isNew As Object
-        Try
-            isNew = row.Cells("IS_NEW").Value
-        Catch ex As Exception
-            Return
-        End Try
+        Dim isNew As Object = row.Cells("IS_NEW").Value
         If isNew Is Nothing OrElse IsDBNull(isNew) OrElse CInt(isNew) <> 1 Then Return
         Dim bold As DefaultableBoolean = DefaultableBoolean.False
         If Properties.Container.BoldNewDRs Then bold = DefaultableBoolean.True

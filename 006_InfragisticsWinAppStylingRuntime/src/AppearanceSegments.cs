@@ -1,6 +1,5 @@
 using System;
 using System.Drawing;
-using System.Drawing.Drawing2D;
 using System.Windows.Forms;
 using Infragistics.Shared;
 using Infragistics.Win;
@@ -141,13 +140,16 @@ namespace Infragistics.Win.AppStyling.Runtime
 		private readonly UltraLabel lblColor;
 		private readonly UltraLabel lblAlignment;
 
+		/// <summary>The installed font families' names, read once for all the font segments.</summary>
+		private static readonly string[] FontNames = Array.ConvertAll(FontFamily.Families, family => family.Name);
+
 		public AppearanceSegmentFont() : base(new Size(240, 169))
 		{
 			this.cboName.DropDownStyle = DropDownStyle.DropDownList;
 			this.cboName.Size = new Size(150, 21);
 			this.cboName.Items.Add(null, DefaultFontName);
-			foreach (FontFamily family in FontFamily.Families)
-				this.cboName.Items.Add(family.Name, family.Name);
+			foreach (string name in FontNames)
+				this.cboName.Items.Add(name, name);
 			this.uneSize.Size = new Size(50, 21);
 			this.uneSize.DecimalPlaces = 1;
 			this.uneSize.MaxValue = 72;
@@ -343,18 +345,7 @@ namespace Infragistics.Win.AppStyling.Runtime
 			Graphics g = e.Graphics;
 			Color back = appearance.BackColor.IsEmpty ? SystemColors.Control : Utils.GetActualColor(appearance.BackColor);
 			Color back2 = appearance.BackColor2.IsEmpty ? back : Utils.GetActualColor(appearance.BackColor2);
-			if (appearance.BackGradientStyle == GradientStyle.Horizontal || appearance.BackGradientStyle == GradientStyle.Vertical || appearance.BackGradientStyle == GradientStyle.VerticalBump)
-			{
-				using (LinearGradientBrush brush = new LinearGradientBrush(rect, back, back2, appearance.BackGradientStyle == GradientStyle.Horizontal ? LinearGradientMode.Horizontal : LinearGradientMode.Vertical))
-				{
-					if (appearance.BackGradientStyle == GradientStyle.VerticalBump)
-						brush.SetBlendTriangularShape(0.5f);
-					g.FillRectangle(brush, rect);
-				}
-			}
-			else
-				using (SolidBrush brush = new SolidBrush(back))
-					g.FillRectangle(brush, rect);
+			Utils.FillBackground(g, rect, back, back2, appearance.BackGradientStyle);
 			if (appearance.ImageBackground != null)
 				g.DrawImage(appearance.ImageBackground, rect);
 			Image image = appearance.Image as Image;

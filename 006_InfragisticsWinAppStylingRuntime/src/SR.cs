@@ -84,7 +84,6 @@ namespace Infragistics.Shared
 			{ "PropertyEditor_BorderChunk_Color3DBase_Label", "3D Base:" },
 			{ "PropertyEditor_BorderChunk_Title", "Border" },
 			{ "PropertyEditor_FontChunk_Color_Label", "Color:" },
-			{ "PropertyEditor_FontChunk_Disabled_Label", "Disabled:" },
 			{ "PropertyEditor_FontChunk_Name_Label", "Font:" },
 			{ "PropertyEditor_FontChunk_Size_Label", "Size:" },
 			{ "PropertyEditor_FontChunk_Alignment_Label", "Alignment:" },

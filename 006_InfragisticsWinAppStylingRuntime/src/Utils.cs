@@ -175,22 +175,26 @@ namespace Infragistics.Win.AppStyling.Runtime
 			Color first = color1.IsEmpty ? Color.White : GetActualColor(color1);
 			Color second = color2.IsEmpty ? Color.DimGray : GetActualColor(color2);
 			if (rect.Width > 0 && rect.Height > 0)
+				FillBackground(drawParams.Graphics, rect, first, second, style);
+			drawParams.Graphics.DrawRectangle(Pens.DimGray, rect);
+		}
+
+		/// <summary>Fills the rectangle with the first colour, or with a gradient to the second one.</summary>
+		internal static void FillBackground(Graphics g, Rectangle rect, Color first, Color second, GradientStyle style)
+		{
+			if (style == GradientStyle.Default || style == GradientStyle.None)
+				using (SolidBrush brush = new SolidBrush(first))
+					g.FillRectangle(brush, rect);
+			else
 			{
-				if (style == GradientStyle.Default || style == GradientStyle.None)
-					using (SolidBrush brush = new SolidBrush(first))
-						drawParams.Graphics.FillRectangle(brush, rect);
-				else
+				LinearGradientMode mode = style == GradientStyle.Horizontal ? LinearGradientMode.Horizontal : LinearGradientMode.Vertical;
+				using (LinearGradientBrush brush = new LinearGradientBrush(rect, first, second, mode))
 				{
-					LinearGradientMode mode = style == GradientStyle.Horizontal ? LinearGradientMode.Horizontal : LinearGradientMode.Vertical;
-					using (LinearGradientBrush brush = new LinearGradientBrush(rect, first, second, mode))
-					{
-						if (style == GradientStyle.VerticalBump)
-							brush.SetBlendTriangularShape(0.5f);
-						drawParams.Graphics.FillRectangle(brush, rect);
-					}
+					if (style == GradientStyle.VerticalBump)
+						brush.SetBlendTriangularShape(0.5f);
+					g.FillRectangle(brush, rect);
 				}
 			}
-			drawParams.Graphics.DrawRectangle(Pens.DimGray, rect);
 		}
 
 		internal static void DrawHatchBox(UIElementDrawParams drawParams, Color color1, Color color2, BackHatchStyle style)
@@ -223,10 +227,11 @@ namespace Infragistics.Win.AppStyling.Runtime
 		{
 			Rectangle rect = BoxRect(drawParams);
 			string name = value.ToString();
-			using (Font font = new Font(FontFamily.GenericSansSerif, 6.5f))
-				TextRenderer.DrawText(drawParams.Graphics, name.Length > 3 ? name.Substring(0, 3) : name, font, rect, Color.DimGray,
-					TextFormatFlags.HorizontalCenter | TextFormatFlags.VerticalCenter | TextFormatFlags.NoPadding);
+			TextRenderer.DrawText(drawParams.Graphics, name.Length > 3 ? name.Substring(0, 3) : name, enumImageFont, rect, Color.DimGray,
+				TextFormatFlags.HorizontalCenter | TextFormatFlags.VerticalCenter | TextFormatFlags.NoPadding);
 		}
+
+		private static readonly Font enumImageFont = new Font(FontFamily.GenericSansSerif, 6.5f);
 
 		/// <summary>Draws the cursor; Default draws nothing.</summary>
 		internal static void DrawCursor(UIElementDrawParams drawParams, CursorType cursorType)

@@ -94,13 +94,16 @@ namespace RemoteSupport
                     return;
                 }
                 Log("Viewer connected from " + client.Client.RemoteEndPoint);
-                while (line != null)
-                {
-                    Log("viewer: " + line);
-                    line = reader.ReadLine();
-                }
-                Log("Viewer closed the session");
+                LogViewer(reader, line);
             }
+        }
+
+        /// <summary>Logs what the viewer sends, from the line read already, until it closes the session.</summary>
+        static void LogViewer(StreamReader reader, string line)
+        {
+            for (; line != null; line = reader.ReadLine())
+                Log("viewer: " + line);
+            Log("Viewer closed the session");
         }
 
         static void Session(TcpClient viewer, string address)
@@ -111,9 +114,7 @@ namespace RemoteSupport
                 StreamReader reader = new StreamReader(viewer.GetStream());
                 StreamWriter writer = new StreamWriter(viewer.GetStream()) { AutoFlush = true, NewLine = "\n" };
                 writer.WriteLine("{0} session {1} {2}", Greeting, Environment.MachineName, Environment.UserName);
-                for (string line = reader.ReadLine(); line != null; line = reader.ReadLine())
-                    Log("viewer: " + line);
-                Log("Viewer closed the session");
+                LogViewer(reader, reader.ReadLine());
             }
         }
 

@@ -109,7 +109,6 @@ Namespace ImportData
         Protected GroupNames As ArrayList
         Protected Provider As DataProvider
         Protected Mappings As DataMapping
-        Protected ConnectionString As String
         Protected NotImportedData As System.Data.DataTable
 
         ''' <summary>

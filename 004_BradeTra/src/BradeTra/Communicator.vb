@@ -157,14 +157,21 @@ Public Class Communicator
     End Function
 
     Private Sub Problem(ByVal s As CommunicatorState)
-        If _problem = CommunicatorState.OK OrElse _problem = CommunicatorState.WarnPartiallySend Then _problem = s
+        If Not Stopped() Then _problem = s
     End Sub
+
+    ''' <summary>
+    ''' True once an error (other than a partial send) has stopped the exchange.
+    ''' </summary>
+    Private Function Stopped() As Boolean
+        Return _problem <> CommunicatorState.OK AndAlso _problem <> CommunicatorState.WarnPartiallySend
+    End Function
 
     ''' <summary>
     ''' True while no error has stopped the exchange and the caller has not aborted it.
     ''' </summary>
     Private Function GoOn() As Boolean
-        If _problem <> CommunicatorState.OK AndAlso _problem <> CommunicatorState.WarnPartiallySend Then Return False
+        If Stopped() Then Return False
         Return _delegateSub Is Nothing OrElse _delegateSub()
     End Function
 
