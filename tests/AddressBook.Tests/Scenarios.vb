@@ -16,10 +16,6 @@ Public Class Scenarios
 		End Get
 	End Property
 
-	Private Shared Function T(ByVal key As String) As String
-		Return Translator.GetExternalString(key, "")
-	End Function
-
 	Private Shared Function GroupNode(ByVal name As String) As UltraTreeNode
 		Return Book.GroupsTree1.tree.Nodes(0).Nodes.Cast(Of UltraTreeNode)().FirstOrDefault(Function(n) n.Text = name)
 	End Function
@@ -76,21 +72,11 @@ Public Class Scenarios
 		Dim tree As UltraTree = Book.GroupsTree1.tree
 		Dim b As Drawing.Rectangle = GroupNode(group).Bounds
 		Dim at As Drawing.Point = tree.PointToScreen(New Drawing.Point(b.X + b.Width \ 2, b.Y + b.Height \ 2))
-		Dim e As New DragEventArgs(New DataObject(New ContactDragContainer(Grid)), 0, at.X, at.Y, DragDropEffects.Copy, DragDropEffects.None)
-		Raise(tree, "OnDragOver", e)
-		Assert.Equal(DragDropEffects.Copy, e.Effect)
-		Raise(tree, "OnDragDrop", e)
+		Drop(tree, New ContactDragContainer(Grid), at.X, at.Y)
 	End Sub
 
 	Private Shared Sub AddSomeContacts()
-		Dim work As New CBO_Group(0, "Posao", "")
-		provider.AddGroup(work)
-		For Each c As String() In {New String() {"Ivana", "385951111111", ""}, New String() {"Marko", "385981234567", "x"}, New String() {"Ana", "385911234567", ""}}
-			Dim contact As New CBO_Contact(0, c(0), "Test", c(1), 0, Nothing, "", Now, "", c(1))
-			provider.AddContact(contact)
-			If c(2) <> "" Then provider.AddGroupcontact(New CBO_Groupcontact(0, contact.Id, work.Id))
-		Next
-		Book.Reload()
+		AddContacts("Posao", {"Ivana", "385951111111", ""}, {"Marko", "385981234567", "x"}, {"Ana", "385911234567", ""})
 	End Sub
 
 	''' <summary>

@@ -1,7 +1,5 @@
 Imports System.IO
 Imports System.Linq
-Imports System.Net
-Imports System.Net.Sockets
 
 ''' <summary>
 ''' Each test has a fresh database and its own gateway stand-in, started in-process on a free
@@ -10,23 +8,18 @@ Imports System.Net.Sockets
 Public Class CommunicatorTests
 	Implements IDisposable
 
-	Private ReadOnly folder As String = Path.Combine(Path.GetTempPath(), "bradetra-comm-" & Guid.NewGuid().ToString("N"))
-	Private ReadOnly p As FirebirdProvider
+	Private ReadOnly database As New TestDatabase()
+	Private ReadOnly folder As String = database.Folder
+	Private ReadOnly p As FirebirdProvider = database.Provider
 	Private ReadOnly server As Gateway.GatewayServer
 	Private ReadOnly url As String
 
 	Public Sub New()
-		Directory.CreateDirectory(folder)
-		FirebirdProvider.CreateDatabase(Path.Combine(folder, "firebird.fdb"))
-		p = New FirebirdProvider(Path.Combine(folder, "firebird.fdb"), False)
-		SetPassword("secret")
+		TestDatabase.SetPassword(p, "secret")
 
 		File.WriteAllText(Path.Combine(folder, "server.cfg"), "username=demo" & vbLf & "password=secret" & vbLf & "cash=1.00" & vbLf & "price=0.25" & vbLf & "route=R1;First" & vbLf & "route=R2;Second" & vbLf)
 		server = Gateway.GatewayServer.Load(Path.Combine(folder, "server.cfg"))
-		Dim listener As New TcpListener(IPAddress.Loopback, 0)
-		listener.Start()
-		Dim port As Integer = CType(listener.LocalEndpoint, IPEndPoint).Port
-		listener.Stop()
+		Dim port As Integer = ProgramCopy.FreePort()
 		server.Start(port)
 		url = "http://127.0.0.1:" & port & "/Send.asmx"
 
@@ -38,15 +31,7 @@ Public Class CommunicatorTests
 
 	Public Sub Dispose() Implements IDisposable.Dispose
 		server.Dispose()
-		p.Close()
-		Directory.Delete(folder, True)
-	End Sub
-
-	Private Sub SetPassword(ByVal password As String)
-		Dim account As CBO_Internal = p.GetInternal(1)
-		account.Username = "demo"
-		account.Pass = password
-		p.UpdateInternal(account)
+		database.Dispose()
 	End Sub
 
 	''' <summary>
@@ -120,9 +105,9 @@ Public Class CommunicatorTests
 	<Fact>
 	Public Sub FailuresGiveTheirStatesAndKeepTheOutbox()
 		Dim m As CBO_Message = Prepare("Hello", "385911111111")
-		SetPassword("wrong")
+		TestDatabase.SetPassword(p, "wrong")
 		Assert.Equal(CommunicatorState.ErrorCannotAuthenticate, Run(CommunicationType.Send).State)
-		SetPassword("secret")
+		TestDatabase.SetPassword(p, "secret")
 		server.MinVersion = "999.0"
 		Assert.Equal(CommunicatorState.DifferentVersion, Run(CommunicationType.Send).State)
 		server.Dispose()

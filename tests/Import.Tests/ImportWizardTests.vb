@@ -1,4 +1,3 @@
-Imports System.IO
 Imports System.Linq
 Imports BradeTra.ImportData
 Imports Infragistics.Win.UltraWinGrid
@@ -11,8 +10,8 @@ Imports Infragistics.Win.UltraWinEditors
 Public Class ImportWizardTests
 	Implements IDisposable
 
-	Private ReadOnly folder As String = Path.Combine(Path.GetTempPath(), "bradetra-" & Guid.NewGuid().ToString("N"))
-	Private ReadOnly provider As FirebirdProvider
+	Private ReadOnly database As New TestDatabase()
+	Private ReadOnly provider As FirebirdProvider = database.Provider
 	Private ReadOnly messages As New List(Of String)
 	Private previewRows As Integer = -1
 	Private imported As String
@@ -20,15 +19,8 @@ Public Class ImportWizardTests
 	Private acting As Boolean
 	Private ReadOnly clock As Diagnostics.Stopwatch = Diagnostics.Stopwatch.StartNew()
 
-	Public Sub New()
-		Directory.CreateDirectory(folder)
-		FirebirdProvider.CreateDatabase(Path.Combine(folder, "firebird.fdb"))
-		provider = New FirebirdProvider(Path.Combine(folder, "firebird.fdb"), False)
-	End Sub
-
 	Public Sub Dispose() Implements IDisposable.Dispose
-		provider.Close()
-		Directory.Delete(folder, True)
+		database.Dispose()
 	End Sub
 
 	Friend Shared Function Find(Of T As Control)(ByVal parent As Control, ByVal name As String) As T

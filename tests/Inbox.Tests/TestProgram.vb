@@ -1,7 +1,5 @@
 Imports System.IO
 Imports System.Linq
-Imports System.Net
-Imports System.Net.Sockets
 Imports Infragistics.Win.UltraWinEditors
 Imports Infragistics.Win.UltraWinGrid
 
@@ -29,16 +27,10 @@ Public MustInherit Class TestProgram
 		Properties.Container.UseSecureConnection = False
 		DataModule.InitLanguage()
 
-		Dim account As CBO_Internal = db.GetInternal(1)
-		account.Username = "demo"
-		account.Pass = "demo"
-		db.UpdateInternal(account)
+		TestDatabase.SetPassword(db, "demo")
 		File.WriteAllText(Path.Combine(folder, "gateway.cfg"), "username=demo" & vbLf & "password=demo" & vbLf & "cash=10.00" & vbLf & "price=0.10" & vbLf)
 		server = Global.Gateway.GatewayServer.Load(Path.Combine(folder, "gateway.cfg"))
-		Dim listener As New TcpListener(IPAddress.Loopback, 0)
-		listener.Start()
-		Dim port As Integer = CType(listener.LocalEndpoint, IPEndPoint).Port
-		listener.Stop()
+		Dim port As Integer = ProgramCopy.FreePort()
 		server.Start(port)
 		url = "http://127.0.0.1:" & port & "/Send.asmx"
 	End Sub

@@ -15,19 +15,10 @@ Public Class StartTests
 		Return Path.Combine(root.FullName, "005_BradeTra", "src", "bin", here.Parent.Name, "net48")
 	End Function
 
-	''' <summary>
-	''' Firebird's lock files go to a folder of the test's own, apart from other users of the
-	''' embedded engine on this machine.
-	''' </summary>
-	Private Shared Function Start(ByVal program As String, ByVal args As String, ByVal folder As String, ByVal home As String, Optional ByVal input As Boolean = False) As Process
-		Dim info As New ProcessStartInfo(program, args)
-		info.WorkingDirectory = folder
-		info.UseShellExecute = False
+	Private Shared Function Start(ByVal copy As ProgramCopy, ByVal program As String, ByVal args As String, Optional ByVal input As Boolean = False) As Process
+		Dim info As ProcessStartInfo = copy.StartInfo(program, args)
 		info.RedirectStandardInput = input
 		info.RedirectStandardOutput = input
-		info.EnvironmentVariables("HOME") = home
-		info.EnvironmentVariables("MONO_IOMAP") = "all"
-		info.EnvironmentVariables("FIREBIRD_LOCK") = Path.Combine(home, "firebird")
 		Return Process.Start(info)
 	End Function
 
@@ -40,23 +31,15 @@ Public Class StartTests
 
 	<Fact>
 	Public Sub FreshStartCreatesTheDatabaseOpensTheMainWindowAndKeepsOneInstance()
-		Dim root As String = Path.Combine(Path.GetTempPath(), "bradetra-start-" & Guid.NewGuid().ToString("N"))
-		Dim app As String = Path.Combine(root, "app")
-		Dim home As String = Path.Combine(root, "home")
-		Directory.CreateDirectory(home)
-		Directory.CreateDirectory(app)
-		For Each file As String In Directory.GetFiles(ProgramFolder())
-			If Path.GetFileName(file) <> "firebird.fdb" Then IO.File.Copy(file, Path.Combine(app, Path.GetFileName(file)))
-		Next
-
-		Dim first As Process = Start("mono", "BradeTra.exe LOCALE", app, home)
+		Dim copy As New ProgramCopy(False, ProgramFolder())
+		Dim first As Process = Start(copy, "mono", "BradeTra.exe LOCALE")
 		Try
 			Dim texts As String = ""
 			Dim deadline As DateTime = DateTime.Now.AddMinutes(4)
 			While DateTime.Now < deadline And Not (texts.Contains("root.tool_sendreceive") And texts.Contains("tab_inbox"))
 				Assert.False(first.HasExited, "the program ended while starting")
 				Thread.Sleep(500)
-				texts = ReadShared(Path.Combine(app, "locales.txt"))
+				texts = ReadShared(Path.Combine(copy.App, "locales.txt"))
 			End While
 			' The main window was loaded with its tabs and toolbar tools.
 			For Each key As String In New String() {"tab_contacts", "tab_simpleSent", "tab_inbox", "tab_prepared", "root.tool_sendreceive", "root.tool_options", "root.tool_import"}
@@ -64,7 +47,7 @@ Public Class StartTests
 			Next
 
 			' A second start finds the first instance and ends.
-			Dim second As Process = Start("mono", "BradeTra.exe", app, home)
+			Dim second As Process = Start(copy, "mono", "BradeTra.exe")
 			Assert.True(second.WaitForExit(60000), "the second start did not end")
 			Assert.False(first.HasExited)
 		Finally
@@ -74,7 +57,7 @@ Public Class StartTests
 
 		' The database was created beside the program, at version 1, and AfterLoad left its draft
 		' message in it (read with Firebird's isql, so that this process does not load the engine).
-		Dim isql As Process = Start("isql-fb", "-user SYSDBA -q firebird.fdb", app, home, True)
+		Dim isql As Process = Start(copy, "isql-fb", "-user SYSDBA -q firebird.fdb", True)
 		isql.StandardInput.WriteLine("select 'VER=' || ver from internals where id = 1;")
 		isql.StandardInput.WriteLine("select 'DRAFTS=' || count(*) from messages where messagetype_id = 1;")
 		isql.StandardInput.Close()
@@ -82,7 +65,7 @@ Public Class StartTests
 		isql.WaitForExit()
 		Assert.Contains("VER=1", answer)
 		Assert.Contains("DRAFTS=1", answer)
-		Directory.Delete(root, True)
+		Directory.Delete(copy.Root, True)
 	End Sub
 
 End Class

@@ -31,7 +31,7 @@ Public Module Driver
 	''' Eva and Marko in the group Team.
 	''' </summary>
 	Private Sub Setup()
-		SetPassword("demo")
+		TestDatabase.SetPassword(provider, "demo")
 		With Properties.Container
 			.UseSecureConnection = False
 			.UseFastSending = False
@@ -42,21 +42,7 @@ Public Module Driver
 			.UseDataCoding = False
 			.DefaultSenderName = ""
 		End With
-		Dim team As New CBO_Group(0, "Team", "")
-		provider.AddGroup(team)
-		For Each c As String() In {New String() {"Ana", "385911111111", ""}, New String() {"Ivo", "385912222222", ""}, New String() {"Eva", "385913333333", "team"}, New String() {"Marko", "385914444444", "team"}}
-			Dim contact As New CBO_Contact(0, c(0), "Test", c(1), 0, Nothing, "", Now, "", c(1))
-			provider.AddContact(contact)
-			If c(2) <> "" Then provider.AddGroupcontact(New CBO_Groupcontact(0, contact.Id, team.Id))
-		Next
-		Form.UcAddressBook1.Reload()
-	End Sub
-
-	Public Sub SetPassword(ByVal password As String)
-		Dim account As CBO_Internal = provider.GetInternal(1)
-		account.Username = "demo"
-		account.Pass = password
-		provider.UpdateInternal(account)
+		AddContacts("Team", {"Ana", "385911111111", ""}, {"Ivo", "385912222222", ""}, {"Eva", "385913333333", "team"}, {"Marko", "385914444444", "team"})
 	End Sub
 
 	Private Sub AnswerDialogs(ByVal sender As Object, ByVal e As EventArgs)
@@ -97,16 +83,6 @@ Public Module Driver
 		Next
 		Return Nothing
 	End Function
-
-	''' <summary>
-	''' Drags data over the control and drops it there.
-	''' </summary>
-	Public Sub Drop(ByVal target As Control, ByVal data As Object)
-		Dim e As New DragEventArgs(New DataObject(data), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.None)
-		Raise(target, "OnDragOver", e)
-		Assert.Equal(DragDropEffects.Copy, e.Effect)
-		Raise(target, "OnDragDrop", e)
-	End Sub
 
 	Public Function Row(ByVal grid As UltraGrid, ByVal column As String, ByVal value As Object) As UltraGridRow
 		For Each r As UltraGridRow In grid.Rows

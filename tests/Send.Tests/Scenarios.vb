@@ -8,10 +8,6 @@ Imports Infragistics.Win.UltraWinGrid
 ''' </summary>
 Public Class Scenarios
 
-	Private Shared Function T(ByVal key As String) As String
-		Return Translator.GetExternalString(key, "")
-	End Function
-
 	''' <summary>
 	''' Puts contacts (by name) and groups (by name) on the message being composed, dropped from the
 	''' address book as the user drags them.
@@ -215,14 +211,14 @@ Public Class Scenarios
 		Assert.Equal("1 / 1", Form.StatusBar.Panels("msgcount").Text)
 
 		' A wrong password shows the authentication state.
-		SetPassword("wrong")
+		TestDatabase.SetPassword(provider, "wrong")
 		Tool("sendreceive")
 		WaitForExchange()
 		Assert.Equal(T("comm_active") & ":" & T("state_auth"), Form.StatusBar.Panels("comm").Text)
 
 		' A newer version on the server is offered; accepted, the upgrader starts and the program
 		' closes.
-		SetPassword("demo")
+		TestDatabase.SetPassword(provider, "demo")
 		Server.ServerVersion = "9.0.0.0"
 		Tool("sendreceive")
 		WaitForExchange()

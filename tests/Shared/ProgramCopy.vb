@@ -4,10 +4,11 @@ Imports System.Net.Sockets
 Imports System.Threading
 
 ''' <summary>
-''' The program (the test folder holds it, with the driver) copied to a fresh temporary folder, with
-''' a fresh home (registry, Firebird's locks), where the driver runs one scenario: started as
-''' "mono X.Tests.exe scenario port", the port a free loopback one that the copy's config names as
-''' the gateway's address (GatewayUrl, where the config has that setting).
+''' The program (the test folder holds it, with the driver, unless another folder is given) copied
+''' to a fresh temporary folder, with a fresh home (registry, Firebird's locks), where the driver
+''' runs one scenario: started as "mono X.Tests.exe scenario port", the port a free loopback one
+''' that the copy's config names as the gateway's address (GatewayUrl, where the config has that
+''' setting).
 ''' </summary>
 Public Class ProgramCopy
 
@@ -21,10 +22,11 @@ Public Class ProgramCopy
 	''' Whether the driver starts the gateway stand-in on the port: gateway.cfg gives it the account
 	''' demo/demo, 10.00 of cash at 0.10 a message and two routes.
 	''' </param>
-	Public Sub New(ByVal gateway As Boolean)
+	''' <param name="source">The folder copied, when not the test folder.</param>
+	Public Sub New(ByVal gateway As Boolean, Optional ByVal source As String = Nothing)
 		Directory.CreateDirectory(App)
 		Directory.CreateDirectory(Home)
-		For Each file As String In Directory.GetFiles(AppDomain.CurrentDomain.BaseDirectory)
+		For Each file As String In Directory.GetFiles(If(source, AppDomain.CurrentDomain.BaseDirectory))
 			If Not file.EndsWith(".fdb") And Not file.EndsWith(".log") Then IO.File.Copy(file, Path.Combine(App, Path.GetFileName(file)))
 		Next
 		Dim config As String = exe & ".config"
@@ -50,18 +52,27 @@ Public Class ProgramCopy
 	End Sub
 
 	''' <summary>
+	''' A start of a program from the copy's folder, with the copy's home; Firebird's lock files go
+	''' there too, apart from other users of the embedded engine on this machine.
+	''' </summary>
+	Public Function StartInfo(ByVal program As String, ByVal args As String) As ProcessStartInfo
+		Dim info As New ProcessStartInfo(program, args)
+		info.WorkingDirectory = App
+		info.UseShellExecute = False
+		info.EnvironmentVariables("HOME") = Home
+		info.EnvironmentVariables("MONO_IOMAP") = "all"
+		info.EnvironmentVariables("FIREBIRD_LOCK") = Path.Combine(Home, "firebird")
+		Return info
+	End Function
+
+	''' <summary>
 	''' Runs the scenario in this copy, from the copy's folder, and asserts that the driver wrote
 	''' SCENARIO PASSED; prepare may change the start further (folder, environment).
 	''' </summary>
 	Public Sub Run(ByVal scenario As String, Optional ByVal prepare As Action(Of ProcessStartInfo) = Nothing)
-		Dim info As New ProcessStartInfo("mono", exe & " " & scenario & " " & Port)
-		info.WorkingDirectory = App
-		info.UseShellExecute = False
+		Dim info As ProcessStartInfo = StartInfo("mono", exe & " " & scenario & " " & Port)
 		info.RedirectStandardOutput = True
 		info.RedirectStandardError = True
-		info.EnvironmentVariables("HOME") = Home
-		info.EnvironmentVariables("MONO_IOMAP") = "all"
-		info.EnvironmentVariables("FIREBIRD_LOCK") = Path.Combine(Home, "firebird")
 		If prepare IsNot Nothing Then prepare(info)
 		Dim driver As Process = Process.Start(info)
 		Dim output As String = ""

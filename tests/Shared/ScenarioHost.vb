@@ -72,6 +72,33 @@ Public Module ScenarioHost
 		Form.utManager.PerformToolClick(Form.utManager.Tools(key))
 	End Sub
 
+	Public Function T(ByVal key As String) As String
+		Return Translator.GetExternalString(key, "")
+	End Function
+
+	''' <summary>
+	''' Stores the group and the contacts (name, number, and a non-empty third field for a member of
+	''' the group), then reloads the address book.
+	''' </summary>
+	Public Sub AddContacts(ByVal groupName As String, ByVal ParamArray contacts As String()())
+		Dim group As New CBO_Group(0, groupName, "")
+		provider.AddGroup(group)
+		For Each c As String() In contacts
+			Dim contact As New CBO_Contact(0, c(0), "Test", c(1), 0, Nothing, "", Now, "", c(1))
+			provider.AddContact(contact)
+			If c(2) <> "" Then provider.AddGroupcontact(New CBO_Groupcontact(0, contact.Id, group.Id))
+		Next
+		Form.UcAddressBook1.Reload()
+	End Sub
+
+	''' <summary>Drags data over the control (to the screen point x, y) and drops it there.</summary>
+	Public Sub Drop(ByVal target As Control, ByVal data As Object, Optional ByVal x As Integer = 0, Optional ByVal y As Integer = 0)
+		Dim e As New DragEventArgs(New DataObject(data), 0, x, y, DragDropEffects.Copy, DragDropEffects.None)
+		Raise(target, "OnDragOver", e)
+		Assert.Equal(DragDropEffects.Copy, e.Effect)
+		Raise(target, "OnDragDrop", e)
+	End Sub
+
 	''' <summary>Calls a protected On... method, as Windows Forms does for the user's action.</summary>
 	Public Sub Raise(ByVal target As Object, ByVal method As String, ByVal e As EventArgs)
 		target.GetType().GetMethod(method, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public, Nothing, {e.GetType()}, Nothing).Invoke(target, {e})

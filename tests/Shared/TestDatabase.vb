@@ -16,6 +16,14 @@ Public Class TestDatabase
 		Provider = New FirebirdProvider(File, False)
 	End Sub
 
+	''' <summary>The gateway account the program signs in with: demo, with this password.</summary>
+	Public Shared Sub SetPassword(ByVal db As DataProvider, ByVal password As String)
+		Dim account As CBO_Internal = db.GetInternal(1)
+		account.Username = "demo"
+		account.Pass = password
+		db.UpdateInternal(account)
+	End Sub
+
 	Public Sub Dispose() Implements IDisposable.Dispose
 		Provider.Close()
 		Directory.Delete(Folder, True)
