@@ -146,6 +146,10 @@ Public Class SentItems
         RaiseEvent MessageDeleted(Me)
     End Sub
 
+    Private Sub OnMessagesDeleted(ByVal sender As Object, ByVal e As EventArgs) Handles ugMessages.AfterRowsDeleted
+        ShowCount()
+    End Sub
+
     Private Sub OnDetailsDeleting(ByVal sender As Object, ByVal e As BeforeRowsDeletedEventArgs) Handles ugDetails.BeforeRowsDeleted
         e.DisplayPromptMsg = False
         Dim sentMessage As New CBO_Sentmessage

@@ -24,8 +24,7 @@ Public Class ucOptions
     End Sub
 
     ''' <summary>
-    ''' Every language InitLanguage knows is offered; one without its locale file falls back to the
-    ''' code's own texts (Translator keeps the file loaded before until the next start).
+    ''' Every language InitLanguage knows is offered, each with its locale file.
     ''' </summary>
     Private Sub AddLanguage(ByVal language As DictionaryLanguageEnum, ByVal name As String)
         Dim item As New ValueListItem

@@ -339,6 +339,8 @@ namespace Infragistics.Win.UltraWinGrid
 				bool same = base.Columns.Count == columns.Count;
 				for (int i = 0; same && i < columns.Count; i++)
 					same = columns[i].View == base.Columns[i];
+				// No cell is current while the rows go: DataGridView would move it over rows it is removing.
+				CurrentCell = null;
 				if (!same)
 				{
 					base.RowCount = 0;
@@ -365,7 +367,6 @@ namespace Infragistics.Win.UltraWinGrid
 						base.Rows[i].Visible = false;
 				// The active row gets the current cell here (ActiveRow's setter leaves the view alone while
 				// syncing); the selection comes after, as a current cell selects its row.
-				CurrentCell = null;
 				ShowActiveRow();
 				ApplySelection();
 				Invalidate();
@@ -597,7 +598,7 @@ namespace Infragistics.Win.UltraWinGrid
 		{
 			Key = key;
 			Columns = new ColumnsCollection(this);
-			ColumnFilters = new ColumnFiltersCollection();
+			ColumnFilters = new ColumnFiltersCollection(this);
 			Override = new UltraGridOverride();
 		}
 
@@ -703,8 +704,12 @@ namespace Infragistics.Win.UltraWinGrid
 
 	public partial class ColumnFiltersCollection
 	{
-		/// <summary>The stand-in filters no rows, so there is nothing to clear.</summary>
-		public void ClearAllFilters() { }
+		private readonly UltraGridBand _band;
+
+		internal ColumnFiltersCollection(UltraGridBand band) { _band = band; }
+
+		/// <summary>Empties the grid's row filter, so that no row is filtered out.</summary>
+		public void ClearAllFilters() { _band.Layout?.Grid.ClearRowFilter(); }
 	}
 
 	public partial class UltraGridColumn

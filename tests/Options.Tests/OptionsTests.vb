@@ -195,6 +195,21 @@ Public Class OptionsTests
 	End Sub
 
 	<Fact>
+	Public Sub EveryLanguageHasItsLocaleFileWithEveryEnglishKey()
+		Dim program As Reflection.Assembly = GetType(frmMain).Assembly
+		Dim english As New Nini.Config.IniConfigSource(program.GetManifestResourceStream("locales-en.ini"))
+		For Each language As DictionaryLanguageEnum In [Enum].GetValues(GetType(DictionaryLanguageEnum))
+			Properties.Container.Language = language
+			DataModule.InitLanguage()
+			Dim file As String = Translator.TranslatorFactory.getInstance().ResourceManager.BaseName & ".ini"
+			Dim stream As Stream = program.GetManifestResourceStream(file)
+			Assert.True(stream IsNot Nothing, file & " is missing")
+			Dim locale As New Nini.Config.IniConfigSource(stream)
+			Assert.Equal(english.Configs(0).GetKeys(), locale.Configs(0).GetKeys())
+		Next
+	End Sub
+
+	<Fact>
 	Public Sub CountryMovedToTheTopAndTheCountAreSavedOnOK()
 		Dim f As frmOptions = Open()
 		f.UcOptions1.tabOptions.Tabs("countries").Selected = True

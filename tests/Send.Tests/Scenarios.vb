@@ -274,25 +274,40 @@ Public Class Scenarios
 		Raise(simple.ugDetails, "OnKeyDown", New KeyEventArgs(Keys.Delete))
 		Assert.Equal(3, CInt(simple.ugMessages.Rows(0).Cells("recipient_count").Value))
 		Assert.Equal(3, SentOf(CInt(simple.ugMessages.Rows(0).Cells("ID").Value)).Count)
+		Properties.Container.ShowSentItemsFilter = True
 		simple.chkAdvanced.Checked = True
 		Dim advanced As ucAllSentMessages = Form.advancedSentItems
 		Assert.True(Form.tabControl.Tabs("advancedSent").Visible And Not Form.tabControl.Tabs("simpleSent").Visible)
 		Assert.Equal(3, advanced.ugSent.Rows.Count)
-		Application.DoEvents()
-		Assert.Equal(Infragistics.Win.DefaultableBoolean.False, advanced.ugSent.DisplayLayout.Override.AllowRowFiltering)
 		Assert.Equal("3 / 3", advanced.lblCount.Text)
 		Assert.Equal(T("msgstatus_5") & " (bold)", Status(Row(advanced.ugSent, "destination_address", "385913333333")))
 
-		' Deleting in the advanced archive lowers the simple archive's count.
-		Row(advanced.ugSent, "destination_address", "385913333333").Selected = True
-		Raise(advanced.ugSent, "OnKeyDown", New KeyEventArgs(Keys.Delete))
+		' With the row filter, a record deleted from the context menu goes, and the rows the filter
+		' hides stay listed and hidden; the simple archive's count goes down.
+		WaitFor(Function() advanced.ugSent.Controls.Find("filter_destination_address", False).Length > 0, "the row filter")
+		Dim filter As Control = advanced.ugSent.Controls.Find("filter_destination_address", False)(0)
+		filter.Text = "913"
+		Assert.Equal("1 / 3", advanced.lblCount.Text)
+		Dim eva As UltraGridRow = Row(advanced.ugSent, "destination_address", "385913333333")
+		advanced.ugSent.ActiveRow = eva
+		eva.Selected = True
+		advanced.utMan.PerformToolClick(advanced.utMan.Tools("delete"))
+		Application.DoEvents()
 		Assert.Equal(2, advanced.ugSent.Rows.Count)
+		Assert.Equal("0 / 2", advanced.lblCount.Text)
 		Assert.Equal(2, CInt(simple.ugMessages.Rows(0).Cells("recipient_count").Value))
+		filter.Text = ""
+		Assert.Equal("2 / 2", advanced.lblCount.Text)
 
-		' Switched back, the simple archive shows the kind in use.
+		' Switched back, the simple archive shows the kind in use; a message deleted there leaves the
+		' count of the rest.
 		advanced.chkAdvanced.Checked = False
 		Assert.True(Form.tabControl.Tabs("simpleSent").Selected)
 		Assert.False(simple.chkAdvanced.Checked)
+		simple.ugMessages.Rows(0).Selected = True
+		Raise(simple.ugMessages, "OnKeyDown", New KeyEventArgs(Keys.Delete))
+		Assert.Equal(0, simple.ugMessages.Rows.Count)
+		Assert.Equal("0", simple.lblCount.Text)
 	End Sub
 
 End Class

@@ -2,7 +2,7 @@
 // the row filter that Override.AllowRowFiltering (of the layout or of band 0) switches on. A text
 // box sits under the header of each visible column; a row whose cell text does not contain a box's
 // text (case ignored) is hidden, and AfterRowFilterChanged is raised. Rows the source loads again
-// are filtered again; switching the option off shows the filtered rows again.
+// are filtered again; switching the option off, or ColumnFilters.ClearAllFilters, shows them again.
 using System;
 using System.Collections.Generic;
 using System.Drawing;
@@ -89,6 +89,13 @@ namespace Infragistics.Win.UltraWinGrid
 				if (visible && box.Bounds != bounds)
 					box.Bounds = bounds;
 			}
+		}
+
+		internal void ClearRowFilter()
+		{
+			if (_filterBoxes != null)
+				foreach (TextBox box in _filterBoxes.Values)
+					box.Text = "";
 		}
 
 		private void ApplyRowFilter()

@@ -186,7 +186,8 @@ namespace Infragistics.Win.UltraWinTree
 			foreach (UltraTreeNode node in nodes)
 			{
 				bool bold = ResolveOverride(node, o => o.NodeAppearanceIfAny == null ? DefaultableBoolean.Default : o.NodeAppearanceIfAny.FontData.Bold) == DefaultableBoolean.True;
-				if ((node.NodeFont != null) != bold)
+				// Mono's TreeNode gives the tree's font for a node without a font of its own.
+				if ((node.NodeFont != null && node.NodeFont.Bold) != bold)
 					node.NodeFont = bold ? new Font(Font, FontStyle.Bold) : null;
 				ShowNodeFonts(node.Nodes);
 			}
