@@ -11,6 +11,8 @@ Imports BradeTra.DataModule
 Public Class Contacts
     Inherits ucBaseControl
 
+    Private Shared logger As log4net.ILog = log4net.LogManager.GetLogger(GetType(Contacts))
+
     Private Const GridId As String = "Contacts"
 
     Public Event ContactsChanged(ByVal sender As Object)
@@ -117,9 +119,11 @@ Public Class Contacts
                 DataModule.updateContact(e.Row)
             End If
         Catch ex As UniqueKeyViolationException
+            logger.Error(ex)
             frmMessageBox.MsgBox(Translator.GetExternalString("contact_already_exists", "Kontakt već postoji"), MsgBoxStyle.OkOnly, "SMS Messenger", True)
             e.Cancel = True
         Catch ex As Exception
+            logger.Error(ex)
             frmMessageBox.MsgBox(ex.Message, MsgBoxStyle.OkOnly, "SMS Messenger", True)
             e.Cancel = True
         End Try

@@ -11,6 +11,8 @@ Imports BradeTra.DataModule
 Public Class GroupsTree
     Inherits ucBaseControl
 
+    Private Shared logger As log4net.ILog = log4net.LogManager.GetLogger(GetType(GroupsTree))
+
     Public Const AllContactsKey As String = "all"
     Public Const WithoutGroupKey As String = "nogroup"
 
@@ -154,6 +156,7 @@ Public Class GroupsTree
         Try
             DataModule.addGroup(name)
         Catch ex As UniqueKeyViolationException
+            logger.Error(ex)
             frmMessageBox.MsgBox(Translator.GetExternalString("group_already_exists", "Grupa s tim imenom već postoji!"), MsgBoxStyle.OkOnly, "SMS Messenger", True)
             Return
         End Try
@@ -193,6 +196,7 @@ Public Class GroupsTree
                 CType(e.Node.Tag, GroupNode).Rename(name)
                 RaiseEvent GroupsChanged(Me)
             Catch ex As UniqueKeyViolationException
+                logger.Error(ex)
                 frmMessageBox.MsgBox(Translator.GetExternalString("group_already_exists", "Grupa s tim imenom već postoji!"), MsgBoxStyle.OkOnly, "SMS Messenger", True)
                 CType(e.Node.Tag, RealGroupNode).Group.Name = e.OriginalText
                 e.Cancel = True
