@@ -90,8 +90,7 @@ Public Class FirebirdProvider
 		Return connStr
 	End Function
 
-	<DllImport("libc")> Private Shared Function __errno_location() As IntPtr
-	End Function
+	Private Declare Function __errno_location Lib "libc" () As IntPtr
 
 	''' <summary>
 	''' Firebird 3.0.11 loops forever when it opens its shared lock files while errno already holds

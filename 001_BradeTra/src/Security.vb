@@ -14,8 +14,8 @@ Namespace Global.JalnoVan
 			DES3
 		End Enum
 
-		Private Shared ReadOnly Key As Byte() = {&H31, &HB7, &HDD, &H91, &H6, &H28, &H24, &H8F, &H4D, &H5B, &H6, &HDD, &H17, &H6E, &H19, &H4C, &H1A, &H95, &HBE, &H39, &H15, &H5A, &H1A, &HBF}
-		Private Shared ReadOnly IV As Byte() = {&HA, &H6D, &H71, &H4A, &H8D, &H6E, &H4E, &HAC}
+		Private Shared Key As Byte() = New Byte() {&H31, &HB7, &HDD, &H91, &H6, &H28, &H24, &H8F, &H4D, &H5B, &H6, &HDD, &H17, &H6E, &H19, &H4C, &H1A, &H95, &HBE, &H39, &H15, &H5A, &H1A, &HBF}
+		Private Shared IV As Byte() = New Byte() {&HA, &H6D, &H71, &H4A, &H8D, &H6E, &H4E, &HAC}
 
 		''' <summary>Encrypts value; Nothing and "" are returned as they are.</summary>
 		Public Shared Function DESEncryptData(ByVal value As String, ByVal type As ECryptoType) As String
@@ -31,17 +31,22 @@ Namespace Global.JalnoVan
 		End Function
 
 		Private Shared Function Transform(ByVal data As Byte(), ByVal encrypt As Boolean) As Byte()
-			Using des As TripleDES = TripleDES.Create()
+			Dim des As TripleDES = TripleDES.Create()
+			Try
 				Dim t As ICryptoTransform
 				If encrypt Then
 					t = des.CreateEncryptor(Key, IV)
 				Else
 					t = des.CreateDecryptor(Key, IV)
 				End If
-				Using t
+				Try
 					Return t.TransformFinalBlock(data, 0, data.Length)
-				End Using
-			End Using
+				Finally
+					t.Dispose()
+				End Try
+			Finally
+				des.Dispose()
+			End Try
 		End Function
 
 	End Class

@@ -636,12 +636,17 @@ Public Class Properties
         ' Does nothing if the folder already exists.
         Directory.CreateDirectory(sDestination)
         Dim key As RegistryKey = Registry.CurrentUser.OpenSubKey("SOFTWARE\BradeTra")
-        Using writer As New StreamWriter(Path.Combine(sDestination, "InfoBipReg.txt"))
+        Dim writer As New StreamWriter(Path.Combine(sDestination, "InfoBipReg.txt"))
+        Try
             writer.WriteLine("[" + sSource + "]")
-            For Each name As String In If(key Is Nothing, New String() {}, key.GetValueNames())
+            Dim names As String() = New String() {}
+            If Not key Is Nothing Then names = key.GetValueNames()
+            For Each name As String In names
                 writer.WriteLine(sCharacter + name + sCharacter + "=" + sCharacter + CStr(key.GetValue(name)) + sCharacter)
             Next
-        End Using
+        Finally
+            writer.Dispose()
+        End Try
     End Sub
 #End Region
 

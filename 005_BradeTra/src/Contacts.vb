@@ -22,7 +22,7 @@ Public Class Contacts
     ''' <summary>
     ''' Column keys for the bits of Properties.ViewContactFields, by the field chooser's tags.
     ''' </summary>
-    Private Shared ReadOnly FieldColumns As String() = {"SURNAME", "SEX", "DATEOFBIRTH", "DESCRIPTION", "DATE_INSERTED", "NICKNAME"}
+    Private Shared FieldColumns As String() = New String() {"SURNAME", "SEX", "DATEOFBIRTH", "DESCRIPTION", "DATE_INSERTED", "NICKNAME"}
 
     Private _node As GroupNode
     ''' <summary>

@@ -66,11 +66,16 @@ Public Class GUICommunicator
         _progress = GUIProgress.CreateProgressWindow(Translator.GetExternalString("comm_window_caption", "Komunikacija sa serverom"))
         If showProgress Then _progress.Show()
 
-        Dim progress As GUIProgress = _progress
-        Dim comm As New Communicator(provider, Function() Not progress.IsAborting, RequestTimeout, isSimulator)
+        Dim exchange As New Exchange
+        exchange.Owner = Me
+        exchange.Progress = _progress
+        Dim comm As New Communicator(provider, New ContinueProcessing(AddressOf exchange.GoOn), RequestTimeout, isSimulator)
         comm.doWriteLogs = True
+        exchange.Comm = comm
+        exchange.CommType = type
+        exchange.IsAutomatic = isAutomatic
 
-        _worker = New Thread(Sub() Run(comm, type, isAutomatic, progress))
+        _worker = New Thread(AddressOf exchange.Run)
         _worker.IsBackground = True
         _worker.Start()
 
@@ -100,6 +105,26 @@ Public Class GUICommunicator
             main.CommunicationInformation(info)
         End If
     End Sub
+
+    ''' <summary>
+    ''' One exchange's values for its worker thread: GoOn tells the communicator to go on until its
+    ''' progress window is aborted, Run runs it.
+    ''' </summary>
+    Private Class Exchange
+        Public Owner As GUICommunicator
+        Public Comm As Communicator
+        Public CommType As CommunicationType
+        Public IsAutomatic As Boolean
+        Public Progress As GUIProgress
+
+        Public Function GoOn() As Boolean
+            Return Not Progress.IsAborting
+        End Function
+
+        Public Sub Run()
+            Owner.Run(Comm, CommType, IsAutomatic, Progress)
+        End Sub
+    End Class
 
     ''' <summary>
     ''' Shows the progress window of the running exchange when hidden, hides it when shown.

@@ -170,7 +170,8 @@ Public Class GroupsTree
     ''' is dragged, does not open it.
     ''' </summary>
     Private Sub AllowRename()
-        Dim node As UltraTreeNode = TryCast(tree.SelectedNode, UltraTreeNode)
+        Dim node As UltraTreeNode = Nothing
+        If TypeOf tree.SelectedNode Is UltraTreeNode Then node = CType(tree.SelectedNode, UltraTreeNode)
         If Not node Is Nothing AndAlso TypeOf node.Tag Is GroupNode AndAlso CType(node.Tag, GroupNode).AllowedRename() Then
             node.Override.LabelEdit = Infragistics.Win.DefaultableBoolean.True
         End If

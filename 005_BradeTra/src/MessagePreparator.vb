@@ -31,20 +31,20 @@ Public Class MessagePreparator
         For Each row As DataRow In source.Rows
             Dim gsm As String = ""
             If Not IsDBNull(row(gsmColumnIndex)) Then gsm = CStr(row(gsmColumnIndex)).Trim()
-            If gsm = "" Then Continue For
+            If gsm <> "" Then
+                Dim formed As String = Merge(text, row)
+                If removeSpecialCharacters Then formed = Utils.RemoveSpecialCharacters(formed)
+                If formed.Length > _maxLength Then _maxLength = formed.Length
 
-            Dim formed As String = Merge(text, row)
-            If removeSpecialCharacters Then formed = Utils.RemoveSpecialCharacters(formed)
-            If formed.Length > _maxLength Then _maxLength = formed.Length
-
-            Dim newRow As DataRow = _table.NewRow()
-            newRow(GSMFieldIndex) = gsm
-            newRow(TextFieldIndex) = formed
-            If hasIds Then
-                newRow("CONTACT_ID") = row("CONTACT_ID")
-                newRow("GROUP_ID") = row("GROUP_ID")
+                Dim newRow As DataRow = _table.NewRow()
+                newRow(GSMFieldIndex) = gsm
+                newRow(TextFieldIndex) = formed
+                If hasIds Then
+                    newRow("CONTACT_ID") = row("CONTACT_ID")
+                    newRow("GROUP_ID") = row("GROUP_ID")
+                End If
+                _table.Rows.Add(newRow)
             End If
-            _table.Rows.Add(newRow)
         Next
     End Sub
 
@@ -53,19 +53,32 @@ Public Class MessagePreparator
     ''' Dates are written without their time when the time is midnight.
     ''' </summary>
     Private Shared Function Merge(ByVal text As String, ByVal row As DataRow) As String
-        Return Regex.Replace(text, Utils.PlaceholderPattern, _
-            Function(m As Match) As String
-                Dim name As String = m.Groups(1).Value
-                If Not row.Table.Columns.Contains(name) Then Return m.Value
-                Dim value As Object = row(name)
-                If IsDBNull(value) Then Return ""
-                If TypeOf value Is DateTime Then
-                    Dim d As DateTime = CType(value, DateTime)
-                    If d.TimeOfDay = TimeSpan.Zero Then Return d.ToShortDateString()
-                End If
-                Return CStr(value).Trim()
-            End Function)
+        Dim merger As New RowMerger(row)
+        Return Regex.Replace(text, Utils.PlaceholderPattern, New MatchEvaluator(AddressOf merger.Evaluate))
     End Function
+
+    ''' <summary>
+    ''' Gives each placeholder its value in one row.
+    ''' </summary>
+    Private Class RowMerger
+        Private _row As DataRow
+
+        Public Sub New(ByVal row As DataRow)
+            _row = row
+        End Sub
+
+        Public Function Evaluate(ByVal m As Match) As String
+            Dim name As String = m.Groups(1).Value
+            If Not _row.Table.Columns.Contains(name) Then Return m.Value
+            Dim value As Object = _row(name)
+            If IsDBNull(value) Then Return ""
+            If TypeOf value Is DateTime Then
+                Dim d As DateTime = CType(value, DateTime)
+                If d.TimeOfDay = TimeSpan.Zero Then Return d.ToShortDateString()
+            End If
+            Return CStr(value).Trim()
+        End Function
+    End Class
 
     Public ReadOnly Property PreparedTable() As DataTable
         Get

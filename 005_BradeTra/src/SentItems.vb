@@ -128,7 +128,7 @@ Public Class SentItems
             status = Translator.GetExternalString("msgstatus_" & CInt(row.Cells("STATUS").Value), "")
         End If
         Dim price As String = ""
-        If Not IsDBNull(row.Cells("PRICE").Value) Then price = CDec(row.Cells("PRICE").Value).ToString("#,##0.00")
+        If Not IsDBNull(row.Cells("PRICE").Value) Then price = CType(row.Cells("PRICE").Value, Decimal).ToString("#,##0.00")
         Dim recipient As String = CStr(IIf(IsDBNull(row.Cells("RECIPIENT_NAME").Value), "", row.Cells("RECIPIENT_NAME").Value))
         If recipient <> "" Then recipient = recipient & " "
         recipient = recipient & CStr(row.Cells("DESTINATION_ADDRESS").Value)

@@ -52,7 +52,8 @@ Public Class ucComplexRecipients
     Public ReadOnly Property RecipientCount() As Integer
         Get
             ' Rows are never accepted, so a deleted one leaves the table.
-            Dim table As DataTable = TryCast(ugRecipients.DataSource, DataTable)
+            Dim table As DataTable = Nothing
+            If TypeOf ugRecipients.DataSource Is DataTable Then table = CType(ugRecipients.DataSource, DataTable)
             If table Is Nothing Then Return 0
             Return table.Rows.Count
         End Get
@@ -70,10 +71,12 @@ Public Class ucComplexRecipients
     ''' are already here, are left out. Rows of a sheet with other columns replace the current ones.
     ''' </summary>
     Public Sub AddData(ByVal container As DragDropContainer)
-        Dim source As DataTable = TryCast(container.Grid.DataSource, DataTable)
+        Dim source As DataTable = Nothing
+        If TypeOf container.Grid.DataSource Is DataTable Then source = CType(container.Grid.DataSource, DataTable)
         If source Is Nothing OrElse Not source.Columns.Contains(container.GSMColumn) Then Return
 
-        Dim table As DataTable = TryCast(ugRecipients.DataSource, DataTable)
+        Dim table As DataTable = Nothing
+        If TypeOf ugRecipients.DataSource Is DataTable Then table = CType(ugRecipients.DataSource, DataTable)
         If table Is Nothing OrElse Not SameColumns(table, source) Then
             table = source.Clone()
             table.Columns(container.GSMColumn).DataType = GetType(String)
@@ -89,19 +92,21 @@ Public Class ucComplexRecipients
         Next
         For Each row As UltraGridRow In rows
             Dim raw As Object = row.Cells(container.GSMColumn).Value
-            If raw Is Nothing OrElse IsDBNull(raw) Then Continue For
-            Dim gsm As String = CStr(raw)
-            If Not _correcter Is Nothing Then gsm = _correcter.getCorrectedNumber(gsm)
-            If gsm = "" OrElse known.ContainsKey(gsm) Then Continue For
-            known(gsm) = True
+            If Not raw Is Nothing AndAlso Not IsDBNull(raw) Then
+                Dim gsm As String = CStr(raw)
+                If Not _correcter Is Nothing Then gsm = _correcter.getCorrectedNumber(gsm)
+                If gsm <> "" AndAlso Not known.ContainsKey(gsm) Then
+                    known(gsm) = True
 
-            Dim newRow As DataRow = table.NewRow()
-            For Each col As DataColumn In table.Columns
-                Dim value As Object = row.Cells(col.ColumnName).Value
-                If Not value Is Nothing Then newRow(col.ColumnName) = value
-            Next
-            newRow(_gsmColumnIndex) = gsm
-            table.Rows.Add(newRow)
+                    Dim newRow As DataRow = table.NewRow()
+                    For Each col As DataColumn In table.Columns
+                        Dim value As Object = row.Cells(col.ColumnName).Value
+                        If Not value Is Nothing Then newRow(col.ColumnName) = value
+                    Next
+                    newRow(_gsmColumnIndex) = gsm
+                    table.Rows.Add(newRow)
+                End If
+            End If
         Next
 
         ugRecipients.DataSource = Nothing
@@ -125,7 +130,7 @@ Public Class ucComplexRecipients
         RaiseEvent RowCountChanged(Me, RecipientCount)
     End Sub
 
-    Private Sub Recipients_DragOver(ByVal sender As Object, ByVal e As DragEventArgs) Handles Me.DragOver, ugRecipients.DragOver
+    Private Sub Recipients_DragOver(ByVal sender As Object, ByVal e As DragEventArgs) Handles MyBase.DragOver, ugRecipients.DragOver
         If e.Data.GetDataPresent(GetType(DragDropContainer)) Then
             e.Effect = DragDropEffects.Copy
         Else
@@ -133,7 +138,7 @@ Public Class ucComplexRecipients
         End If
     End Sub
 
-    Private Sub Recipients_DragDrop(ByVal sender As Object, ByVal e As DragEventArgs) Handles Me.DragDrop, ugRecipients.DragDrop
+    Private Sub Recipients_DragDrop(ByVal sender As Object, ByVal e As DragEventArgs) Handles MyBase.DragDrop, ugRecipients.DragDrop
         If e.Data.GetDataPresent(GetType(DragDropContainer)) Then
             AddData(CType(e.Data.GetData(GetType(DragDropContainer)), DragDropContainer))
         End If

@@ -123,7 +123,9 @@ Public Class ucSMSSend
     ''' Inserts text at the caret of the message text.
     ''' </summary>
     Public Sub AddText(ByVal text As String)
-        Dim box As TextBoxBase = TryCast(CObj(txtText), TextBoxBase)
+        Dim editor As Object = txtText
+        Dim box As TextBoxBase = Nothing
+        If TypeOf editor Is TextBoxBase Then box = CType(editor, TextBoxBase)
         If box Is Nothing Then
             txtText.Text = txtText.Text & text
         Else

@@ -69,30 +69,32 @@ Public Class ucSentItemsBase
         _settingUp = False
 
         For Each grid As UltraGrid In GetOptionGrids()
-            If grid Is Nothing Then Continue For
-            Dim filtering As DefaultableBoolean = DefaultableBoolean.False
-            If Properties.Container.ShowSentItemsFilter Then filtering = DefaultableBoolean.True
-            ' The layout's setting too: the advanced archive's designer switches filtering on there.
-            grid.DisplayLayout.Override.AllowRowFiltering = filtering
-            Dim hasIsNew As Boolean = False
-            With grid.DisplayLayout.Bands(0)
-                .Override.AllowRowFiltering = filtering
-                For Each col As UltraGridColumn In .Columns.All
-                    If String.Compare(col.Key, "price", True) = 0 OrElse String.Compare(col.Key, "total_price", True) = 0 Then
-                        col.Hidden = Not Properties.Container.ShowPrice
-                    End If
-                    If String.Compare(col.Key, "IS_NEW", True) = 0 Then hasIsNew = True
-                Next
-            End With
-            If Not hasIsNew Then Continue For
+            If Not grid Is Nothing Then
+                Dim filtering As DefaultableBoolean = DefaultableBoolean.False
+                If Properties.Container.ShowSentItemsFilter Then filtering = DefaultableBoolean.True
+                ' The layout's setting too: the advanced archive's designer switches filtering on there.
+                grid.DisplayLayout.Override.AllowRowFiltering = filtering
+                Dim hasIsNew As Boolean = False
+                With grid.DisplayLayout.Bands(0)
+                    .Override.AllowRowFiltering = filtering
+                    For Each col As UltraGridColumn In .Columns.All
+                        If String.Compare(col.Key, "price", True) = 0 OrElse String.Compare(col.Key, "total_price", True) = 0 Then
+                            col.Hidden = Not Properties.Container.ShowPrice
+                        End If
+                        If String.Compare(col.Key, "IS_NEW", True) = 0 Then hasIsNew = True
+                    Next
+                End With
 
-            If Not _hookedGrids.Contains(grid) Then
-                AddHandler grid.InitializeRow, AddressOf OnInitializeRow
-                _hookedGrids.Add(grid)
+                If hasIsNew Then
+                    If Not _hookedGrids.Contains(grid) Then
+                        AddHandler grid.InitializeRow, AddressOf OnInitializeRow
+                        _hookedGrids.Add(grid)
+                    End If
+                    For Each row As UltraGridRow In grid.Rows
+                        ShowBold(row)
+                    Next
+                End If
             End If
-            For Each row As UltraGridRow In grid.Rows
-                ShowBold(row)
-            Next
         Next
     End Sub
 
@@ -116,7 +118,7 @@ Public Class ucSentItemsBase
     ''' <summary>
     ''' The archive shown again after the other one switched the kind shows the current kind.
     ''' </summary>
-    Private Sub OnVisibleChanged(ByVal sender As Object, ByVal e As EventArgs) Handles Me.VisibleChanged
+    Private Sub OnVisibleChanged(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.VisibleChanged
         _settingUp = True
         chkAdvanced.Checked = Properties.Container.AdvancedArchive
         _settingUp = False

@@ -79,7 +79,9 @@ Public Class ucSimpleRecipients
         Dim msg As CBO_Message = Nothing
         RaiseEvent MessageIdNeeded(msg, True)
         If msg Is Nothing Then Return
-        DataModule.AddRecipient(Nothing, msg.Id, If(contact Is Nothing, 0, contact.Id), 0, gsm)
+        Dim contactId As Integer = 0
+        If Not contact Is Nothing Then contactId = contact.Id
+        DataModule.AddRecipient(Nothing, msg.Id, contactId, 0, gsm)
         _numbers.PushValue(typed)
         _numbers.FillCombo(cmbGsm)
         cmbGsm.Text = ""
@@ -103,7 +105,7 @@ Public Class ucSimpleRecipients
         Reload()
     End Sub
 
-    Private Sub Recipients_DragOver(ByVal sender As Object, ByVal e As DragEventArgs) Handles Me.DragOver, ugRecipients.DragOver
+    Private Sub Recipients_DragOver(ByVal sender As Object, ByVal e As DragEventArgs) Handles MyBase.DragOver, ugRecipients.DragOver
         If e.Data.GetDataPresent(GetType(ContactDragContainer)) Or e.Data.GetDataPresent(GetType(GroupDragContainer)) Then
             e.Effect = DragDropEffects.Copy
         Else
@@ -114,7 +116,7 @@ Public Class ucSimpleRecipients
     ''' <summary>
     ''' A message is made first when none is being composed.
     ''' </summary>
-    Private Sub Recipients_DragDrop(ByVal sender As Object, ByVal e As DragEventArgs) Handles Me.DragDrop, ugRecipients.DragDrop
+    Private Sub Recipients_DragDrop(ByVal sender As Object, ByVal e As DragEventArgs) Handles MyBase.DragDrop, ugRecipients.DragDrop
         Dim msg As CBO_Message = Nothing
         RaiseEvent MessageIdNeeded(msg, True)
         If msg Is Nothing Then Return

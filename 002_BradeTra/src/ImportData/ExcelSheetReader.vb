@@ -26,11 +26,16 @@ Namespace ImportData
         ''' </summary>
         Public Shared Function ListSheets(ByVal path As String) As ArrayList
             Dim sheets As New ArrayList
-            Using reader As IExcelDataReader = Open(path)
-                Do
+            Dim reader As IExcelDataReader = Open(path)
+            Try
+                Dim more As Boolean = True
+                Do While more
                     sheets.Add(TableName(reader.Name))
-                Loop While reader.NextResult()
-            End Using
+                    more = reader.NextResult()
+                Loop
+            Finally
+                reader.Dispose()
+            End Try
             Return sheets
         End Function
 
@@ -43,7 +48,8 @@ Namespace ImportData
             Dim result As New DataTable("SourceData")
             Dim first As Boolean = True
 
-            Using reader As IExcelDataReader = Open(path)
+            Dim reader As IExcelDataReader = Open(path)
+            Try
                 While TableName(reader.Name) <> table
                     If Not reader.NextResult() Then
                         Throw New ArgumentException("The sheet '" & table & "' does not exist.")
@@ -69,7 +75,9 @@ Namespace ImportData
                     End If
                     first = False
                 End While
-            End Using
+            Finally
+                reader.Dispose()
+            End Try
 
             result.AcceptChanges()
             Return result

@@ -287,7 +287,9 @@ Public Class Communicator
     ''' </summary>
     Private Sub ReceiveFeed()
         If Not GoOn() Then Return
-        Dim feed As rssFeed = TryCast(ReceiveContents(GetAuthentication(New wsRequestAuthentication), CommunicationType.ReceiveIncoming), rssFeed)
+        Dim answer As wsResponseBase = ReceiveContents(GetAuthentication(New wsRequestAuthentication), CommunicationType.ReceiveIncoming)
+        Dim feed As rssFeed = Nothing
+        If TypeOf answer Is rssFeed Then feed = CType(answer, rssFeed)
         If Not Answered(feed) OrElse feed.Items Is Nothing Then Return
 
         Dim bySign As Hashtable = Nothing
@@ -345,7 +347,9 @@ Public Class Communicator
     ''' </summary>
     Private Sub DownloadRoutes()
         If Not GoOn() Then Return
-        Dim resp As wsRoutesResponse = TryCast(ReceiveContents(GetAuthentication(New wsRequestAuthentication), CommunicationType.DownloadRoutes), wsRoutesResponse)
+        Dim answer As wsResponseBase = ReceiveContents(GetAuthentication(New wsRequestAuthentication), CommunicationType.DownloadRoutes)
+        Dim resp As wsRoutesResponse = Nothing
+        If TypeOf answer Is wsRoutesResponse Then resp = CType(answer, wsRoutesResponse)
         If Not Answered(resp) Then Return
         For Each old As CBO_Route In _provider.GetAllRoutes()
             _provider.DeleteRoute(old)

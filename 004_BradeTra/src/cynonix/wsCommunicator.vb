@@ -57,7 +57,7 @@ End Class
 Public Class wsRequest
     Inherits wsRequestAuthentication
     Public ProcessMethod As ProcessMethodType
-    Public Contents() As content
+    Public Contents As content()
 End Class
 
 ''' <summary>
@@ -67,7 +67,7 @@ End Class
 Public Class content
     Public Sender As String
     Public Text As String
-    Public Destinations() As destination
+    Public Destinations As destination()
     Public DataCoding As DataCodingType
     Public MessageType As MessageTypes
     Public Flash As Boolean
@@ -105,7 +105,7 @@ End Class
 <XmlType([Namespace]:=wsCommunicator.ServiceNamespace)> _
 Public Class wsResponse
     Inherits wsResponseBase
-    Public Results() As destinationResult
+    Public Results As destinationResult()
 End Class
 
 ''' <summary>
@@ -124,7 +124,7 @@ End Class
 <XmlType([Namespace]:=wsCommunicator.ServiceNamespace)> _
 Public Class rssFeed
     Inherits wsResponseBase
-    Public Items() As rssItem
+    Public Items As rssItem()
 End Class
 
 ''' <summary>
@@ -142,7 +142,7 @@ End Class
 <XmlType([Namespace]:=wsCommunicator.ServiceNamespace)> _
 Public Class wsRoutesResponse
     Inherits wsResponseBase
-    Public Routes() As route
+    Public Routes As route()
 End Class
 
 <XmlType([Namespace]:=wsCommunicator.ServiceNamespace)> _
