@@ -204,7 +204,7 @@ Public Class Scenarios
 															 Dim sheets As UltraGrid = CType(stepControl.Controls.Find("dgWorkSheet", True)(0), UltraGrid)
 															 sheets.ActiveRow = sheets.Rows.Cast(Of UltraGridRow)().First(Function(r) CStr(r.Cells(0).Value) = "Kontakti$")
 														 ElseIf TypeOf stepControl Is ImportData.ucManageData Then
-															 For Each pair As String() In {New String() {"comboName1", "Ime"}, New String() {"comboSurname1", "Prezime"}, New String() {"comboPhone1", "GSM"}}
+															 For Each pair As String() In {New String() {"comboName1", "Ime"}, New String() {"comboSurname1", "Prezime"}, New String() {"comboPhone1", "GSM"}, New String() {"comboBirthdate1", "Datum"}, New String() {"comboSex1", "Spol"}, New String() {"comboDescription1", "Opis"}}
 																 Dim combo As Infragistics.Win.UltraWinEditors.UltraComboEditor = CType(stepControl.Controls.Find(pair(0), True)(0), Infragistics.Win.UltraWinEditors.UltraComboEditor)
 																 combo.SelectedIndex = Enumerable.Range(0, combo.Items.Count).First(Function(i) combo.Items(i).DisplayText = pair(1))
 															 Next
@@ -229,6 +229,11 @@ Public Class Scenarios
 		Assert.Equal(2, Members("Uvoz"))
 		Book.GroupsTree1.tree.SelectedNode = GroupNode("Uvoz")
 		Assert.Equal({"Ana", "Marko"}, Names().OrderBy(Function(n) n).ToArray())
+		' The other mapped columns are stored with the contact.
+		Dim ana As CBO_Contact = DataModule.provider.GetContactByName("Ana")
+		Assert.Equal(New DateTime(1980, 5, 17), ana.Dateofbirth)
+		Assert.Equal(2, ana.Sex)
+		Assert.Equal("prijateljica", ana.Description)
 	End Sub
 
 	''' <summary>

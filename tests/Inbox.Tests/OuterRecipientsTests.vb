@@ -55,6 +55,8 @@ Public Class OuterRecipientsTests
 		' The sheet's columns stay, for the placeholders, with their values.
 		Assert.Equal(Table.Columns.IndexOf("GSM"), recipients.GSMColumnIndex)
 		Assert.Equal(New DateTime(1980, 5, 17), Table.Rows(1)("Datum"))
+		' The file joins the recent list once a sheet has loaded.
+		Assert.Equal(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "contacts.xls"), Properties.LoadKey("MRUExcelOuter0"))
 
 		' A recipient deleted from the list, without a prompt.
 		recipients.RecipientsGrid.Rows(0).Selected = True

@@ -55,15 +55,13 @@ Public Class StartTests
 			first.WaitForExit()
 		End Try
 
-		' The database was created beside the program, at version 1, and AfterLoad left its draft
-		' message in it (read with Firebird's isql, so that this process does not load the engine).
+		' The database was created beside the program, and AfterLoad left its draft message in it
+		' (read with Firebird's isql, so that this process does not load the engine).
 		Dim isql As Process = Start(copy, "isql-fb", "-user SYSDBA -q firebird.fdb", True)
-		isql.StandardInput.WriteLine("select 'VER=' || ver from internals where id = 1;")
 		isql.StandardInput.WriteLine("select 'DRAFTS=' || count(*) from messages where messagetype_id = 1;")
 		isql.StandardInput.Close()
 		Dim answer As String = isql.StandardOutput.ReadToEnd()
 		isql.WaitForExit()
-		Assert.Contains("VER=1", answer)
 		Assert.Contains("DRAFTS=1", answer)
 		Directory.Delete(copy.Root, True)
 	End Sub

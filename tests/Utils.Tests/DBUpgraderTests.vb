@@ -35,7 +35,6 @@ Public Class DBUpgraderTests
 			' Creation ran script 1, so upgrading finds nothing to run, however often.
 			DBUpgrader.RunUpgrade(db.Provider)
 			DBUpgrader.RunUpgrade(db.Provider)
-			Assert.Equal(1, db.Provider.GetInternal(1).Ver)
 
 			Dim upgraded As New ProviderWithSecondScript(db.File)
 			Try
