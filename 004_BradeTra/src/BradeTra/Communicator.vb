@@ -151,7 +151,7 @@ Public Class Communicator
             Dns.GetHostAddresses(address.Host)
             Return True
         Catch ex As Exception
-            logger.Warn(ex.Message)
+            logger.Error(ex)
             Return False
         End Try
     End Function
