@@ -56,10 +56,9 @@ Public Class SentItems
         ReloadNeeded = False
 
         For Each row As UltraGridRow In ugMessages.Rows
-            If CInt(row.Cells("ID").Value) = activeId Then
-                ugMessages.ActiveRow = row
-                Exit For
-            End If
+            ' A message with no recipients left is not listed (see frmMain's OnDecreaseMessageCount).
+            row.Hidden = CInt(row.Cells("recipient_count").Value) = 0
+            If CInt(row.Cells("ID").Value) = activeId Then ugMessages.ActiveRow = row
         Next
         ShowCount()
         loadDetails()
@@ -75,8 +74,15 @@ Public Class SentItems
         Return ugMessages.ActiveRow
     End Function
 
-    Private Sub ShowCount()
-        Me.lblCount.Text = CStr(ugMessages.Rows.Count)
+    ''' <summary>
+    ''' Shows the number of messages listed, hidden ones left out.
+    ''' </summary>
+    Public Sub ShowCount()
+        Dim count As Integer = 0
+        For Each row As UltraGridRow In ugMessages.Rows
+            If Not row.Hidden Then count = count + 1
+        Next
+        Me.lblCount.Text = CStr(count)
     End Sub
 
     ''' <summary>
@@ -160,6 +166,8 @@ Public Class SentItems
         Dim header As UltraGridRow = CurrentHeaderRow()
         If Not header Is Nothing Then
             header.Cells("recipient_count").Value = CInt(header.Cells("recipient_count").Value) - e.Rows.Length
+            header.Hidden = CInt(header.Cells("recipient_count").Value) = 0
+            ShowCount()
         End If
         RaiseEvent MessageDeleted(Me)
     End Sub

@@ -446,6 +446,7 @@ Public Class frmMain
                 End While
 
             End If
+            Me.SimpleSentItems.ShowCount()
         End If
     End Sub
 

@@ -37,12 +37,29 @@ Public Class ucIncomingMessages
             .Columns("ID").Hidden = True
             .Columns("MESSAGE_ID").Hidden = True
             .Columns("IS_NEW").Hidden = True
+            .Columns("DATE_RECEIVED").Format = "dd.MM.yyyy HH:mm:ss"
+        End With
+        ShowCaptions()
+    End Sub
+
+    Private Sub ShowCaptions()
+        With ugIncoming.DisplayLayout.Bands(0)
             .Columns("SENDER").Header.Caption = Translator.GetExternalString("incoming_sender", "Pošiljatelj")
             .Columns("SENDER_NAME").Header.Caption = Translator.GetExternalString("incoming_sender_name", "Kontakt")
             .Columns("MESSAGE_TEXT").Header.Caption = Translator.GetExternalString("incoming_text", "Tekst poruke")
             .Columns("DATE_RECEIVED").Header.Caption = Translator.GetExternalString("incoming_date", "Primljeno")
-            .Columns("DATE_RECEIVED").Format = "dd.MM.yyyy HH:mm:ss"
         End With
+    End Sub
+
+    ''' <summary>
+    ''' The headers, once the messages were read, and the "(no group)" entry take the language now
+    ''' chosen.
+    ''' </summary>
+    Public Overrides Sub TranslateInternals()
+        If Not ugIncoming.DataSource Is Nothing Then ShowCaptions()
+        If cmbGroups.Items.Count > 0 Then
+            cmbGroups.Items(0).DisplayText = Translator.GetExternalString("no_group", "(bez grupe)")
+        End If
     End Sub
 
     ''' <summary>

@@ -363,7 +363,7 @@ namespace Infragistics.Win.UltraWinGrid
 				if (base.Columns.Count > 0)
 					base.RowCount = _rows.Count;
 				for (int i = 0; i < _rows.Count && i < base.RowCount; i++)
-					if (_rows[i].Hidden)
+					if (_rows[i].Hidden || IsFilteredOut(_rows[i]))
 						base.Rows[i].Visible = false;
 				// The active row gets the current cell here (ActiveRow's setter leaves the view alone while
 				// syncing); the selection comes after, as a current cell selects its row.
@@ -389,7 +389,7 @@ namespace Infragistics.Win.UltraWinGrid
 		internal void ApplyHidden(UltraGridRow row)
 		{
 			if (!InvokeRequired && row.Index >= 0 && row.Index < base.RowCount && base.Rows.Count == _rows.Count)
-				RunSyncing(() => base.Rows[row.Index].Visible = !row.Hidden);
+				RunSyncing(() => base.Rows[row.Index].Visible = !row.Hidden && !IsFilteredOut(row));
 		}
 
 		internal void OnSelectionChangedByCode()
@@ -854,7 +854,7 @@ namespace Infragistics.Win.UltraWinGrid
 
 		public int Count { get { return List.Count; } }
 
-		public int FilteredInRowCount { get { return List.FindAll(r => !r.Hidden).Count; } }
+		public int FilteredInRowCount { get { return List.FindAll(r => !_grid.IsFilteredOut(r)).Count; } }
 
 		public object[] All { get { return List.ToArray(); } }
 

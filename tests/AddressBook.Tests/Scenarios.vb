@@ -26,7 +26,7 @@ Public Class Scenarios
 	End Function
 
 	Private Shared Function Names() As String()
-		Return Grid.Rows.Cast(Of UltraGridRow)().Where(Function(r) Not r.Hidden).Select(Function(r) CStr(r.Cells("NAME").Value)).ToArray()
+		Return Grid.Rows.Cast(Of UltraGridRow)().Where(Function(r) Not r.Hidden And Not r.IsFilteredOut).Select(Function(r) CStr(r.Cells("NAME").Value)).ToArray()
 	End Function
 
 	Private Shared Function Row(ByVal name As String) As UltraGridRow

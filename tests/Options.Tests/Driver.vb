@@ -49,6 +49,17 @@ Public Module Driver
 	''' downloads the routes, switches routing on and chooses the default route.
 	''' </summary>
 	Public Sub MainWindow()
+		' The incoming messages, shown (none yet) before the language changes, take the new one.
+		Form.tabControl.Tabs("inbox").Selected = True
+		InOptions(Sub(dialog)
+					  With dialog.UcOptions1.cmbLanguage
+						  .SelectedIndex = .Items.Cast(Of Infragistics.Win.ValueListItem)().ToList().FindIndex(Function(i) CInt(i.DataValue) = DictionaryLanguageEnum.LANGUAGE_HR)
+					  End With
+					  dialog.btnCommit.PerformClick()
+				  End Sub)
+		Assert.Equal("Pošiljatelj", Form.UcIncomingMessages1.ugIncoming.DisplayLayout.Bands(0).Columns("SENDER").Header.Caption)
+		Assert.Equal("(bez grupe)", Form.UcIncomingMessages1.cmbGroups.Items(0).DisplayText)
+
 		InOptions(Sub(dialog)
 					  With dialog.UcOptions1
 						  .tabOptions.Tabs("connection").Selected = True

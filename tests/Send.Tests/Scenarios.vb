@@ -299,14 +299,39 @@ Public Class Scenarios
 		filter.Text = ""
 		Assert.Equal("2 / 2", advanced.lblCount.Text)
 
-		' Switched back, the simple archive shows the kind in use; a message deleted there leaves the
-		' count of the rest.
+		' The records left deleted: the message has no recipients, so the simple archive, switched
+		' back to, leaves it out of its list and count, also once it reads the messages again after
+		' the next send.
+		For Each r As UltraGridRow In advanced.ugSent.Rows
+			r.Selected = True
+		Next
+		advanced.utMan.PerformToolClick(advanced.utMan.Tools("delete"))
+		Application.DoEvents()
+		Assert.Equal("0 / 0", advanced.lblCount.Text)
 		advanced.chkAdvanced.Checked = False
 		Assert.True(Form.tabControl.Tabs("simpleSent").Selected)
 		Assert.False(simple.chkAdvanced.Checked)
-		simple.ugMessages.Rows(0).Selected = True
+		Assert.True(simple.ugMessages.Rows(0).Hidden)
+		Assert.Equal("0", simple.lblCount.Text)
+		Compose("Bye", {"Ana"}, {})
+		WaitForExchange()
+		Compose("Again", {"Ivo"}, {})
+		WaitForExchange()
+		Assert.Equal({True, False, False}, simple.ugMessages.Rows.Cast(Of UltraGridRow)().Select(Function(r) r.Hidden))
+		Assert.Equal("2", simple.lblCount.Text)
+
+		' So does a message whose only recipient is deleted here; a message deleted here leaves the
+		' count of the rest.
+		simple.ugMessages.Selected.Rows.Clear()
+		simple.ugMessages.Rows(1).Selected = True
+		simple.ugDetails.Rows(0).Selected = True
+		Raise(simple.ugDetails, "OnKeyDown", New KeyEventArgs(Keys.Delete))
+		Assert.True(simple.ugMessages.Rows(1).Hidden)
+		Assert.Equal("1", simple.lblCount.Text)
+		simple.ugMessages.Selected.Rows.Clear()
+		simple.ugMessages.Rows(2).Selected = True
 		Raise(simple.ugMessages, "OnKeyDown", New KeyEventArgs(Keys.Delete))
-		Assert.Equal(0, simple.ugMessages.Rows.Count)
+		Assert.Equal(2, simple.ugMessages.Rows.Count)
 		Assert.Equal("0", simple.lblCount.Text)
 	End Sub
 

@@ -1,8 +1,9 @@
 // Plain stand-in for the Infragistics control library (namespace Infragistics.Win.UltraWinGrid):
 // the row filter that Override.AllowRowFiltering (of the layout or of band 0) switches on. A text
 // box sits under the header of each visible column; a row whose cell text does not contain a box's
-// text (case ignored) is hidden, and AfterRowFilterChanged is raised. Rows the source loads again
-// are filtered again; switching the option off, or ColumnFilters.ClearAllFilters, shows them again.
+// text (case ignored) is filtered out of view, and AfterRowFilterChanged is raised. Rows the source
+// loads again are filtered again; switching the option off, or ColumnFilters.ClearAllFilters, shows
+// them again.
 using System;
 using System.Collections.Generic;
 using System.Drawing;
@@ -126,15 +127,26 @@ namespace Infragistics.Win.UltraWinGrid
 						break;
 					}
 				}
-			if (!pass && !row.Hidden)
+			if (!pass && _filteredOut.Add(row))
 			{
 				if (CurrentCell != null && CurrentCell.RowIndex == row.Index)
 					CurrentCell = null;
-				_filteredOut.Add(row);
-				row.Hidden = true;
+				ApplyHidden(row);
 			}
 			else if (pass && _filteredOut.Remove(row))
-				row.Hidden = false;
+				ApplyHidden(row);
 		}
+
+		/// <summary>As in the library, a row filtered out keeps its Hidden setting: it shows when it is
+		/// neither hidden nor filtered out.</summary>
+		internal bool IsFilteredOut(UltraGridRow row)
+		{
+			return _filteredOut.Contains(row);
+		}
+	}
+
+	public partial class UltraGridRow
+	{
+		public bool IsFilteredOut { get { return Grid.IsFilteredOut(this); } }
 	}
 }
