@@ -23,6 +23,15 @@ Public Module Driver
 	End Function
 
 	''' <summary>
+	''' Chooses the language in the options' language list.
+	''' </summary>
+	Friend Sub ChooseLanguage(ByVal options As ucOptions, ByVal language As DictionaryLanguageEnum)
+		With options.cmbLanguage
+			.SelectedIndex = .Items.Cast(Of Infragistics.Win.ValueListItem)().ToList().FindIndex(Function(i) CInt(i.DataValue) = language)
+		End With
+	End Sub
+
+	''' <summary>
 	''' Opens the options from the main window's toolbar and, once the dialog shows, works in it.
 	''' </summary>
 	Private Sub InOptions(ByVal work As Action(Of frmOptions))
@@ -52,9 +61,7 @@ Public Module Driver
 		' The incoming messages, shown (none yet) before the language changes, take the new one.
 		Form.tabControl.Tabs("inbox").Selected = True
 		InOptions(Sub(dialog)
-					  With dialog.UcOptions1.cmbLanguage
-						  .SelectedIndex = .Items.Cast(Of Infragistics.Win.ValueListItem)().ToList().FindIndex(Function(i) CInt(i.DataValue) = DictionaryLanguageEnum.LANGUAGE_HR)
-					  End With
+					  ChooseLanguage(dialog.UcOptions1, DictionaryLanguageEnum.LANGUAGE_HR)
 					  dialog.btnCommit.PerformClick()
 				  End Sub)
 		Assert.Equal("Pošiljatelj", Form.UcIncomingMessages1.ugIncoming.DisplayLayout.Bands(0).Columns("SENDER").Header.Caption)
@@ -66,7 +73,7 @@ Public Module Driver
 						  .txtUsername.Text = "demo"
 						  .txtPassword.Text = "demo"
 						  .chkSecure.Checked = False
-						  .cmbLanguage.SelectedIndex = .cmbLanguage.Items.Cast(Of Infragistics.Win.ValueListItem)().ToList().FindIndex(Function(i) CInt(i.DataValue) = DictionaryLanguageEnum.LANGUAGE_EN)
+						  ChooseLanguage(dialog.UcOptions1, DictionaryLanguageEnum.LANGUAGE_EN)
 					  End With
 					  dialog.btnCommit.PerformClick()
 				  End Sub)

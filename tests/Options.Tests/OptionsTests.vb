@@ -178,9 +178,7 @@ Public Class OptionsTests
 		Dim f As frmOptions = Open()
 		Assert.Equal("Opcije", f.Text)
 		Assert.Equal("Općenito", f.UcOptions1.tabOptions.Tabs("general").Text)
-		With f.UcOptions1.cmbLanguage
-			.SelectedIndex = .Items.Cast(Of Infragistics.Win.ValueListItem)().ToList().FindIndex(Function(i) CInt(i.DataValue) = DictionaryLanguageEnum.LANGUAGE_EN)
-		End With
+		ChooseLanguage(f.UcOptions1, DictionaryLanguageEnum.LANGUAGE_EN)
 		f.btnCommit.PerformClick()
 		f.Close()
 		Assert.Equal("0", Properties.LoadKey("Language"))
