@@ -415,6 +415,12 @@ namespace Infragistics.Win.UltraWinGrid
 				_rows[e.RowIndex].Cells[e.ColumnIndex].Value = e.Value;
 		}
 
+		protected override void Dispose(bool disposing)
+		{
+			_syncing = true; // a grid being disposed raises no selection events (Mono's grid clears its selection here)
+			base.Dispose(disposing);
+		}
+
 		protected override void OnSelectionChanged(EventArgs e)
 		{
 			base.OnSelectionChanged(e);

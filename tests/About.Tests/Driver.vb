@@ -106,7 +106,8 @@ Public Class Scenarios
 
 	''' <summary>
 	''' A support viewer listens on this machine. An address elsewhere is refused; a session to the
-	''' viewer is stopped with the button, and another one by leaving the program.
+	''' viewer is stopped with the button, and another one by leaving the program (with a sent message
+	''' chosen).
 	''' </summary>
 	Public Shared Sub RemoteSupport()
 		Dim viewer As New TcpListener(IPAddress.Loopback, 0)
@@ -145,7 +146,20 @@ Public Class Scenarios
 								a.ubOk.PerformClick()
 							End Sub)
 		Tool("menuAbout")
+		' The program is left with a sent message chosen in the archive; it closes with no exception.
+		Dim sent As New CBO_Message(0, MessageTypes.SentMessage, Date.Now, "Shop", "Hi", Date.Now, 0, 0, Nothing, 0)
+		provider.AddMessage(sent)
+		provider.AddSentmessage(New CBO_Sentmessage(0, sent.Id, "Hi", "385911111111", Date.Now, 0, MessageStatuses.Delivered, Nothing, Nothing, 0, 0, 0, Nothing, 0, Nothing, 0))
+		Form.simpleSentItems.ReloadNeeded = True
+		Form.tabControl.Tabs("simpleSent").Selected = True
+		Dim archive As Infragistics.Win.UltraWinGrid.UltraGrid = Form.simpleSentItems.ugMessages
+		archive.ActiveRow = archive.Rows(0)
+		archive.Rows(0).Selected = True
+		WaitFor(Function() CType(archive, DataGridView).SelectedRows.Count = 1, "the message shown chosen")
+		Dim before As Integer = Messages.Count
 		Tool("menuExit")
+		Assert.DoesNotContain(Messages.Skip(before), Function(m) m.StartsWith("exception:"))
+		Assert.True(Form.IsDisposed)
 		seen.Add(screen())
 		viewer.Stop()
 
