@@ -292,6 +292,7 @@ namespace Infragistics.Win.AppStyling.Runtime
 
 			this.ApplicationStyleLibrary.CopyResource(resourceSettings.Name);
 			this.RoleExplorer.RefreshResources(true);
+			this.BumpResourcesListVersion();
 			this.SetIsDirty(true);
 		}
 
@@ -321,6 +322,8 @@ namespace Infragistics.Win.AppStyling.Runtime
 			}
 
 			this.RoleExplorer.RefreshResources();
+			this.BumpResourcesListVersion();
+			this.SetIsDirty(true);
 
 			// Promoting changes the state's own values, so the property editor is refreshed by
 			// force.

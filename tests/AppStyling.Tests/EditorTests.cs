@@ -220,6 +220,7 @@ namespace AppStyling.Tests
 				using (Editor e = new Editor(Files.Write(Editor.BlueLibrary)))
 				{
 					e.SetBackColor("Button", Color.Red);
+					Assert.True(e.Support.SaveStyleLibraryAs(Path.Combine(Path.GetTempPath(), Guid.NewGuid() + ".isl")));
 					StateEditorSegmentResources segment = e.StateEditor.SegmentResources;
 					Ui.WhenDialog<CreateResourceFromStateDialog>(d =>
 					{
@@ -234,6 +235,7 @@ namespace AppStyling.Tests
 					Assert.Same(resource, state.Resources["Alert"]);
 					Assert.True(state.Appearance.BackColor.IsEmpty);
 					Assert.Equal(1, Ui.Get<UltraListView>(segment, "lvResources").Items.Count);
+					Assert.True(e.Support.IsDirty);
 				}
 			});
 		}
