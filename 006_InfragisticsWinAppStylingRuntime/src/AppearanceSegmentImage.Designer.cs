@@ -299,8 +299,8 @@ namespace Infragistics.Win.AppStyling.Runtime
 		{
 			base.ResetUI();
 
-			this.eddHAlign.Value = VAlign.Default;
-			this.eddVAlign.Value = HAlign.Default;
+			this.eddHAlign.Value = HAlign.Default;
+			this.eddVAlign.Value = VAlign.Default;
 			this.eddImage.Value = ImageType.None;
 			this.eddAlpha.Value = Alpha.Default;
 		}
