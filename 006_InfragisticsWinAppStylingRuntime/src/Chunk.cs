@@ -421,9 +421,9 @@ namespace Infragistics.Win.AppStyling.Runtime
 		{
 			this.Visible = this.Hidden == false;
 
-			// Applies the cached visibility; this assumes a control has been assigned by the time
-			// the handle is created.
-			this.control.Visible = this.controlVisible;
+			// Applies the cached visibility when a control has been assigned.
+			if (this.control != null)
+				this.control.Visible = this.controlVisible;
 
 			base.OnHandleCreated (e);
 		}
@@ -453,9 +453,9 @@ namespace Infragistics.Win.AppStyling.Runtime
 				g.ExpansionIndicator = Infragistics.Win.Misc.GroupBoxExpansionIndicator.None;
 			}
 
-			// The chunk takes the group box's new width; the container's SizeChanged handler then
-			// lays out again.
-			this.Width = this.ultraExpandableGroupBox1.Width;
+			// The group box fills the chunk, so the chunk takes the width the box needs: its header
+			// alone when collapsed. The container's SizeChanged handler then lays out again.
+			this.Width = g.Expanded ? this.GetPreferredSize().Width : this.MinWidth;
 		}
 	}
 }
