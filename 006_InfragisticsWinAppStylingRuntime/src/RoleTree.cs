@@ -1635,7 +1635,7 @@ namespace Infragistics.Win.AppStyling.Runtime
         }
 
         /// <summary>
-        /// Only the top level nodes are visited here. There is no recursion into node.Nodes.
+        /// Every node is visited, and each node's children are visited after the node itself.
         /// </summary>
         private void UpdateReferences(TreeNodesCollection nodes)
         {
@@ -1673,6 +1673,7 @@ namespace Infragistics.Win.AppStyling.Runtime
                 {
                     this.selectedObject = node.Tag;
                 }
+                UpdateReferences(node.Nodes);
             }
         }
 
