@@ -392,6 +392,7 @@ namespace Infragistics.Win.AppStyling.Runtime
 
 			this.AppStylistSupport.MoveResourceInState(this.State, resourceSetting, up);
 			this.RefreshResourceList();
+			this.OnRolePropertyChanged(this.State, "Resources");
 		}
 
 		private void PopulateResourcesMenu()
