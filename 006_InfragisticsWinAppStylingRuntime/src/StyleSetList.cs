@@ -87,6 +87,7 @@ namespace Infragistics.Win.AppStyling.Runtime
 			this.treStyleSets.TabIndex = 0;
             this.treStyleSets.KeyPress += new KeyPressEventHandler(treStyleSets_KeyPress);
             this.treStyleSets.MouseUp += new MouseEventHandler(treStyleSets_MouseUp);
+            this.treStyleSets.BeforeDelete += new Infragistics.Win.UltraWinTree.BeforeNodeDeleteChangedEventHandler(treStyleSets_BeforeDelete);
 			// 
 			// imageList1
 			// 
@@ -486,6 +487,18 @@ namespace Infragistics.Win.AppStyling.Runtime
             this.TreeNodeSelected(node);
         } 
         #endregion treStyleSets_MouseUp
+
+        #region treStyleSets_BeforeDelete
+        private void treStyleSets_BeforeDelete(object sender, Infragistics.Win.UltraWinTree.BeforeNodesDeletedEventArgs e)
+        {
+            // The Delete key removes the node's set as the Remove button does: DeleteStyleSet asks
+            // first, removes it from the library and rebuilds the tree, so the tree's own delete is
+            // cancelled.
+            this.SelectedStyleSet = e.Nodes[0].Tag as StyleSetSettings;
+            e.Cancel = true;
+            this.DeleteStyleSet();
+        }
+        #endregion treStyleSets_BeforeDelete
 
         #region StyleSetList_Enter
         private void StyleSetList_Enter(object sender, EventArgs e)

@@ -179,6 +179,32 @@ namespace AppStyling.Tests
 		}
 
 		[Fact]
+		public void StyleSetIsRemovedFromTheLibraryWithTheDeleteKey()
+		{
+			Ui.Run(() =>
+			{
+				using (Editor e = new Editor(Files.Write(Editor.BlueLibrary.Replace("</styleLibrary>", "<styleSet name=\"Red\" /></styleLibrary>"))))
+				{
+					Ui.WhenDialog<StyleSetManagerDialog>(d =>
+					{
+						UltraTree tree = Ui.Get<UltraTree>(Ui.Get<StyleSetList>(d, "StyleSetList"), "treStyleSets");
+						tree.Nodes[1].Selected = true;
+						d.BeginInvoke((Action)(() =>
+						{
+							tree.PerformAction(UltraTreeAction.DeleteSelectedNodes, false, false);
+							Ui.Get<UltraButton>(d, "btnOK").PerformClick();
+						}));
+					});
+					Ui.AnswerMessageBox(DialogResult.Yes);
+					Editor.ClickTool(e.Support.StyleSetListDropDown, "Manage StyleSets");
+
+					Assert.False(e.Support.ApplicationStyleLibrary.StyleSets.Exists("Red"));
+					Assert.True(e.Support.IsDirty);
+				}
+			});
+		}
+
+		[Fact]
 		public void RolesAreFilteredByComponent()
 		{
 			Ui.Run(() =>
