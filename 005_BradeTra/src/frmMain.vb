@@ -553,11 +553,11 @@ Public Class frmMain
         End If
 
         If Not messageRows Is Nothing Then
-            Dim success As Boolean = False
-            success = DataModule.AddComplexRecipients(Me.currentMessage.Id, messageRows, isFlash)
-            ' On success this returns before the reset below, so currentMessage and the compose
-            ' controls are left as they are.
-            If success Then
+            Dim interrupted As Boolean = DataModule.AddComplexRecipients(Me.currentMessage.Id, messageRows, isFlash)
+            ' When the user cancelled or the run was aborted, the sent-message rows stored so far for
+            ' this message are deleted and this returns before the reset below, so currentMessage
+            ' and the compose controls are left as they are.
+            If interrupted Then
                 Me.Cursor = Cursors.WaitCursor
                 provider.DeleteSentMessagesByMsgId(Me.currentMessage.Id)
                 Me.Cursor = Cursors.Default
