@@ -12,7 +12,7 @@ Imports log4net
 
 ''' <summary>
 ''' Data provider over one embedded Firebird database file. Every command runs on the single
-''' FbConnection opened in the constructor. Each method takes the lock in Mutex before touching that
+''' FbConnection opened in the constructor. Each method takes the lock in connectionLock before touching that
 ''' connection, so calls from different threads run one at a time. Errors are always logged. When
 ''' handleExceptions is True they are swallowed and the method returns whatever it had built so far.
 ''' When it is False they are rethrown, and Firebird error code 335544665 becomes
@@ -28,12 +28,11 @@ Public Class FirebirdProvider
 	''' </summary>
 	Dim fbConn As FbConnection
 	''' <summary>
-	''' A plain object used only as the Monitor lock, despite its name; it is not a
-	''' System.Threading.Mutex. Monitor is re-entrant, so a thread that already holds the lock can
-	''' call another method of this provider without blocking itself. The lock covers this process
-	''' only.
+	''' A plain object used only as the Monitor lock around fbConn. Monitor is re-entrant, so a
+	''' thread that already holds the lock can call another method of this provider without blocking
+	''' itself. The lock covers this process only.
 	''' </summary>
-	Dim Mutex As Object
+	Dim connectionLock As Object
 
 #End Region
 
@@ -54,7 +53,7 @@ Public Class FirebirdProvider
 		' The lock object must exist before any method runs, because Monitor.Enter throws on
 		' Nothing. It is set before the version is logged so that anything run from there already
 		' finds it.
-		Mutex = New Object
+		connectionLock = New Object
 
 		' GetVersion is called only after the connection is open.
 		logger.Debug("Firebird provider instantiated, version=" + GetVersion().ToString())
@@ -243,7 +242,7 @@ Public Class FirebirdProvider
 		Try
 			' The lock is held from execution until the reader is closed, so no other call runs a
 			' command on fbConn while these rows are still being fetched.
-			Monitor.Enter(Mutex)
+			Monitor.Enter(connectionLock)
 			reader = Ao_countriesCommand.ExecuteReader()
 			While reader.Read
 
@@ -264,7 +263,7 @@ Public Class FirebirdProvider
 				Throw e
 			End If
 		Finally
-			Monitor.Exit(Mutex)
+			Monitor.Exit(connectionLock)
 		End Try
 		Ao_countriesCommand.Dispose()
 		Ao_countriesCommand = Nothing
@@ -286,7 +285,7 @@ Public Class FirebirdProvider
 
 		Try
 
-			Monitor.Enter(Mutex)
+			Monitor.Enter(connectionLock)
 			Ao_countriesDataTable = New DataTable("AO_COUNTRIES")
 			Ao_countriesCommand.Fill(Ao_countriesDataTable)
 
@@ -297,7 +296,7 @@ Public Class FirebirdProvider
 				Throw e
 			End If
 		Finally
-			Monitor.Exit(Mutex)
+			Monitor.Exit(connectionLock)
 		End Try
 
 		Ao_countriesCommand.Dispose()
@@ -318,7 +317,7 @@ Public Class FirebirdProvider
 		Ao_countrieCommand.Parameters.Add("@id", ID)
 
 		Try
-			Monitor.Enter(Mutex)
+			Monitor.Enter(connectionLock)
 			Dim reader As FbDataReader = Ao_countrieCommand.ExecuteReader()
 			If (reader.Read()) Then
 				CBO_Ao_countrie = New CBO_Ao_countrie(getInt32(reader, 0), getString(2, reader, 1), getString(5, reader, 2), getString(50, reader, 3), getString(50, reader, 4), getInt32(reader, 5))
@@ -332,7 +331,7 @@ Public Class FirebirdProvider
 				Throw e
 			End If
 		Finally
-			Monitor.Exit(Mutex)
+			Monitor.Exit(connectionLock)
 		End Try
 		Ao_countrieCommand.Dispose()
 		Ao_countrieCommand = Nothing
@@ -357,7 +356,7 @@ Public Class FirebirdProvider
 		Ao_countrieCommand.Parameters.Add("@Priority", getInt32(Ao_countrie.Priority))
 
 		Try
-			Monitor.Enter(Mutex)
+			Monitor.Enter(connectionLock)
 			Dim reader As FbDataReader = Ao_countrieCommand.ExecuteReader()
 			If (reader.Read()) Then
 				Ao_countrie.Id = reader.GetInt32(0)
@@ -371,7 +370,7 @@ Public Class FirebirdProvider
 				Throw e
 			End If
 		Finally
-			Monitor.Exit(Mutex)
+			Monitor.Exit(connectionLock)
 		End Try
 		Ao_countrieCommand.Dispose()
 		Ao_countrieCommand = Nothing
@@ -393,7 +392,7 @@ Public Class FirebirdProvider
 		Ao_countrieCommand.Parameters.Add("@Priority", getInt32(Ao_countrie.Priority))
 
 		Try
-			Monitor.Enter(Mutex)
+			Monitor.Enter(connectionLock)
 			Ao_countrieCommand.ExecuteNonQuery()
 		Catch e As Exception
 			logger.Error(e)
@@ -402,7 +401,7 @@ Public Class FirebirdProvider
 				Throw e
 			End If
 		Finally
-			Monitor.Exit(Mutex)
+			Monitor.Exit(connectionLock)
 		End Try
 		Ao_countrieCommand.Dispose()
 		Ao_countrieCommand = Nothing
@@ -418,7 +417,7 @@ Public Class FirebirdProvider
 
 		Ao_countrieCommand.Parameters.Add("@id", Ao_countrie.Id)
 		Try
-			Monitor.Enter(Mutex)
+			Monitor.Enter(connectionLock)
 			Ao_countrieCommand.ExecuteNonQuery()
 		Catch e As Exception
 			logger.Error(e)
@@ -427,7 +426,7 @@ Public Class FirebirdProvider
 				Throw e
 			End If
 		Finally
-			Monitor.Exit(Mutex)
+			Monitor.Exit(connectionLock)
 		End Try
 		Ao_countrieCommand.Dispose()
 		Ao_countrieCommand = Nothing
@@ -450,7 +449,7 @@ Public Class FirebirdProvider
 		Dim reader As FbDataReader
 
 		Try
-			Monitor.Enter(Mutex)
+			Monitor.Enter(connectionLock)
 			reader = ContactsCommand.ExecuteReader()
 			While reader.Read
 
@@ -470,7 +469,7 @@ Public Class FirebirdProvider
 				Throw e
 			End If
 		Finally
-			Monitor.Exit(Mutex)
+			Monitor.Exit(connectionLock)
 		End Try
 		ContactsCommand.Dispose()
 		ContactsCommand = Nothing
@@ -488,7 +487,7 @@ Public Class FirebirdProvider
 
 		Try
 
-			Monitor.Enter(Mutex)
+			Monitor.Enter(connectionLock)
 			ContactsDataTable = New DataTable("CONTACTS")
 			ContactsCommand.Fill(ContactsDataTable)
 
@@ -499,7 +498,7 @@ Public Class FirebirdProvider
 				Throw e
 			End If
 		Finally
-			Monitor.Exit(Mutex)
+			Monitor.Exit(connectionLock)
 		End Try
 
 		ContactsCommand.Dispose()
@@ -518,7 +517,7 @@ Public Class FirebirdProvider
 		sqlCommand.Parameters.Add("@groupId", GroupId)
 
 		Try
-			Monitor.Enter(Mutex)
+			Monitor.Enter(connectionLock)
 			sqlCommand.ExecuteNonQuery()
 		Catch e As Exception
 
@@ -528,7 +527,7 @@ Public Class FirebirdProvider
 				Throw e
 			End If
 		Finally
-			Monitor.Exit(Mutex)
+			Monitor.Exit(connectionLock)
 		End Try
 		sqlCommand.Dispose()
 		sqlCommand = Nothing
@@ -546,7 +545,7 @@ Public Class FirebirdProvider
 		Dim reader As FbDataReader
 
 		Try
-			Monitor.Enter(Mutex)
+			Monitor.Enter(connectionLock)
 			reader = ContactsCommand.ExecuteReader()
 			While reader.Read
 
@@ -570,7 +569,7 @@ Public Class FirebirdProvider
 				Throw e
 			End If
 		Finally
-			Monitor.Exit(Mutex)
+			Monitor.Exit(connectionLock)
 		End Try
 
         ContactsCommand.Dispose()
@@ -593,7 +592,7 @@ Public Class FirebirdProvider
 
 		Try
 
-			Monitor.Enter(Mutex)
+			Monitor.Enter(connectionLock)
 			contactsDataTable = New DataTable("ContactsByGroup")
 			contactsCommand.Fill(contactsDataTable)
 
@@ -604,7 +603,7 @@ Public Class FirebirdProvider
 				Throw e
 			End If
 		Finally
-			Monitor.Exit(Mutex)
+			Monitor.Exit(connectionLock)
 		End Try
 
 		contactsCommand.Dispose()
@@ -625,7 +624,7 @@ Public Class FirebirdProvider
 		ContactCommand.Parameters.Add("@name", Name)
 
 		Try
-			Monitor.Enter(Mutex)
+			Monitor.Enter(connectionLock)
 			Dim reader As FbDataReader = ContactCommand.ExecuteReader()
 			If (reader.Read()) Then
                 CBO_Contact = New CBO_Contact (getInt32(reader, 0), _
@@ -646,7 +645,7 @@ Public Class FirebirdProvider
 				Throw e
 			End If
 		Finally
-			Monitor.Exit(Mutex)
+			Monitor.Exit(connectionLock)
 		End Try
 		ContactCommand.Dispose()
 		ContactCommand = Nothing
@@ -665,7 +664,7 @@ Public Class FirebirdProvider
 		Dim reader As FbDataReader
 
 		Try
-			Monitor.Enter(Mutex)
+			Monitor.Enter(connectionLock)
 			reader = ContactsCommand.ExecuteReader()
 			While reader.Read
 
@@ -689,7 +688,7 @@ Public Class FirebirdProvider
 				Throw e
 			End If
 		Finally
-			Monitor.Exit(Mutex)
+			Monitor.Exit(connectionLock)
 		End Try
 		ContactsCommand.Dispose()
 		ContactsCommand = Nothing
@@ -708,7 +707,7 @@ Public Class FirebirdProvider
 		ContactCommand.Parameters.Add("@id", ID)
 
 		Try
-			Monitor.Enter(Mutex)
+			Monitor.Enter(connectionLock)
             Dim reader As FbDataReader = ContactCommand.ExecuteReader()
 			If (reader.Read()) Then
                 CBO_Contact = New CBO_Contact(getInt32(reader, 0), _
@@ -729,7 +728,7 @@ Public Class FirebirdProvider
 				Throw e
 			End If
 		Finally
-			Monitor.Exit(Mutex)
+			Monitor.Exit(connectionLock)
 		End Try
 		ContactCommand.Dispose()
 		ContactCommand = Nothing
@@ -757,7 +756,7 @@ Public Class FirebirdProvider
 		ContactCommand.Parameters.Add("@Gsm_corrected", getString(20, Contact.Gsm_corrected))
 
 		Try
-			Monitor.Enter(Mutex)
+			Monitor.Enter(connectionLock)
 			Dim reader As FbDataReader = ContactCommand.ExecuteReader()
 			If (reader.Read()) Then
 				Contact.Id = reader.GetInt32(0)
@@ -771,7 +770,7 @@ Public Class FirebirdProvider
 				Throw e
 			End If
 		Finally
-			Monitor.Exit(Mutex)
+			Monitor.Exit(connectionLock)
 		End Try
 		ContactCommand.Dispose()
 		ContactCommand = Nothing
@@ -797,7 +796,7 @@ Public Class FirebirdProvider
 		ContactCommand.Parameters.Add("@Gsm_corrected", getString(20, Contact.Gsm_corrected))
 
 		Try
-			Monitor.Enter(Mutex)
+			Monitor.Enter(connectionLock)
 			ContactCommand.ExecuteNonQuery()
 		Catch e As Exception
 			logger.Error(e)
@@ -806,7 +805,7 @@ Public Class FirebirdProvider
 				Throw e
 			End If
 		Finally
-			Monitor.Exit(Mutex)
+			Monitor.Exit(connectionLock)
 		End Try
 		ContactCommand.Dispose()
 		ContactCommand = Nothing
@@ -821,7 +820,7 @@ Public Class FirebirdProvider
 
 		ContactCommand.Parameters.Add("@id", Contact.Id)
 		Try
-			Monitor.Enter(Mutex)
+			Monitor.Enter(connectionLock)
 			ContactCommand.ExecuteNonQuery()
 		Catch e As Exception
 			logger.Error(e)
@@ -830,7 +829,7 @@ Public Class FirebirdProvider
 				Throw e
 			End If
 		Finally
-			Monitor.Exit(Mutex)
+			Monitor.Exit(connectionLock)
 		End Try
 		ContactCommand.Dispose()
 		ContactCommand = Nothing
@@ -852,7 +851,7 @@ Public Class FirebirdProvider
 		Dim reader As FbDataReader
 
 		Try
-			Monitor.Enter(Mutex)
+			Monitor.Enter(connectionLock)
 			reader = GroupcontactsCommand.ExecuteReader()
 			While reader.Read
 
@@ -870,7 +869,7 @@ Public Class FirebirdProvider
 				Throw e
 			End If
 		Finally
-			Monitor.Exit(Mutex)
+			Monitor.Exit(connectionLock)
 		End Try
 		GroupcontactsCommand.Dispose()
 		GroupcontactsCommand = Nothing
@@ -888,7 +887,7 @@ Public Class FirebirdProvider
 
 		Try
 
-			Monitor.Enter(Mutex)
+			Monitor.Enter(connectionLock)
 			GroupcontactsDataTable = New DataTable("GROUPCONTACTS")
 			GroupcontactsCommand.Fill(GroupcontactsDataTable)
 
@@ -899,7 +898,7 @@ Public Class FirebirdProvider
 				Throw e
 			End If
 		Finally
-			Monitor.Exit(Mutex)
+			Monitor.Exit(connectionLock)
 		End Try
 
 		GroupcontactsCommand.Dispose()
@@ -920,7 +919,7 @@ Public Class FirebirdProvider
 		GroupcontactCommand.Parameters.Add("@id", ID)
 
 		Try
-			Monitor.Enter(Mutex)
+			Monitor.Enter(connectionLock)
 			Dim reader As FbDataReader = GroupcontactCommand.ExecuteReader()
 			If (reader.Read()) Then
 				CBO_Groupcontact = New CBO_Groupcontact(getInt32(reader, 0), getInt32(reader, 1), getInt32(reader, 2))
@@ -934,7 +933,7 @@ Public Class FirebirdProvider
 				Throw e
 			End If
 		Finally
-			Monitor.Exit(Mutex)
+			Monitor.Exit(connectionLock)
 		End Try
 		GroupcontactCommand.Dispose()
 		GroupcontactCommand = Nothing
@@ -955,7 +954,7 @@ Public Class FirebirdProvider
 		GroupcontactCommand.Parameters.Add("@Group_id", getInt32(CInt(IIf(Groupcontact.Group_id = Nothing, Nothing, Groupcontact.Group_id))))
 
 		Try
-			Monitor.Enter(Mutex)
+			Monitor.Enter(connectionLock)
 			Dim reader As FbDataReader = GroupcontactCommand.ExecuteReader()
 			If (reader.Read()) Then
 				Groupcontact.Id = reader.GetInt32(0)
@@ -969,7 +968,7 @@ Public Class FirebirdProvider
 				Throw e
 			End If
 		Finally
-			Monitor.Exit(Mutex)
+			Monitor.Exit(connectionLock)
 		End Try
 		GroupcontactCommand.Dispose()
 		GroupcontactCommand = Nothing
@@ -987,7 +986,7 @@ Public Class FirebirdProvider
 		GroupcontactCommand.Parameters.Add("@Group_id", getInt32(CInt(IIf(Groupcontact.Group_id = Nothing, Nothing, Groupcontact.Group_id))))
 
 		Try
-			Monitor.Enter(Mutex)
+			Monitor.Enter(connectionLock)
 			GroupcontactCommand.ExecuteNonQuery()
 		Catch e As Exception
 			logger.Error(e)
@@ -996,7 +995,7 @@ Public Class FirebirdProvider
 				Throw e
 			End If
 		Finally
-			Monitor.Exit(Mutex)
+			Monitor.Exit(connectionLock)
 		End Try
 		GroupcontactCommand.Dispose()
 		GroupcontactCommand = Nothing
@@ -1011,7 +1010,7 @@ Public Class FirebirdProvider
 
 		GroupcontactCommand.Parameters.Add("@id", Groupcontact.Id)
 		Try
-			Monitor.Enter(Mutex)
+			Monitor.Enter(connectionLock)
 			GroupcontactCommand.ExecuteNonQuery()
 		Catch e As Exception
 			logger.Error(e)
@@ -1020,7 +1019,7 @@ Public Class FirebirdProvider
 				Throw e
 			End If
 		Finally
-			Monitor.Exit(Mutex)
+			Monitor.Exit(connectionLock)
 		End Try
 		GroupcontactCommand.Dispose()
 		GroupcontactCommand = Nothing
@@ -1041,7 +1040,7 @@ Public Class FirebirdProvider
 		Dim reader As FbDataReader
 
 		Try
-			Monitor.Enter(Mutex)
+			Monitor.Enter(connectionLock)
 			reader = GroupsCommand.ExecuteReader()
 			While reader.Read
                 CBO_Group = New CBO_Group(getInt32(reader, 0), _
@@ -1060,7 +1059,7 @@ Public Class FirebirdProvider
 				Throw e
 			End If
 		Finally
-			Monitor.Exit(Mutex)
+			Monitor.Exit(connectionLock)
 		End Try
         GroupsCommand.Dispose()
 		GroupsCommand = Nothing
@@ -1078,7 +1077,7 @@ Public Class FirebirdProvider
 
         Try
 
-            Monitor.Enter(Mutex)
+            Monitor.Enter(connectionLock)
             groupsDataTable = New DataTable("GROUPS")
             groupsCommand.Fill(groupsDataTable)
 
@@ -1089,7 +1088,7 @@ Public Class FirebirdProvider
                 Throw e
             End If
         Finally
-            Monitor.Exit(Mutex)
+            Monitor.Exit(connectionLock)
         End Try
 
         groupsCommand.Dispose()
@@ -1110,7 +1109,7 @@ Public Class FirebirdProvider
         Dim reader As FbDataReader
 
         Try
-            Monitor.Enter(Mutex)
+            Monitor.Enter(connectionLock)
             reader = GroupsCommand.ExecuteReader()
             While reader.Read
 
@@ -1128,7 +1127,7 @@ Public Class FirebirdProvider
                 Throw e
             End If
         Finally
-            Monitor.Exit(Mutex)
+            Monitor.Exit(connectionLock)
         End Try
         GroupsCommand.Dispose()
         GroupsCommand = Nothing
@@ -1150,7 +1149,7 @@ Public Class FirebirdProvider
 
         Try
 
-            Monitor.Enter(Mutex)
+            Monitor.Enter(connectionLock)
             groupsDataTable = New DataTable("GroupsByContact")
             GroupsCommand.Fill(groupsDataTable)
 
@@ -1161,7 +1160,7 @@ Public Class FirebirdProvider
                 Throw e
             End If
         Finally
-            Monitor.Exit(Mutex)
+            Monitor.Exit(connectionLock)
         End Try
 
         GroupsCommand.Dispose()
@@ -1181,7 +1180,7 @@ Public Class FirebirdProvider
         Dim reader As FbDataReader
 
         Try
-            Monitor.Enter(Mutex)
+            Monitor.Enter(connectionLock)
             reader = GroupsCommand.ExecuteReader()
             While reader.Read
 
@@ -1200,7 +1199,7 @@ Public Class FirebirdProvider
                 Throw e
             End If
         Finally
-            Monitor.Exit(Mutex)
+            Monitor.Exit(connectionLock)
         End Try
         GroupsCommand.Dispose()
         GroupsCommand = Nothing
@@ -1218,7 +1217,7 @@ Public Class FirebirdProvider
 
         Try
 
-            Monitor.Enter(Mutex)
+            Monitor.Enter(connectionLock)
             groupsDataTable = New DataTable("GroupsByMessageId")
             GroupsCommand.Fill(groupsDataTable)
 
@@ -1229,7 +1228,7 @@ Public Class FirebirdProvider
                 Throw e
             End If
         Finally
-            Monitor.Exit(Mutex)
+            Monitor.Exit(connectionLock)
         End Try
 
         GroupsCommand.Dispose()
@@ -1251,7 +1250,7 @@ Public Class FirebirdProvider
 		GroupCommand.Parameters.Add("@name", Name)
 
 		Try
-			Monitor.Enter(Mutex)
+			Monitor.Enter(connectionLock)
 			Dim reader As FbDataReader = GroupCommand.ExecuteReader()
 			If (reader.Read()) Then
 				CBO_Group = New CBO_Group(getInt32(reader, 0), getString(20, reader, 1), getString(1000, reader, 2), getInt32(reader, 3))
@@ -1265,7 +1264,7 @@ Public Class FirebirdProvider
 				Throw e
 			End If
 		Finally
-			Monitor.Exit(Mutex)
+			Monitor.Exit(connectionLock)
 		End Try
 		GroupCommand.Dispose()
 		GroupCommand = Nothing
@@ -1284,7 +1283,7 @@ Public Class FirebirdProvider
 		GroupCommand.Parameters.Add("@id", ID)
 
 		Try
-			Monitor.Enter(Mutex)
+			Monitor.Enter(connectionLock)
 			Dim reader As FbDataReader = GroupCommand.ExecuteReader()
 			If (reader.Read()) Then
                 CBO_Group = New CBO_Group(getInt32(reader, 0), getString(20, reader, 1), getString(1000, reader, 2), 0)
@@ -1298,7 +1297,7 @@ Public Class FirebirdProvider
 				Throw e
 			End If
 		Finally
-			Monitor.Exit(Mutex)
+			Monitor.Exit(connectionLock)
 		End Try
 		GroupCommand.Dispose()
 		GroupCommand = Nothing
@@ -1318,7 +1317,7 @@ Public Class FirebirdProvider
 		GroupCommand.Parameters.Add("@Description", getString(1000, Group.Description))
 
 		Try
-			Monitor.Enter(Mutex)
+			Monitor.Enter(connectionLock)
 			Dim reader As FbDataReader = GroupCommand.ExecuteReader()
 			If (reader.Read()) Then
 				Group.Id = reader.GetInt32(0)
@@ -1332,7 +1331,7 @@ Public Class FirebirdProvider
 				Throw e
 			End If
 		Finally
-			Monitor.Exit(Mutex)
+			Monitor.Exit(connectionLock)
 		End Try
 		GroupCommand.Dispose()
 		GroupCommand = Nothing
@@ -1350,7 +1349,7 @@ Public Class FirebirdProvider
 		GroupCommand.Parameters.Add("@Description", getString(1000, Group.Description))
 
 		Try
-			Monitor.Enter(Mutex)
+			Monitor.Enter(connectionLock)
 			GroupCommand.ExecuteNonQuery()
 		Catch e As Exception
 			logger.Error(e)
@@ -1359,7 +1358,7 @@ Public Class FirebirdProvider
 				Throw e
 			End If
 		Finally
-			Monitor.Exit(Mutex)
+			Monitor.Exit(connectionLock)
 		End Try
 		GroupCommand.Dispose()
 		GroupCommand = Nothing
@@ -1374,7 +1373,7 @@ Public Class FirebirdProvider
 
 		GroupCommand.Parameters.Add("@id", Group.Id)
 		Try
-			Monitor.Enter(Mutex)
+			Monitor.Enter(connectionLock)
 			GroupCommand.ExecuteNonQuery()
 		Catch e As Exception
 			logger.Error(e)
@@ -1383,7 +1382,7 @@ Public Class FirebirdProvider
 				Throw e
 			End If
 		Finally
-			Monitor.Exit(Mutex)
+			Monitor.Exit(connectionLock)
 		End Try
 		GroupCommand.Dispose()
 		GroupCommand = Nothing
@@ -1406,7 +1405,7 @@ Public Class FirebirdProvider
 		Dim reader As FbDataReader
 
 		Try
-			Monitor.Enter(Mutex)
+			Monitor.Enter(connectionLock)
 			reader = InternalsCommand.ExecuteReader()
 			While reader.Read
 
@@ -1424,7 +1423,7 @@ Public Class FirebirdProvider
 				Throw e
 			End If
 		Finally
-			Monitor.Exit(Mutex)
+			Monitor.Exit(connectionLock)
 		End Try
 		InternalsCommand.Dispose()
 		InternalsCommand = Nothing
@@ -1442,7 +1441,7 @@ Public Class FirebirdProvider
 
 		Try
 
-			Monitor.Enter(Mutex)
+			Monitor.Enter(connectionLock)
 			InternalsDataTable = New DataTable("INTERNALS")
 			InternalsCommand.Fill(InternalsDataTable)
 
@@ -1453,7 +1452,7 @@ Public Class FirebirdProvider
 				Throw e
 			End If
 		Finally
-			Monitor.Exit(Mutex)
+			Monitor.Exit(connectionLock)
 		End Try
 
 		InternalsCommand.Dispose()
@@ -1474,7 +1473,7 @@ Public Class FirebirdProvider
 		InternalCommand.Parameters.Add("@id", ID)
 
 		Try
-			Monitor.Enter(Mutex)
+			Monitor.Enter(connectionLock)
 			Dim reader As FbDataReader = InternalCommand.ExecuteReader()
 			If (reader.Read()) Then
 				CBO_Internal = New CBO_Internal(getInt32(reader, 0), getString(20, reader, 1), getString(100, reader, 2), getInt32(reader, 3))
@@ -1488,7 +1487,7 @@ Public Class FirebirdProvider
 				Throw e
 			End If
 		Finally
-			Monitor.Exit(Mutex)
+			Monitor.Exit(connectionLock)
 		End Try
 		InternalCommand.Dispose()
 		InternalCommand = Nothing
@@ -1509,7 +1508,7 @@ Public Class FirebirdProvider
 		InternalCommand.Parameters.Add("@Ver", getInt32(Internal.Ver))
 
 		Try
-			Monitor.Enter(Mutex)
+			Monitor.Enter(connectionLock)
 			Dim reader As FbDataReader = InternalCommand.ExecuteReader()
 			If (reader.Read()) Then
 				Internal.Id = reader.GetInt32(0)
@@ -1523,7 +1522,7 @@ Public Class FirebirdProvider
 				Throw e
 			End If
 		Finally
-			Monitor.Exit(Mutex)
+			Monitor.Exit(connectionLock)
 		End Try
 		InternalCommand.Dispose()
 		InternalCommand = Nothing
@@ -1539,7 +1538,7 @@ Public Class FirebirdProvider
 		InternalCommand.Parameters.Add("@Ver", getInt32(Internal.Ver))
 
 		Try
-			Monitor.Enter(Mutex)
+			Monitor.Enter(connectionLock)
 			InternalCommand.ExecuteNonQuery()
 		Catch e As Exception
 			logger.Error(e)
@@ -1548,7 +1547,7 @@ Public Class FirebirdProvider
 				Throw e
 			End If
 		Finally
-			Monitor.Exit(Mutex)
+			Monitor.Exit(connectionLock)
 		End Try
 		InternalCommand.Dispose()
 		InternalCommand = Nothing
@@ -1560,7 +1559,7 @@ Public Class FirebirdProvider
 
 		InternalCommand.Parameters.Add("@id", Internal.Id)
 		Try
-			Monitor.Enter(Mutex)
+			Monitor.Enter(connectionLock)
 			InternalCommand.ExecuteNonQuery()
 		Catch e As Exception
 			logger.Error(e)
@@ -1569,7 +1568,7 @@ Public Class FirebirdProvider
 				Throw e
 			End If
 		Finally
-			Monitor.Exit(Mutex)
+			Monitor.Exit(connectionLock)
 		End Try
 		InternalCommand.Dispose()
 		InternalCommand = Nothing
@@ -1592,7 +1591,7 @@ Public Class FirebirdProvider
 		Dim reader As FbDataReader
 
 		Try
-			Monitor.Enter(Mutex)
+			Monitor.Enter(connectionLock)
 			reader = MessagesCommand.ExecuteReader()
 			While reader.Read
 
@@ -1617,7 +1616,7 @@ Public Class FirebirdProvider
 				Throw e
 			End If
 		Finally
-			Monitor.Exit(Mutex)
+			Monitor.Exit(connectionLock)
 		End Try
 		MessagesCommand.Dispose()
 		MessagesCommand = Nothing
@@ -1635,7 +1634,7 @@ Public Class FirebirdProvider
 
 		Try
 
-			Monitor.Enter(Mutex)
+			Monitor.Enter(connectionLock)
 			MessagesDataTable = New DataTable("MESSAGES")
 			MessagesCommand.Fill(MessagesDataTable)
 
@@ -1646,7 +1645,7 @@ Public Class FirebirdProvider
 				Throw e
 			End If
 		Finally
-			Monitor.Exit(Mutex)
+			Monitor.Exit(connectionLock)
 		End Try
 
 		MessagesCommand.Dispose()
@@ -1668,7 +1667,7 @@ Public Class FirebirdProvider
 		Dim reader As FbDataReader
 
 		Try
-			Monitor.Enter(Mutex)
+			Monitor.Enter(connectionLock)
 			reader = MessagesCommand.ExecuteReader()
 			While reader.Read
 
@@ -1694,7 +1693,7 @@ Public Class FirebirdProvider
 				Throw e
 			End If
 		Finally
-			Monitor.Exit(Mutex)
+			Monitor.Exit(connectionLock)
 		End Try
 		MessagesCommand.Dispose()
 		MessagesCommand = Nothing
@@ -1719,7 +1718,7 @@ Public Class FirebirdProvider
 
         Try
 
-            Monitor.Enter(Mutex)
+            Monitor.Enter(connectionLock)
             messagesDataTable = New DataTable("Messages")
             messagesCommand.Fill(messagesDataTable)
 
@@ -1730,7 +1729,7 @@ Public Class FirebirdProvider
                 Throw e
             End If
         Finally
-            Monitor.Exit(Mutex)
+            Monitor.Exit(connectionLock)
         End Try
 
         messagesCommand.Dispose()
@@ -1750,7 +1749,7 @@ Public Class FirebirdProvider
 		MessageCommand.Parameters.Add("@id", ID)
 
 		Try
-			Monitor.Enter(Mutex)
+			Monitor.Enter(connectionLock)
             Dim reader As FbDataReader = MessageCommand.ExecuteReader()
             If (reader.Read()) Then
                 CBO_Message = New CBO_Message(getInt32(reader, 0), _
@@ -1771,7 +1770,7 @@ Public Class FirebirdProvider
 				Throw e
 			End If
 		Finally
-			Monitor.Exit(Mutex)
+			Monitor.Exit(connectionLock)
 		End Try
 		MessageCommand.Dispose()
 		MessageCommand = Nothing
@@ -1800,7 +1799,7 @@ Public Class FirebirdProvider
         MessageCommand.Parameters.Add("@Datacoding", getInt32(Message.Datacoding))
 
 		Try
-			Monitor.Enter(Mutex)
+			Monitor.Enter(connectionLock)
 			Dim reader As FbDataReader = MessageCommand.ExecuteReader()
 			If (reader.Read()) Then
 				Message.Id = reader.GetInt32(0)
@@ -1814,7 +1813,7 @@ Public Class FirebirdProvider
 				Throw e
 			End If
 		Finally
-			Monitor.Exit(Mutex)
+			Monitor.Exit(connectionLock)
 		End Try
 		MessageCommand.Dispose()
 		MessageCommand = Nothing
@@ -1841,7 +1840,7 @@ Public Class FirebirdProvider
         MessageCommand.Parameters.Add("@Datacoding", getInt32(Message.Datacoding))
 
 		Try
-			Monitor.Enter(Mutex)
+			Monitor.Enter(connectionLock)
 			MessageCommand.ExecuteNonQuery()
 		Catch e As Exception
 			logger.Error(e)
@@ -1850,7 +1849,7 @@ Public Class FirebirdProvider
 				Throw e
 			End If
 		Finally
-			Monitor.Exit(Mutex)
+			Monitor.Exit(connectionLock)
 		End Try
 		MessageCommand.Dispose()
 		MessageCommand = Nothing
@@ -1865,7 +1864,7 @@ Public Class FirebirdProvider
 
 		MessageCommand.Parameters.Add("@id", Message.Id)
 		Try
-			Monitor.Enter(Mutex)
+			Monitor.Enter(connectionLock)
 			MessageCommand.ExecuteNonQuery()
 		Catch e As Exception
 			logger.Error(e)
@@ -1874,7 +1873,7 @@ Public Class FirebirdProvider
 				Throw e
 			End If
 		Finally
-			Monitor.Exit(Mutex)
+			Monitor.Exit(connectionLock)
 		End Try
 		MessageCommand.Dispose()
 		MessageCommand = Nothing
@@ -1896,7 +1895,7 @@ Public Class FirebirdProvider
 		Dim reader As FbDataReader
 
 		Try
-			Monitor.Enter(Mutex)
+			Monitor.Enter(connectionLock)
 			reader = MessagetypesCommand.ExecuteReader()
 			While reader.Read
 
@@ -1914,7 +1913,7 @@ Public Class FirebirdProvider
 				Throw e
 			End If
 		Finally
-			Monitor.Exit(Mutex)
+			Monitor.Exit(connectionLock)
 		End Try
 		MessagetypesCommand.Dispose()
 		MessagetypesCommand = Nothing
@@ -1932,7 +1931,7 @@ Public Class FirebirdProvider
 
 		Try
 
-			Monitor.Enter(Mutex)
+			Monitor.Enter(connectionLock)
 			MessagetypesDataTable = New DataTable("MESSAGETYPES")
 			MessagetypesCommand.Fill(MessagetypesDataTable)
 
@@ -1943,7 +1942,7 @@ Public Class FirebirdProvider
 				Throw e
 			End If
 		Finally
-			Monitor.Exit(Mutex)
+			Monitor.Exit(connectionLock)
 		End Try
 
 		MessagetypesCommand.Dispose()
@@ -1964,7 +1963,7 @@ Public Class FirebirdProvider
 		MessagetypeCommand.Parameters.Add("@id", ID)
 
 		Try
-			Monitor.Enter(Mutex)
+			Monitor.Enter(connectionLock)
 			Dim reader As FbDataReader = MessagetypeCommand.ExecuteReader()
 			If (reader.Read()) Then
 				CBO_Messagetype = New CBO_Messagetype(getInt32(reader, 0), getString(20, reader, 1))
@@ -1978,7 +1977,7 @@ Public Class FirebirdProvider
 				Throw e
 			End If
 		Finally
-			Monitor.Exit(Mutex)
+			Monitor.Exit(connectionLock)
 		End Try
 		MessagetypeCommand.Dispose()
 		MessagetypeCommand = Nothing
@@ -1997,7 +1996,7 @@ Public Class FirebirdProvider
 		MessagetypeCommand.Parameters.Add("@Name", getString(20, Messagetype.Name))
 
 		Try
-			Monitor.Enter(Mutex)
+			Monitor.Enter(connectionLock)
 			Dim reader As FbDataReader = MessagetypeCommand.ExecuteReader()
 			If (reader.Read()) Then
 				Messagetype.Id = reader.GetInt32(0)
@@ -2011,7 +2010,7 @@ Public Class FirebirdProvider
 				Throw e
 			End If
 		Finally
-			Monitor.Exit(Mutex)
+			Monitor.Exit(connectionLock)
 		End Try
 		MessagetypeCommand.Dispose()
 		MessagetypeCommand = Nothing
@@ -2025,7 +2024,7 @@ Public Class FirebirdProvider
 		MessagetypeCommand.Parameters.Add("@Name", getString(20, Messagetype.Name))
 
 		Try
-			Monitor.Enter(Mutex)
+			Monitor.Enter(connectionLock)
 			MessagetypeCommand.ExecuteNonQuery()
 		Catch e As Exception
 			logger.Error(e)
@@ -2034,7 +2033,7 @@ Public Class FirebirdProvider
 				Throw e
 			End If
 		Finally
-			Monitor.Exit(Mutex)
+			Monitor.Exit(connectionLock)
 		End Try
 		MessagetypeCommand.Dispose()
 		MessagetypeCommand = Nothing
@@ -2046,7 +2045,7 @@ Public Class FirebirdProvider
 
 		MessagetypeCommand.Parameters.Add("@id", Messagetype.Id)
 		Try
-			Monitor.Enter(Mutex)
+			Monitor.Enter(connectionLock)
 			MessagetypeCommand.ExecuteNonQuery()
 		Catch e As Exception
 			logger.Error(e)
@@ -2055,7 +2054,7 @@ Public Class FirebirdProvider
 				Throw e
 			End If
 		Finally
-			Monitor.Exit(Mutex)
+			Monitor.Exit(connectionLock)
 		End Try
 		MessagetypeCommand.Dispose()
 		MessagetypeCommand = Nothing
@@ -2078,7 +2077,7 @@ Public Class FirebirdProvider
 		Dim reader As FbDataReader
 
 		Try
-			Monitor.Enter(Mutex)
+			Monitor.Enter(connectionLock)
 			reader = RecipientsCommand.ExecuteReader()
 			While reader.Read
 				CBO_Recipient = New CBO_Recipient(getInt32(reader, 0), getInt32(reader, 1), getInt32(reader, 2), getInt32(reader, 3), getString(20, reader, 4))
@@ -2094,7 +2093,7 @@ Public Class FirebirdProvider
 				Throw e
 			End If
 		Finally
-			Monitor.Exit(Mutex)
+			Monitor.Exit(connectionLock)
 		End Try
 		RecipientsCommand.Dispose()
 		RecipientsCommand = Nothing
@@ -2112,7 +2111,7 @@ Public Class FirebirdProvider
 
 		Try
 
-			Monitor.Enter(Mutex)
+			Monitor.Enter(connectionLock)
 			RecipientsDataTable = New DataTable("RECIPIENTS")
             RecipientsCommand.Fill(RecipientsDataTable)
 
@@ -2123,7 +2122,7 @@ Public Class FirebirdProvider
 				Throw e
 			End If
 		Finally
-			Monitor.Exit(Mutex)
+			Monitor.Exit(connectionLock)
 		End Try
 
         RecipientsCommand.Dispose()
@@ -2145,7 +2144,7 @@ Public Class FirebirdProvider
 		Dim reader As FbDataReader
 
 		Try
-			Monitor.Enter(Mutex)
+			Monitor.Enter(connectionLock)
 			reader = RecipientsCommand.ExecuteReader()
 			While reader.Read
 				CBO_Recipient = New CBO_Recipient(getInt32(reader, 0), getInt32(reader, 1), getInt32(reader, 2), getInt32(reader, 3), getString(20, reader, 4))
@@ -2164,7 +2163,7 @@ Public Class FirebirdProvider
 				Throw e
 			End If
 		Finally
-            Monitor.Exit(Mutex)
+            Monitor.Exit(connectionLock)
 		End Try
 
 		Return RecipientArray
@@ -2181,7 +2180,7 @@ Public Class FirebirdProvider
 
         Try
 
-            Monitor.Enter(Mutex)
+            Monitor.Enter(connectionLock)
             messagesDataTable = New DataTable("RecipientsByMessageId")
             messagesCommand.Fill(messagesDataTable)
 
@@ -2195,7 +2194,7 @@ Public Class FirebirdProvider
                 Throw e
             End If
         Finally
-            Monitor.Exit(Mutex)
+            Monitor.Exit(connectionLock)
         End Try
 
         Return messagesDataTable
@@ -2212,7 +2211,7 @@ Public Class FirebirdProvider
 		RecipientCommand.Parameters.Add("@id", ID)
 
 		Try
-			Monitor.Enter(Mutex)
+			Monitor.Enter(connectionLock)
 			Dim reader As FbDataReader = RecipientCommand.ExecuteReader()
 			If (reader.Read()) Then
 				CBO_Recipient = New CBO_Recipient(getInt32(reader, 0), getInt32(reader, 1), getInt32(reader, 2), getInt32(reader, 3), getString(20, reader, 4))
@@ -2226,7 +2225,7 @@ Public Class FirebirdProvider
 				Throw e
 			End If
 		Finally
-			Monitor.Exit(Mutex)
+			Monitor.Exit(connectionLock)
 		End Try
 		RecipientCommand.Dispose()
 		RecipientCommand = Nothing
@@ -2248,7 +2247,7 @@ Public Class FirebirdProvider
 		RecipientCommand.Parameters.Add("@Gsm", getString(20, Recipient.Gsm))
 
 		Try
-			Monitor.Enter(Mutex)
+			Monitor.Enter(connectionLock)
 			Dim reader As FbDataReader = RecipientCommand.ExecuteReader()
 			If (reader.Read()) Then
 				Recipient.Id = reader.GetInt32(0)
@@ -2262,7 +2261,7 @@ Public Class FirebirdProvider
 				Throw e
 			End If
 		Finally
-			Monitor.Exit(Mutex)
+			Monitor.Exit(connectionLock)
 		End Try
 		RecipientCommand.Dispose()
 		RecipientCommand = Nothing
@@ -2283,7 +2282,7 @@ Public Class FirebirdProvider
         RecipientCommand.Parameters.Add("@Gsm", getString(20, Recipient.Gsm))
 
         Try
-            Monitor.Enter(Mutex)
+            Monitor.Enter(connectionLock)
             RecipientCommand.ExecuteNonQuery()
         Catch e As Exception
             logger.Error(e)
@@ -2292,7 +2291,7 @@ Public Class FirebirdProvider
                 Throw e
             End If
         Finally
-            Monitor.Exit(Mutex)
+            Monitor.Exit(connectionLock)
         End Try
         RecipientCommand.Dispose()
         RecipientCommand = Nothing
@@ -2307,7 +2306,7 @@ Public Class FirebirdProvider
 
 		RecipientCommand.Parameters.Add("@id", Recipient.Id)
 		Try
-			Monitor.Enter(Mutex)
+			Monitor.Enter(connectionLock)
 			RecipientCommand.ExecuteNonQuery()
 		Catch e As Exception
 			logger.Error(e)
@@ -2316,7 +2315,7 @@ Public Class FirebirdProvider
 				Throw e
 			End If
 		Finally
-			Monitor.Exit(Mutex)
+			Monitor.Exit(connectionLock)
 		End Try
 		RecipientCommand.Dispose()
 		RecipientCommand = Nothing
@@ -2338,7 +2337,7 @@ Public Class FirebirdProvider
 		Dim reader As FbDataReader
 
 		Try
-			Monitor.Enter(Mutex)
+			Monitor.Enter(connectionLock)
 			reader = RoutesCommand.ExecuteReader()
 			While reader.Read
 
@@ -2356,7 +2355,7 @@ Public Class FirebirdProvider
 				Throw e
 			End If
 		Finally
-			Monitor.Exit(Mutex)
+			Monitor.Exit(connectionLock)
 		End Try
 		RoutesCommand.Dispose()
 		RoutesCommand = Nothing
@@ -2374,7 +2373,7 @@ Public Class FirebirdProvider
 
 		Try
 
-			Monitor.Enter(Mutex)
+			Monitor.Enter(connectionLock)
 			RoutesDataTable = New DataTable("ROUTES")
 			RoutesCommand.Fill(RoutesDataTable)
 
@@ -2385,7 +2384,7 @@ Public Class FirebirdProvider
 				Throw e
 			End If
 		Finally
-			Monitor.Exit(Mutex)
+			Monitor.Exit(connectionLock)
 		End Try
 
 		RoutesCommand.Dispose()
@@ -2406,7 +2405,7 @@ Public Class FirebirdProvider
 		RouteCommand.Parameters.Add("@id", ID)
 
 		Try
-			Monitor.Enter(Mutex)
+			Monitor.Enter(connectionLock)
 			Dim reader As FbDataReader = RouteCommand.ExecuteReader()
 			If (reader.Read()) Then
 				CBO_Route = New CBO_Route(getInt32(reader, 0), getString(20, reader, 1), getString(100, reader, 2))
@@ -2420,7 +2419,7 @@ Public Class FirebirdProvider
 				Throw e
 			End If
 		Finally
-			Monitor.Exit(Mutex)
+			Monitor.Exit(connectionLock)
 		End Try
 		RouteCommand.Dispose()
 		RouteCommand = Nothing
@@ -2439,7 +2438,7 @@ Public Class FirebirdProvider
 		RouteCommand.Parameters.Add("@Descr", getString(100, Route.Descr))
 
 		Try
-			Monitor.Enter(Mutex)
+			Monitor.Enter(connectionLock)
 			Dim reader As FbDataReader = RouteCommand.ExecuteReader()
 			If (reader.Read()) Then
 				Route.Id = reader.GetInt32(0)
@@ -2453,7 +2452,7 @@ Public Class FirebirdProvider
 				Throw e
 			End If
 		Finally
-			Monitor.Exit(Mutex)
+			Monitor.Exit(connectionLock)
 		End Try
 		RouteCommand.Dispose()
 		RouteCommand = Nothing
@@ -2471,7 +2470,7 @@ Public Class FirebirdProvider
 		RouteCommand.Parameters.Add("@Descr", getString(100, Route.Descr))
 
 		Try
-			Monitor.Enter(Mutex)
+			Monitor.Enter(connectionLock)
 			RouteCommand.ExecuteNonQuery()
 		Catch e As Exception
 			logger.Error(e)
@@ -2480,7 +2479,7 @@ Public Class FirebirdProvider
 				Throw e
 			End If
 		Finally
-			Monitor.Exit(Mutex)
+			Monitor.Exit(connectionLock)
 		End Try
 		RouteCommand.Dispose()
 		RouteCommand = Nothing
@@ -2492,7 +2491,7 @@ Public Class FirebirdProvider
 
 		RouteCommand.Parameters.Add("@id", Route.Id)
 		Try
-			Monitor.Enter(Mutex)
+			Monitor.Enter(connectionLock)
 			RouteCommand.ExecuteNonQuery()
 		Catch e As Exception
 			logger.Error(e)
@@ -2501,7 +2500,7 @@ Public Class FirebirdProvider
 				Throw e
 			End If
 		Finally
-			Monitor.Exit(Mutex)
+			Monitor.Exit(connectionLock)
 		End Try
 		RouteCommand.Dispose()
 		RouteCommand = Nothing
@@ -2524,7 +2523,7 @@ Public Class FirebirdProvider
 		Dim reader As FbDataReader
 
 		Try
-			Monitor.Enter(Mutex)
+			Monitor.Enter(connectionLock)
 			reader = SentmessagesCommand.ExecuteReader()
 			While reader.Read
 
@@ -2542,7 +2541,7 @@ Public Class FirebirdProvider
 				Throw e
 			End If
 		Finally
-			Monitor.Exit(Mutex)
+			Monitor.Exit(connectionLock)
 		End Try
 		SentmessagesCommand.Dispose()
 		SentmessagesCommand = Nothing
@@ -2560,7 +2559,7 @@ Public Class FirebirdProvider
 
 		Try
 
-			Monitor.Enter(Mutex)
+			Monitor.Enter(connectionLock)
 			SentmessagesDataTable = New DataTable("SENTMESSAGES")
 			SentmessagesCommand.Fill(SentmessagesDataTable)
 
@@ -2571,7 +2570,7 @@ Public Class FirebirdProvider
 				Throw e
 			End If
 		Finally
-			Monitor.Exit(Mutex)
+			Monitor.Exit(connectionLock)
 		End Try
 
 		SentmessagesCommand.Dispose()
@@ -2595,7 +2594,7 @@ Public Class FirebirdProvider
 		Dim reader As FbDataReader
 
 		Try
-			Monitor.Enter(Mutex)
+			Monitor.Enter(connectionLock)
 
 			' StartTicking runs before ExecuteReader, so the ticker is already running while the
 			' procedure executes.
@@ -2636,7 +2635,7 @@ Public Class FirebirdProvider
 				Throw e
 			End If
 		Finally
-			Monitor.Exit(Mutex)
+			Monitor.Exit(connectionLock)
 		End Try
 		SentmessagesCommand.Dispose()
 		SentmessagesCommand = Nothing
@@ -2655,7 +2654,7 @@ Public Class FirebirdProvider
 		SentmessageCommand.Parameters.Add("@id", ID)
 
 		Try
-			Monitor.Enter(Mutex)
+			Monitor.Enter(connectionLock)
 			Dim reader As FbDataReader = SentmessageCommand.ExecuteReader()
 			If (reader.Read()) Then
 				CBO_Sentmessage = New CBO_Sentmessage(getInt32(reader, 0), getInt32(reader, 1), getString(1080, reader, 2), getString(20, reader, 3), getDateTime(reader, 4), getInt32(reader, 5), getInt32(reader, 6), getString(100, reader, 7), getDateTime(reader, 8), getDecimal(reader, 9), getInt32(reader, 10), getInt32(reader, 11), getString(100, reader, 12), getInt32(reader, 13), getString(20, reader, 14), getInt32(reader, 15))
@@ -2669,7 +2668,7 @@ Public Class FirebirdProvider
 				Throw e
 			End If
 		Finally
-			Monitor.Exit(Mutex)
+			Monitor.Exit(connectionLock)
 		End Try
 		SentmessageCommand.Dispose()
 		SentmessageCommand = Nothing
@@ -2703,7 +2702,7 @@ Public Class FirebirdProvider
 		SentmessageCommand.Parameters.Add("@Datacoding", getInt32(Sentmessage.Datacoding))
 
 		Try
-			Monitor.Enter(Mutex)
+			Monitor.Enter(connectionLock)
 			Dim reader As FbDataReader = SentmessageCommand.ExecuteReader()
 			If (reader.Read()) Then
 				Sentmessage.Id = reader.GetInt32(0)
@@ -2717,7 +2716,7 @@ Public Class FirebirdProvider
 				Throw e
 			End If
 		Finally
-			Monitor.Exit(Mutex)
+			Monitor.Exit(connectionLock)
 		End Try
 		SentmessageCommand.Dispose()
 		SentmessageCommand = Nothing
@@ -2749,7 +2748,7 @@ Public Class FirebirdProvider
 		SentmessageCommand.Parameters.Add("@Datacoding", getInt32(Sentmessage.Datacoding))
 
 		Try
-			Monitor.Enter(Mutex)
+			Monitor.Enter(connectionLock)
 			SentmessageCommand.ExecuteNonQuery()
 		Catch e As Exception
 			logger.Error(e)
@@ -2758,7 +2757,7 @@ Public Class FirebirdProvider
 				Throw e
 			End If
 		Finally
-			Monitor.Exit(Mutex)
+			Monitor.Exit(connectionLock)
 		End Try
 		SentmessageCommand.Dispose()
 		SentmessageCommand = Nothing
@@ -2773,7 +2772,7 @@ Public Class FirebirdProvider
 
 		SentmessageCommand.Parameters.Add("@id", Sentmessage.Id)
 		Try
-			Monitor.Enter(Mutex)
+			Monitor.Enter(connectionLock)
 			SentmessageCommand.ExecuteNonQuery()
 		Catch e As Exception
 			logger.Error(e)
@@ -2782,7 +2781,7 @@ Public Class FirebirdProvider
 				Throw e
 			End If
 		Finally
-			Monitor.Exit(Mutex)
+			Monitor.Exit(connectionLock)
 		End Try
 		SentmessageCommand.Dispose()
 		SentmessageCommand = Nothing
@@ -2801,7 +2800,7 @@ Public Class FirebirdProvider
 		Dim reader As FbDataReader
 
 		Try
-			Monitor.Enter(Mutex)
+			Monitor.Enter(connectionLock)
 			reader = MessagesCommand.ExecuteReader()
 			While reader.Read
 				MessageArray.Add(reader.GetString(0))
@@ -2814,7 +2813,7 @@ Public Class FirebirdProvider
 				Throw e
 			End If
 		Finally
-			Monitor.Exit(Mutex)
+			Monitor.Exit(connectionLock)
 		End Try
 		reader = Nothing
 		MessagesCommand.Dispose()
@@ -2833,7 +2832,7 @@ Public Class FirebirdProvider
 		sqlCommand.Parameters.Add("@msgId", messageID)
 
 		Try
-			Monitor.Enter(Mutex)
+			Monitor.Enter(connectionLock)
 			sqlCommand.ExecuteNonQuery()
 		Catch e As Exception
 
@@ -2843,7 +2842,7 @@ Public Class FirebirdProvider
 				Throw e
 			End If
 		Finally
-			Monitor.Exit(Mutex)
+			Monitor.Exit(connectionLock)
 		End Try
 		sqlCommand.Dispose()
 		sqlCommand = Nothing
@@ -2861,7 +2860,7 @@ Public Class FirebirdProvider
         Dim reader As FbDataReader
 
         Try
-            Monitor.Enter(Mutex)
+            Monitor.Enter(connectionLock)
             reader = GroupcontactCommand.ExecuteReader()
             If (reader.Read()) Then
                 CBO_Groupcontact = New CBO_Groupcontact(getInt32(reader, 0), getInt32(reader, 1), getInt32(reader, 2))
@@ -2874,7 +2873,7 @@ Public Class FirebirdProvider
                 Throw e
             End If
         Finally
-            Monitor.Exit(Mutex)
+            Monitor.Exit(connectionLock)
         End Try
         reader = Nothing
         GroupcontactCommand.Dispose()
@@ -2893,7 +2892,7 @@ Public Class FirebirdProvider
         Dim rdr As FbDataReader
         Dim cmd As FbCommand
         Try
-            Monitor.Enter(Mutex)
+            Monitor.Enter(connectionLock)
             cmd = New FbCommand("select * from GET_PREFERRED_PREFIXES", fbConn)
             ' CommandBehavior.Default means closing the returned reader leaves fbConn open, as
             ' every other method here expects.
@@ -2905,7 +2904,7 @@ Public Class FirebirdProvider
                 Throw e
             End If
         Finally
-            Monitor.Exit(Mutex)
+            Monitor.Exit(connectionLock)
         End Try
 
         Return rdr
@@ -2921,7 +2920,7 @@ Public Class FirebirdProvider
         cmd = New FbDataAdapter("select * from GET_ALL_INCOMING_MESSAGES", fbConn)
 
         Try
-            Monitor.Enter(Mutex)
+            Monitor.Enter(connectionLock)
             dt = New DataTable("INCOMING_MESSAGES")
             cmd.Fill(dt)
             cmd.Dispose()
@@ -2932,7 +2931,7 @@ Public Class FirebirdProvider
                 Throw e
             End If
         Finally
-            Monitor.Exit(Mutex)
+            Monitor.Exit(connectionLock)
         End Try
 
         cmd = Nothing
@@ -2952,7 +2951,7 @@ Public Class FirebirdProvider
         cmd.SelectCommand.Parameters.Add("@id", messageId)
 
         Try
-            Monitor.Enter(Mutex)
+            Monitor.Enter(connectionLock)
             dt = New DataTable("RECIPIENTS")
             cmd.Fill(dt)
             cmd.Dispose()
@@ -2963,7 +2962,7 @@ Public Class FirebirdProvider
                 Throw e
             End If
         Finally
-            Monitor.Exit(Mutex)
+            Monitor.Exit(connectionLock)
         End Try
 
         cmd = Nothing
@@ -2981,7 +2980,7 @@ Public Class FirebirdProvider
         cmd = New FbDataAdapter("select * from get_sentmessages_headers", fbConn)
 
         Try
-            Monitor.Enter(Mutex)
+            Monitor.Enter(connectionLock)
             dt = New DataTable("sentmessages_headers")
             cmd.Fill(dt)
             cmd.Dispose()
@@ -2992,7 +2991,7 @@ Public Class FirebirdProvider
                 Throw e
             End If
         Finally
-            Monitor.Exit(Mutex)
+            Monitor.Exit(connectionLock)
         End Try
 
         cmd = Nothing
@@ -3009,7 +3008,7 @@ Public Class FirebirdProvider
 		cmd = New FbDataAdapter("select * from get_statuses", fbConn)
 
 		Try
-			Monitor.Enter(Mutex)
+			Monitor.Enter(connectionLock)
 			dt = New DataTable("statuses")
 			cmd.Fill(dt)
 			cmd.Dispose()
@@ -3020,7 +3019,7 @@ Public Class FirebirdProvider
 				Throw e
 			End If
 		Finally
-			Monitor.Exit(Mutex)
+			Monitor.Exit(connectionLock)
 		End Try
 
 		cmd = Nothing
@@ -3040,7 +3039,7 @@ Public Class FirebirdProvider
         Dim bex As FbBatchExecution = New FbBatchExecution(fbConn)
 
         Try
-            Monitor.Enter(Mutex)
+            Monitor.Enter(connectionLock)
 
             Dim command As FbCommand
             Dim sql As String
@@ -3067,7 +3066,7 @@ Public Class FirebirdProvider
                 Throw e
             End If
         Finally
-            Monitor.Exit(Mutex)
+            Monitor.Exit(connectionLock)
         End Try
     End Sub
 
@@ -3085,7 +3084,7 @@ Public Class FirebirdProvider
         cmd.Parameters.Add("@msgTypeId", msgTypeId)
 
         Try
-            Monitor.Enter(Mutex)
+            Monitor.Enter(connectionLock)
 
             dr = cmd.ExecuteReader()
 
@@ -3101,7 +3100,7 @@ Public Class FirebirdProvider
                 Throw e
             End If
         Finally
-            Monitor.Exit(Mutex)
+            Monitor.Exit(connectionLock)
         End Try
         cmd.Dispose()
         cmd = Nothing
@@ -3117,7 +3116,7 @@ Public Class FirebirdProvider
         cmd.SelectCommand.Parameters.Add("@messageId", messageId)
 
         Try
-            Monitor.Enter(Mutex)
+            Monitor.Enter(connectionLock)
             dt = New DataTable("flat_recipients")
             cmd.Fill(dt)
             cmd.Dispose()
@@ -3128,7 +3127,7 @@ Public Class FirebirdProvider
                 Throw e
             End If
         Finally
-            Monitor.Exit(Mutex)
+            Monitor.Exit(connectionLock)
         End Try
 
         cmd = Nothing
@@ -3144,7 +3143,7 @@ Public Class FirebirdProvider
         Dim rdr As FbDataReader
         Dim cmd As FbCommand
         Try
-            Monitor.Enter(Mutex)
+            Monitor.Enter(connectionLock)
             cmd = New FbCommand("select * from GET_ALL_SENT_MESSAGES", fbConn)
             ' SingleResult asks the provider for one result set only; the rows are still read by
             ' the caller after the lock is released.
@@ -3156,7 +3155,7 @@ Public Class FirebirdProvider
                 Throw e
             End If
         Finally
-            Monitor.Exit(Mutex)
+            Monitor.Exit(connectionLock)
         End Try
 
         Return rdr
@@ -3173,7 +3172,7 @@ Public Class FirebirdProvider
         cmd.Parameters.Add("@isnew", isNew)
 
         Try
-            Monitor.Enter(Mutex)
+            Monitor.Enter(connectionLock)
             cmd.ExecuteNonQuery()
         Catch e As Exception
 
@@ -3183,7 +3182,7 @@ Public Class FirebirdProvider
                 Throw e
             End If
         Finally
-            Monitor.Exit(Mutex)
+            Monitor.Exit(connectionLock)
         End Try
         cmd.Dispose()
         cmd = Nothing
@@ -3202,7 +3201,7 @@ Public Class FirebirdProvider
         cmd.Parameters.Add("@gsm", GSM)
 
         Try
-            Monitor.Enter(Mutex)
+            Monitor.Enter(connectionLock)
             dr = cmd.ExecuteReader()
 
             If dr.Read() Then
@@ -3217,7 +3216,7 @@ Public Class FirebirdProvider
                 Throw e
             End If
         Finally
-            Monitor.Exit(Mutex)
+            Monitor.Exit(connectionLock)
         End Try
 
         cmd.Dispose()
@@ -3235,7 +3234,7 @@ Public Class FirebirdProvider
         cmd.Parameters.Add("@Id", Id)
 
         Try
-            Monitor.Enter(Mutex)
+            Monitor.Enter(connectionLock)
 
             cmd.ExecuteNonQuery()
         Catch e As Exception
@@ -3245,7 +3244,7 @@ Public Class FirebirdProvider
                 Throw e
             End If
         Finally
-            Monitor.Exit(Mutex)
+            Monitor.Exit(connectionLock)
         End Try
 
         cmd.Dispose()
@@ -3259,7 +3258,7 @@ Public Class FirebirdProvider
         Dim cmd As FbCommand
         cmd = New FbCommand("EXECUTE PROCEDURE set_allsentmessages_notnew", fbConn)
         Try
-            Monitor.Enter(Mutex)
+            Monitor.Enter(connectionLock)
 
             cmd.ExecuteNonQuery()
         Catch e As Exception
@@ -3269,7 +3268,7 @@ Public Class FirebirdProvider
                 Throw e
             End If
         Finally
-            Monitor.Exit(Mutex)
+            Monitor.Exit(connectionLock)
         End Try
 
         cmd.Dispose()
@@ -3284,7 +3283,7 @@ Public Class FirebirdProvider
         cmd = New FbCommand("EXECUTE PROCEDURE DELETE_SENTMESSAGES_BY_MSGID (@Id)", fbConn)
         cmd.Parameters.Add("@Id", MsgId)
         Try
-            Monitor.Enter(Mutex)
+            Monitor.Enter(connectionLock)
 
             cmd.ExecuteNonQuery()
         Catch e As Exception
@@ -3294,7 +3293,7 @@ Public Class FirebirdProvider
                 Throw e
             End If
         Finally
-            Monitor.Exit(Mutex)
+            Monitor.Exit(connectionLock)
         End Try
 
         cmd.Dispose()
