@@ -522,12 +522,12 @@ Public Module DataModule
                 Dim i As Integer = 0
                 Dim row As DataRow
                 Dim total_num As Integer = 0
-                Dim rual As UltraDataRow
+                Dim targetRow As UltraDataRow
                 For Each row In dt.Rows
-                        rual = ds.Rows(i)
-                        rual("id") = row("id")
-                        rual("recname") = row("recname")
-                        rual("reccount") = row("reccount")
+                        targetRow = ds.Rows(i)
+                        targetRow("id") = row("id")
+                        targetRow("recname") = row("recname")
+                        targetRow("reccount") = row("reccount")
                         ' total_num is the sum of reccount, e.g. rows with 10, 1 and 5
                         ' return 16. A DBNull reccount makes CInt throw.
                         total_num = total_num + CInt(row("reccount"))
