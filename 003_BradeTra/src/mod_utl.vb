@@ -323,23 +323,22 @@ Public Class CountryTemplator
         Dim s As New System.IO.StreamReader(path)
         Dim line As String
 
-        Dim a, b As String
-        Dim c, d As String
+        Dim countryName, countryShortcut As String
+        Dim header As String
         Dim ct As CountryTemplate = Nothing
 
         line = s.ReadLine
-        c = ""
-        d = ""
+        header = ""
         While line <> Nothing
             line = line.Trim
 
             If line.StartsWith("[") Then
-                c = line.Substring(1, Len(line) - 2)
-                b = c.Split()(0)
+                header = line.Substring(1, Len(line) - 2)
+                countryShortcut = header.Split()(0)
 
-                a = c.Substring(b.Length + 1, c.Length - b.Length - 1)
+                countryName = header.Substring(countryShortcut.Length + 1, header.Length - countryShortcut.Length - 1)
 
-                ct = New CountryTemplate(b, a)
+                ct = New CountryTemplate(countryShortcut, countryName)
 
                 _Templates.Add(ct)
             Else
