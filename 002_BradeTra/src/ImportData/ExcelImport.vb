@@ -160,16 +160,16 @@ Namespace ImportData
             ' Walks backwards by index. A row is empty when every cell is DBNull or converts to an
             ' empty string.
             For i As Integer = SourceData.Rows.Count - 1 To 0 Step -1
-                Dim tmpBool As Boolean = True
+                Dim rowIsEmpty As Boolean = True
 
                 For nNo As Integer = 0 To SourceData.Columns.Count - 1
                     If Not IsDBNull(SourceData.Rows(i)(nNo)) AndAlso CType(SourceData.Rows(i)(nNo), String).Length > 0 Then
-                        tmpBool = False
+                        rowIsEmpty = False
                         Exit For
                     End If
                 Next
 
-                If tmpBool = True Then
+                If rowIsEmpty = True Then
                     SourceData.Rows(i).Delete()
                 End If
             Next
