@@ -92,14 +92,14 @@ Public Class GSMCorrecter
 
     Protected Function getStartingNetwork(ByVal gsmNumber As String, ByVal gsmc As GSMCountry) As String
         Dim gn As String
-        Dim Gsms As String = ""
+        Dim matchedPrefix As String = ""
         For Each gn In gsmc.NetworkPrefixes
             If gsmNumber.StartsWith(gn) Then
-                Gsms = gn
+                matchedPrefix = gn
                 Exit For
             End If
         Next gn
-        Return Gsms
+        Return matchedPrefix
     End Function
 
     ''' <summary>
@@ -110,25 +110,25 @@ Public Class GSMCorrecter
     ''' </summary>
     Protected Function getCorrectedNumber(ByVal gsmNumber As String, ByVal gsmc As GSMCountry, ByVal PresumeCorrect As Boolean)
         Dim gn As String
-        Dim Gsmn As String = ""
+        Dim corrected As String = ""
         For Each gn In gsmc.NetworkPrefixes
             If PresumeCorrect AndAlso gsmNumber.StartsWith(gsmc.Prefix & gn) Then
-                Gsmn = gsmNumber
+                corrected = gsmNumber
             ElseIf Not PresumeCorrect Then
                 If gsmNumber.StartsWith(gn) Then
-                    Gsmn = gsmc.Prefix & gsmNumber
+                    corrected = gsmc.Prefix & gsmNumber
                 ElseIf gsmNumber.StartsWith("0" & gn) Then
-                    Gsmn = gsmc.Prefix & gsmNumber.Substring(1, Len(gsmNumber) - 1)
+                    corrected = gsmc.Prefix & gsmNumber.Substring(1, Len(gsmNumber) - 1)
                 End If
             End If
 
         Next gn
-        Return Gsmn
+        Return corrected
     End Function
 
     Function getCorrectedNumber(ByVal gsmNumber As String) As String
         Dim ctr As Integer
-        Dim tmpG As String = ""
+        Dim correctedNumber As String = ""
         gsmNumber = removeAllButNumbers(gsmNumber)
         Dim gsmc As GSMCountry
         If gsmNumber <> Nothing Then
@@ -144,27 +144,27 @@ Public Class GSMCorrecter
             ' Only numbers longer than 10 digits are checked for an existing country prefix.
             If Len(gsmNumber) > 10 Then
                 ctr = 0
-                Do While ctr < Countries.Count And tmpG = ""
+                Do While ctr < Countries.Count And correctedNumber = ""
                     gsmc = CType(Countries.Item(ctr), GSMCountry)
-                    tmpG = getCorrectedNumber(gsmNumber, gsmc, True)
+                    correctedNumber = getCorrectedNumber(gsmNumber, gsmc, True)
                     ctr += 1
                 Loop
             End If
             ctr = 0
-            Do While ctr < Countries.Count And tmpG = ""
+            Do While ctr < Countries.Count And correctedNumber = ""
                 gsmc = CType(Countries.Item(ctr), GSMCountry)
                 ' Stops at the first priority 0 country, so prioritised countries must come first
                 ' in the provider order.
                 If gsmc.Priority = 0 Then Exit Do
-                tmpG = getCorrectedNumber(gsmNumber, gsmc, False)
+                correctedNumber = getCorrectedNumber(gsmNumber, gsmc, False)
                 ctr += 1
             Loop
             ' An unmatched number of 10 to 19 digits is kept as is. Anything else returns "".
-            If tmpG = "" AndAlso (Len(gsmNumber) >= 10 And Len(gsmNumber) < 20) Then
-                tmpG = gsmNumber
+            If correctedNumber = "" AndAlso (Len(gsmNumber) >= 10 And Len(gsmNumber) < 20) Then
+                correctedNumber = gsmNumber
             End If
         End If
-        Return tmpG
+        Return correctedNumber
     End Function
 
 End Class
