@@ -83,17 +83,17 @@ Public Class frmAbout
         ' Automatic mode mails the report through MAPI with attachments. Manual mode writes
         ' SupportData\mail.txt and opens that folder.
         Dim mapi As New Win32Mapi.Mapi
-        Dim buff As String
-        Dim lnebreak As String
+        Dim regDataFile As String
+        Dim lineBreak As String
         Dim bodymsg As String
         Dim dlg As frpSupportData
-        Dim buff2 As String
-        Dim buff3 As String
+        Dim commLogFile As String
+        Dim databaseFile As String
         Dim des As String
         Dim startUpPath As String
 
         startUpPath = Application.StartupPath
-        lnebreak = Environment.NewLine
+        lineBreak = Environment.NewLine
 
         Properties.ExportRegData()
 
@@ -104,24 +104,24 @@ Public Class frmAbout
         End If
 
         dlg = New frpSupportData
-        Dim intCustomer As CBO_Internal
+        Dim internals As CBO_Internal
         ' Record 1 supplies the database version line of the report.
-        intCustomer = DataModule.provider.GetInternal(1)
+        internals = DataModule.provider.GetInternal(1)
         dlg.ShowDialog()
 
         ' Nothing is sent or written if the user does not confirm. The dialog is still disposed
         ' below.
         If dlg.SendData Then
             bodymsg = "Messenger Support Help Data"
-            bodymsg = bodymsg & lnebreak & lnebreak
+            bodymsg = bodymsg & lineBreak & lineBreak
             bodymsg = bodymsg & "Request Date and Time: " & Date.Now.ToString
-            bodymsg = bodymsg & lnebreak & lnebreak
+            bodymsg = bodymsg & lineBreak & lineBreak
             bodymsg = bodymsg & "Program name: " & Application.ProductName.ToString
-            bodymsg = bodymsg & lnebreak
+            bodymsg = bodymsg & lineBreak
             bodymsg = bodymsg & "Program version: " & Application.ProductVersion.ToString
-            bodymsg = bodymsg & lnebreak
-            bodymsg = bodymsg & "Database version: " & intCustomer.Ver.ToString
-            bodymsg = bodymsg & lnebreak & lnebreak
+            bodymsg = bodymsg & lineBreak
+            bodymsg = bodymsg & "Database version: " & internals.Ver.ToString
+            bodymsg = bodymsg & lineBreak & lineBreak
             bodymsg = bodymsg & "Registry Data: "
 
             ' Each section reads OK when its file was attached, ERROR when the file was missing
@@ -130,36 +130,36 @@ Public Class frmAbout
                 Try
                     mapi.Logon(IntPtr.Zero)
 
-                    buff = startUpPath & "\SupportData\InfoBipReg.txt"
-                    buff2 = startUpPath & "\SupportData\InfoBipLog.txt"
-                    buff3 = startUpPath & "\firebird.fdb"
+                    regDataFile = startUpPath & "\SupportData\InfoBipReg.txt"
+                    commLogFile = startUpPath & "\SupportData\InfoBipLog.txt"
+                    databaseFile = startUpPath & "\firebird.fdb"
 
                     ' Errors from recipients, attachments or Send are only logged here. The outer
                     ' handler's message appears only for a Logon failure.
                     Try
                         mapi.AddRecip(Properties.Container.SupportAddress)
-                        If System.IO.File.Exists(buff) Then
+                        If System.IO.File.Exists(regDataFile) Then
                             bodymsg = bodymsg & "OK"
-                            mapi.Attach(buff)
+                            mapi.Attach(regDataFile)
                         Else
                             bodymsg = bodymsg & "ERROR"
                         End If
 
-                        bodymsg = bodymsg & lnebreak
+                        bodymsg = bodymsg & lineBreak
                         bodymsg = bodymsg & "Communication Log Data: "
-                        If System.IO.File.Exists(buff2) Then
+                        If System.IO.File.Exists(commLogFile) Then
                             bodymsg = bodymsg & "OK"
-                            mapi.Attach(buff2)
+                            mapi.Attach(commLogFile)
                         Else
                             bodymsg = bodymsg & "ERROR"
                         End If
 
-                        bodymsg = bodymsg & lnebreak
+                        bodymsg = bodymsg & lineBreak
                         bodymsg = bodymsg & "Database: "
                         If dlg.SendDatabase Then
-                            If System.IO.File.Exists(buff3) Then
+                            If System.IO.File.Exists(databaseFile) Then
                                 bodymsg = bodymsg & "OK"
-                                mapi.Attach(buff3)
+                                mapi.Attach(databaseFile)
                             Else
                                 bodymsg = bodymsg & "ERROR"
                             End If
@@ -167,9 +167,9 @@ Public Class frmAbout
                             bodymsg = bodymsg & "NO"
                         End If
 
-                        bodymsg = bodymsg & lnebreak & lnebreak
+                        bodymsg = bodymsg & lineBreak & lineBreak
                         bodymsg = bodymsg & "Problem description: "
-                        bodymsg = bodymsg & lnebreak & lnebreak
+                        bodymsg = bodymsg & lineBreak & lineBreak
                         bodymsg = bodymsg & dlg.MsgSupportText
 
                         mapi.SetSender("InfoBip Messenger Support")
@@ -188,13 +188,13 @@ Public Class frmAbout
                 ' In manual mode the user attaches the files, so the report only says they were
                 ' sent by hand.
                 bodymsg = bodymsg & "Manually sent"
-                bodymsg = bodymsg & lnebreak
+                bodymsg = bodymsg & lineBreak
                 bodymsg = bodymsg & "Communication Log Data: "
                 bodymsg = bodymsg & "Manually sent"
 
-                bodymsg = bodymsg & lnebreak & lnebreak
+                bodymsg = bodymsg & lineBreak & lineBreak
                 bodymsg = bodymsg & "Problem description: "
-                bodymsg = bodymsg & lnebreak & lnebreak
+                bodymsg = bodymsg & lineBreak & lineBreak
                 bodymsg = bodymsg & dlg.MsgSupportText
 
                 ' Keeps SupportData matching the choice: a database copy left from an earlier
