@@ -26,7 +26,7 @@ Public Class frmAbout
     ''' True means no session is active and the remote button offers to connect. KillProcess always
     ''' resets it to True.
     ''' </summary>
-    Private mode As Boolean
+    Private isDisconnected As Boolean
     ''' <summary>
     ''' Set by WaitServer when the connect process exits or is aborted.
     ''' </summary>
@@ -49,7 +49,7 @@ Public Class frmAbout
             ubDebug.Dispose()
             ubDebug = Nothing
         End If
-        mode = True
+        isDisconnected = True
     End Sub
 
     Private Sub afterLoad(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
@@ -63,7 +63,7 @@ Public Class frmAbout
             ubDebug.Text = Translator.GetExternalString("button_support")
         End If
         If Properties.Container.RemoteControl Then
-            If mode Then
+            If isDisconnected Then
                 ubRemote.Text = Translator.GetExternalString("button_remoteConn")
             Else
                 ubRemote.Text = Translator.GetExternalString("button_remoteDisconn")
@@ -225,7 +225,7 @@ Public Class frmAbout
     End Sub
 
     Private Sub ubRemote_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ubRemote.Click
-        If mode Then
+        If isDisconnected Then
             If frmMessageBox.MsgBox(Translator.GetExternalString("remoteConn_text_connect"), MsgBoxStyle.YesNo, "Pitanje", True) = MsgBoxResult.Yes Then
                 Dim rcd As frmRemoteConn
                 Dim args As String
@@ -276,7 +276,7 @@ Public Class frmAbout
                                 connect = Nothing
                                 ' The listening server keeps running while the form switches to
                                 ' disconnect mode.
-                                mode = False
+                                isDisconnected = False
                                 ubRemote.Text = Translator.GetExternalString("button_remoteDisconn")
                             End If
                         Else
@@ -330,7 +330,7 @@ Public Class frmAbout
     End Function
 
     ''' <summary>
-    ''' A failed Kill is logged, and the mode and button text are reset anyway.
+    ''' A failed Kill is logged, and isDisconnected and the button text are reset anyway.
     ''' </summary>
     Public Sub KillProcess()
         Try
@@ -340,7 +340,7 @@ Public Class frmAbout
         Catch ex As Exception
             logger.Error(ex)
         End Try
-        mode = True
+        isDisconnected = True
         ubRemote.Text = Translator.GetExternalString("button_remoteConn")
     End Sub
 
