@@ -176,17 +176,17 @@ Public Class ucCountryPriority
         _changed = True
 
 
-        Dim selValue As String = CStr(ugCountries.Rows(first).Cells(0).Value)
-        Dim Value As Integer = CInt(ugCountries.Rows(first).Cells(1).Value)
-        Dim Priority As Integer = CInt(ugCountries.Rows(first).Cells(2).Value)
+        Dim countryName As String = CStr(ugCountries.Rows(first).Cells(0).Value)
+        Dim countryId As Integer = CInt(ugCountries.Rows(first).Cells(1).Value)
+        Dim countryPriority As Integer = CInt(ugCountries.Rows(first).Cells(2).Value)
 
         ugCountries.Rows(first).Cells(0).Value = ugCountries.Rows(second).Cells(0).Value
         ugCountries.Rows(first).Cells(1).Value = ugCountries.Rows(second).Cells(1).Value
         ugCountries.Rows(first).Cells(2).Value = ugCountries.Rows(second).Cells(2).Value
 
-        ugCountries.Rows(second).Cells(0).Value = selValue
-        ugCountries.Rows(second).Cells(1).Value = Value
-        ugCountries.Rows(second).Cells(2).Value = Priority
+        ugCountries.Rows(second).Cells(0).Value = countryName
+        ugCountries.Rows(second).Cells(1).Value = countryId
+        ugCountries.Rows(second).Cells(2).Value = countryPriority
 
     End Sub
 
