@@ -2171,21 +2171,21 @@ Public Class FirebirdProvider
 
     Overrides Function GetRecipientsByMessageIdDT(ByVal messageId As Int32) As DataTable
 
-        Dim messagesCommand As FbDataAdapter
-        Dim messagesDataTable As DataTable
+        Dim recipientsCommand As FbDataAdapter
+        Dim recipientsDataTable As DataTable
 
-        messagesDataTable = Nothing
-        messagesCommand = New FbDataAdapter("SELECT Id, Messages_id, Group_id, Contact_id, Gsm FROM GET_RECIPIENTS_BY_MESSAGE_ID (@id)", fbConn)
-        messagesCommand.SelectCommand.Parameters.Add("@id", messageId)
+        recipientsDataTable = Nothing
+        recipientsCommand = New FbDataAdapter("SELECT Id, Messages_id, Group_id, Contact_id, Gsm FROM GET_RECIPIENTS_BY_MESSAGE_ID (@id)", fbConn)
+        recipientsCommand.SelectCommand.Parameters.Add("@id", messageId)
 
         Try
 
             Monitor.Enter(connectionLock)
-            messagesDataTable = New DataTable("RecipientsByMessageId")
-            messagesCommand.Fill(messagesDataTable)
+            recipientsDataTable = New DataTable("RecipientsByMessageId")
+            recipientsCommand.Fill(recipientsDataTable)
 
-            messagesCommand.Dispose()
-            messagesCommand = Nothing
+            recipientsCommand.Dispose()
+            recipientsCommand = Nothing
 
         Catch e As Exception
             logger.Error(e)
@@ -2197,7 +2197,7 @@ Public Class FirebirdProvider
             Monitor.Exit(connectionLock)
         End Try
 
-        Return messagesDataTable
+        Return recipientsDataTable
     End Function
 
 	''' <summary>
@@ -2794,16 +2794,16 @@ Public Class FirebirdProvider
 	''' order the procedure yields them.
 	''' </summary>
 	Overrides Function GetRecipientGSMSbyMessageId(ByVal messageId As Integer) As IList
-		Dim MessageArray As New ArrayList()
-		Dim MessagesCommand As New FbCommand("SELECT gsm FROM GET_RECIPIENTS_GSM (@MESSAGE_ID)", fbConn)
-		MessagesCommand.Parameters.Add("@MESSAGE_ID", messageId)
+		Dim gsmArray As New ArrayList()
+		Dim gsmCommand As New FbCommand("SELECT gsm FROM GET_RECIPIENTS_GSM (@MESSAGE_ID)", fbConn)
+		gsmCommand.Parameters.Add("@MESSAGE_ID", messageId)
 		Dim reader As FbDataReader
 
 		Try
 			Monitor.Enter(connectionLock)
-			reader = MessagesCommand.ExecuteReader()
+			reader = gsmCommand.ExecuteReader()
 			While reader.Read
-				MessageArray.Add(reader.GetString(0))
+				gsmArray.Add(reader.GetString(0))
 			End While
 			reader.Close()
 		Catch e As Exception
@@ -2816,10 +2816,10 @@ Public Class FirebirdProvider
 			Monitor.Exit(connectionLock)
 		End Try
 		reader = Nothing
-		MessagesCommand.Dispose()
-		MessagesCommand = Nothing
+		gsmCommand.Dispose()
+		gsmCommand = Nothing
 
-		Return MessageArray
+		Return gsmArray
 	End Function
 
 	''' <summary>
