@@ -591,11 +591,11 @@ Public Class Properties
     ''' when saved.
     ''' </summary>
     Public Shared Sub SaveKey(ByVal name As String, ByVal value As String)
-        Dim files As RegistryKey = Registry.CurrentUser.OpenSubKey("SOFTWARE", True)
-        Dim subkey As RegistryKey = files.OpenSubKey("BradeTra", True)
+        Dim softwareKey As RegistryKey = Registry.CurrentUser.OpenSubKey("SOFTWARE", True)
+        Dim subkey As RegistryKey = softwareKey.OpenSubKey("BradeTra", True)
         If subkey Is Nothing Then
-            files.CreateSubKey("BradeTra")
-            subkey = files.OpenSubKey("BradeTra", True)
+            softwareKey.CreateSubKey("BradeTra")
+            subkey = softwareKey.OpenSubKey("BradeTra", True)
         End If
         subkey.SetValue(name, value)
     End Sub
@@ -606,11 +606,11 @@ Public Class Properties
     ''' because in VB comparing Nothing = "" is True.
     ''' </summary>
     Public Shared Function LoadKey(ByVal name As String, Optional ByVal DefaultValue As String = Nothing) As String
-        Dim files As RegistryKey = Registry.CurrentUser.OpenSubKey("SOFTWARE", True)
+        Dim softwareKey As RegistryKey = Registry.CurrentUser.OpenSubKey("SOFTWARE", True)
         Dim sValue As String
-        Dim subkey As RegistryKey = files.OpenSubKey("BradeTra", True)
+        Dim subkey As RegistryKey = softwareKey.OpenSubKey("BradeTra", True)
         sValue = DefaultValue
-        If subkey Is Nothing Then subkey = files.CreateSubKey("BradeTra")
+        If subkey Is Nothing Then subkey = softwareKey.CreateSubKey("BradeTra")
         If subkey Is Nothing Then
             sValue = "RK_NULL"
         Else
@@ -630,7 +630,7 @@ Public Class Properties
     Public Shared Sub ExportRegData()
         Dim sSource As String
         Dim sDestination As String
-        Dim sCharacter As String = """"
+        Dim quote As String = """"
         sSource = "HKEY_CURRENT_USER\SOFTWARE\BradeTra"
         sDestination = Path.Combine(Application.StartupPath, "SupportData")
         ' Does nothing if the folder already exists.
@@ -642,7 +642,7 @@ Public Class Properties
             Dim names As String() = New String() {}
             If Not key Is Nothing Then names = key.GetValueNames()
             For Each name As String In names
-                writer.WriteLine(sCharacter + name + sCharacter + "=" + sCharacter + CStr(key.GetValue(name)) + sCharacter)
+                writer.WriteLine(quote + name + quote + "=" + quote + CStr(key.GetValue(name)) + quote)
             Next
         Finally
             writer.Dispose()
