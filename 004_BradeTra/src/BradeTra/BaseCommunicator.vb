@@ -265,11 +265,11 @@ Public MustInherit Class BaseCommunicator
             Try
                 If CommType = CommunicationType.SendSMS Then
                     'applying the relevant property
-                    Dim request2 As cynonix.wsRequest = CType(request, cynonix.wsRequest)
+                    Dim smsRequest As cynonix.wsRequest = CType(request, cynonix.wsRequest)
 
-                    request2.ProcessMethod = _ProcessingMethod
+                    smsRequest.ProcessMethod = _ProcessingMethod
 
-                    Dim resp As cynonix.wsResponse = _communicator.SendSMS(request2)
+                    Dim resp As cynonix.wsResponse = _communicator.SendSMS(smsRequest)
                     Return resp
                 ElseIf CommType = CommunicationType.DownloadRoutes Then
                     Return _communicator.GetAvailableRoutes(CType(request, cynonix.wsRequestAuthentication))
