@@ -1056,7 +1056,7 @@ Public Class frmMain
     End Sub
     Private Sub doCommunicationInformation(ByVal commInfo As CommunicationInfo)
         Try
-            Dim msgToDisplay As Boolean = False
+            Dim notificationShown As Boolean = False
             Dim invokeClose As Boolean = False
 
             logger.Debug("in doCommunicationInformation")
@@ -1082,7 +1082,7 @@ Public Class frmMain
                         msg = String.Format(Translator.GetExternalString("incoming_arrived", "Nove poruke"), commInfo.IncomingArrived)
                     End If
                     ShowNotification(msg, AddressOf OnIncomingNotifierLabelClick)
-                    msgToDisplay = True
+                    notificationShown = True
                 End If
             End If
 
@@ -1094,7 +1094,7 @@ Public Class frmMain
 
                 ' A delivery-status popup is shown only if no incoming-message popup was shown in
                 ' this cycle, so one sync raises at most one notification.
-                If commInfo.DRArrived > 0 And Not msgToDisplay And Properties.Container.NotifyOnDR Then
+                If commInfo.DRArrived > 0 And Not notificationShown And Properties.Container.NotifyOnDR Then
                     Dim msg As String
                     If commInfo.DRArrived = 1 Then
                         msg = commInfo.FirstDRNotifyText
@@ -1102,7 +1102,7 @@ Public Class frmMain
                         msg = String.Format(Translator.GetExternalString("dr_arrived", "Stigli su novi statusi ({0})"), commInfo.DRArrived)
                     End If
                     ShowNotification(msg, AddressOf OnStatusNotifierLabelClick)
-                    msgToDisplay = True
+                    notificationShown = True
                 End If
             End If
 
