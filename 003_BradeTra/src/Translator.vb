@@ -44,17 +44,17 @@ Public Module Translator
 
         End Sub
 
-        Public Sub loadMapper(ByVal filename As String, ByVal ass As Assembly, ByVal iniFile As String)
+        Public Sub loadMapper(ByVal filename As String, ByVal resourceAssembly As Assembly, ByVal iniFile As String)
 
             ' The mapper resource must exist, since str.Close is called on it unconditionally.
             ' Manifest resource names are case-sensitive and include the default namespace.
-            Dim str As Stream = ass.GetManifestResourceStream(filename)
+            Dim str As Stream = resourceAssembly.GetManifestResourceStream(filename)
 
             _translatorMapper = New Nini.Config.IniConfigSource
             _translatorMapper.Load(str)
             str.Close()
 
-            str = ass.GetManifestResourceStream(iniFile)
+            str = resourceAssembly.GetManifestResourceStream(iniFile)
             ' The INI resource is optional. When it is absent, _TranslatorINIFile keeps whatever
             ' an earlier call loaded; if none did, every lookup returns its default.
             If (Not (str Is Nothing)) Then
