@@ -200,16 +200,16 @@ Public Class DBUpgrader
         Dim ret As New ArrayList
         Dim i As Integer = 0
 
-        Dim rs As System.Resources.ResourceManager = provider.GetUpdateManager
+        Dim scripts As System.Resources.ResourceManager = provider.GetUpdateManager
 
         Dim s As String = "$"
-        Dim j As Object = 1
+        Dim scriptNumber As Object = 1
 
         While s <> ""
-            s = rs.GetString(j)
+            s = scripts.GetString(scriptNumber)
             If s <> "" Then
                 ret.Add(s)
-                j += 1
+                scriptNumber += 1
             End If
         End While
 
