@@ -39,11 +39,11 @@ Namespace ImportData
 				cmbFile1.Text = Me.dlgOpenFile.FileName
 				' AfterCloseUp fires only when the dropdown closes, so Browse calls this handler
 				' itself to open the chosen file.
-				txtcmbFile_Validating(cmbFile1, New System.EventArgs)
+				OpenChosenFile(cmbFile1, New System.EventArgs)
 			End If
 		End Sub
 
-		Private Sub txtcmbFile_Validating(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbFile1.AfterCloseUp
+		Private Sub OpenChosenFile(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbFile1.AfterCloseUp
 			If cmbFile1.Text.Length > 0 Then
 				Try
 					Me.SetCursorWait()
@@ -79,7 +79,7 @@ Namespace ImportData
 		Public Sub OnCMbFileKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles cmbFile1.KeyPress
 			If e.KeyChar = ChrW(13) Then
 				' Enter in the combo opens the typed path the same way as picking from the list.
-				txtcmbFile_Validating(cmbFile1, New System.EventArgs)
+				OpenChosenFile(cmbFile1, New System.EventArgs)
 			End If
 		End Sub
 
