@@ -642,7 +642,7 @@ Public Module DataModule
                                 End If
                                 ' CInt(m_isFlash) turns True into -1 and False into 0
                                 ' under Visual Basic rules.
-                                sentMessage = New CBO_Sentmessage(0, msg.Id, text, gsm, Nothing, CInt(m_isFlash), 1, Nothing, Nothing, 0, groupid, contactid, gsm, 0, msg.Routecode, dataCodingParam)
+                                sentMessage = New CBO_Sentmessage(0, msg.Id, text, gsm, Nothing, CInt(m_isFlash), MessageStatuses.NotSent, Nothing, Nothing, 0, groupid, contactid, gsm, 0, msg.Routecode, dataCodingParam)
                                 provider.AddSentmessage(sentMessage)
                                 progress.SetText(String.Format(Translator.GetExternalString("adding_rec", "Dodajem primatelja {0} od {1}."), curr_idx, count_of_rows))
                                 progress.StepTo(curr_idx)

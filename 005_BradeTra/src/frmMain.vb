@@ -343,7 +343,7 @@ Public Class frmMain
         ' The new message is stored at once so that recipients added while composing can reference
         ' its Id; it is deleted again if the user abandons it.
         Me.currentMessage = New CBO_Message()
-        Me.currentMessage.Messagetype_id = 1
+        Me.currentMessage.Messagetype_id = MessageTypes.UnpreparedMessage
 
         provider.AddMessage(Me.currentMessage)
 
@@ -567,7 +567,7 @@ Public Class frmMain
 
 
         ' Only a contact message with plain text goes straight to the outbox here. Every other
-        ' message is marked as type 2 instead.
+        ' message is marked as a PreparedMessage instead.
         If Me.UcSimpleRecipients1.Visible AndAlso Me.currentMessage.Is_complex = 0 Then
 
             provider.UpdateMessage(Me.currentMessage)
@@ -576,7 +576,7 @@ Public Class frmMain
             provider.PrepareOutbox(Me.currentMessage.Id)
 
         Else
-            Me.currentMessage.Messagetype_id = 2 '(outbox)
+            Me.currentMessage.Messagetype_id = MessageTypes.PreparedMessage '(outbox)
             provider.UpdateMessage(Me.currentMessage)
         End If
 
