@@ -15,8 +15,8 @@ Public Class frmInputBox : Inherits frmBaseForm
             f.ResizerCaption1.Caption = Title
         End If
 
-        f.btn1.Visible = True : f.btn1.Text = Translator.GetExternalString("button_ok", "") : f.btn1.DialogResult = 1
-        f.btn2.Visible = True : f.btn2.Text = Translator.GetExternalString("button_cancel", "") : f.btn2.DialogResult = 2
+        f.btn1.Visible = True : f.btn1.Text = Translator.GetExternalString("button_ok", "") : f.btn1.DialogResult = DialogResult.OK
+        f.btn2.Visible = True : f.btn2.Text = Translator.GetExternalString("button_cancel", "") : f.btn2.DialogResult = DialogResult.Cancel
         f.txt.Text = DefaultResponse
         ' Any close other than OK, including Esc, returns DefaultResponse, so cancelling and
         ' accepting the unchanged default look the same to the caller.

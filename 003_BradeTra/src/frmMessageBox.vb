@@ -5,8 +5,8 @@ Public Class frmMessageBox : Inherits frmBaseForm
     End Sub
 
     ''' <summary>
-    ''' Each DialogResult number set below equals the MsgBoxResult of the same name, so the
-    ''' ShowDialog result converts directly.
+    ''' Each DialogResult value set below has the same number as the MsgBoxResult of the same
+    ''' name, so the ShowDialog result converts directly.
     ''' </summary>
     Public Shared Function MsgBox(ByVal Prompt As String, Optional ByVal Buttons As MsgBoxStyle = MsgBoxStyle.OKOnly, Optional ByVal Title As String = "SMS Messenger", Optional ByVal useTranslator As Boolean = True) As MsgBoxResult
         Dim f As New frmMessageBox
@@ -26,10 +26,10 @@ Public Class frmMessageBox : Inherits frmBaseForm
             Case MsgBoxStyle.Critical, MsgBoxStyle.OKOnly
                 f.btn1.Visible = False
                 ' None keeps a hidden button from closing the dialog.
-                f.btn1.DialogResult = 0
+                f.btn1.DialogResult = DialogResult.None
                 f.btn2.Visible = False
-                f.btn2.DialogResult = 0
-                f.btn3.Visible = True : f.btn3.DialogResult = 1
+                f.btn2.DialogResult = DialogResult.None
+                f.btn3.Visible = True : f.btn3.DialogResult = DialogResult.OK
                 If useTranslator Then
                     f.btn3.Text = Translator.GetExternalString("button_ok", "")
                 Else
@@ -39,9 +39,9 @@ Public Class frmMessageBox : Inherits frmBaseForm
 
             Case MsgBoxStyle.OKCancel
                 f.btn1.Visible = False
-                f.btn1.DialogResult = 0
-                f.btn2.Visible = True : f.btn2.DialogResult = 1
-                f.btn3.Visible = True : f.btn3.DialogResult = 2
+                f.btn1.DialogResult = DialogResult.None
+                f.btn2.Visible = True : f.btn2.DialogResult = DialogResult.OK
+                f.btn3.Visible = True : f.btn3.DialogResult = DialogResult.Cancel
                 If useTranslator Then
                     f.btn2.Text = Translator.GetExternalString("button_ok", "")
                     f.btn3.Text = Translator.GetExternalString("button_cancel", "")
@@ -53,9 +53,9 @@ Public Class frmMessageBox : Inherits frmBaseForm
 
             Case MsgBoxStyle.YesNo
                 f.btn1.Visible = False
-                f.btn1.DialogResult = 0
-                f.btn2.Visible = True : f.btn2.DialogResult = 6
-                f.btn3.Visible = True : f.btn3.DialogResult = 7
+                f.btn1.DialogResult = DialogResult.None
+                f.btn2.Visible = True : f.btn2.DialogResult = DialogResult.Yes
+                f.btn3.Visible = True : f.btn3.DialogResult = DialogResult.No
                 If useTranslator Then
                     f.btn2.Text = Translator.GetExternalString("button_yes", "")
                     f.btn3.Text = Translator.GetExternalString("button_no", "")
@@ -66,9 +66,9 @@ Public Class frmMessageBox : Inherits frmBaseForm
 
 
             Case MsgBoxStyle.YesNoCancel
-                f.btn1.Visible = True : f.btn1.DialogResult = 6
-                f.btn2.Visible = True : f.btn2.DialogResult = 7
-                f.btn3.Visible = True : f.btn3.DialogResult = 2
+                f.btn1.Visible = True : f.btn1.DialogResult = DialogResult.Yes
+                f.btn2.Visible = True : f.btn2.DialogResult = DialogResult.No
+                f.btn3.Visible = True : f.btn3.DialogResult = DialogResult.Cancel
                 If useTranslator Then
                     f.btn1.Text = Translator.GetExternalString("button_yes", "")
                     f.btn2.Text = Translator.GetExternalString("button_no", "")
