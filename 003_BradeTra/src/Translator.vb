@@ -745,7 +745,7 @@ Public Module Translator
         End Function
 
         Public Function getValue() As String Implements PropertyTranslator.getValue
-            Return CStr(utManager.GetUltraToolTip(_control).ToolTipTitle)
+            Return utManager.GetUltraToolTip(_control).ToolTipTitle
         End Function
 
         Public Sub SetValue(ByVal Value As String) Implements PropertyTranslator.SetValue
@@ -792,7 +792,7 @@ Public Module Translator
         End Function
 
         Public Function getValue() As String Implements PropertyTranslator.getValue
-            Return CStr(utManager.GetUltraToolTip(_control).ToolTipText)
+            Return utManager.GetUltraToolTip(_control).ToolTipText
         End Function
 
         Public Sub SetValue(ByVal Value As String) Implements PropertyTranslator.SetValue

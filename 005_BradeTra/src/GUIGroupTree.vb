@@ -250,8 +250,8 @@ Public Class GridStatusAdaptor
 
 
         If _grid.ImageList Is Nothing Then Exit Sub
-        Dim StatusImageCell As UltraGridCell = e.Row.Cells(CStr(_statusImageColumn.Key))
-        Dim StatusValueCell As UltraGridCell = e.Row.Cells(CStr(_statusValueColumn.Key))
+        Dim StatusImageCell As UltraGridCell = e.Row.Cells(_statusImageColumn.Key)
+        Dim StatusValueCell As UltraGridCell = e.Row.Cells(_statusValueColumn.Key)
         ' A DBNull status leaves the cell untouched, so a new row has no Tag and sorts as 0.
         If StatusValueCell.Value.GetType Is GetType(System.DBNull) Then
             Exit Sub
@@ -267,7 +267,7 @@ Public Class GridStatusAdaptor
             StatusImageCell.Appearance.ImageHAlign = HAlign.Center
             StatusImageCell.Appearance.ImageVAlign = VAlign.Middle
         Else
-            e.Row.Cells(CStr(_statusImageColumn.Key)).Appearance.Image = Nothing
+            e.Row.Cells(_statusImageColumn.Key).Appearance.Image = Nothing
         End If
     End Sub
     ''' <summary>
@@ -276,8 +276,8 @@ Public Class GridStatusAdaptor
     ''' </summary>
     Public Sub rowReInitializeRow(ByVal Row As UltraGridRow)
         If _grid.ImageList Is Nothing Then Exit Sub
-        Dim StatusImageCell As UltraGridCell = Row.Cells(CStr(_statusImageColumn.Key))
-        Dim StatusValueCell As UltraGridCell = Row.Cells(CStr(_statusValueColumn.Key))
+        Dim StatusImageCell As UltraGridCell = Row.Cells(_statusImageColumn.Key)
+        Dim StatusValueCell As UltraGridCell = Row.Cells(_statusValueColumn.Key)
         If StatusValueCell.Value.GetType Is GetType(System.DBNull) Then
             Exit Sub
         End If
@@ -290,7 +290,7 @@ Public Class GridStatusAdaptor
             StatusImageCell.Appearance.ImageHAlign = HAlign.Center
             StatusImageCell.Appearance.ImageVAlign = VAlign.Middle
         Else
-            Row.Cells(CStr(_statusImageColumn.Key)).Appearance.Image = Nothing
+            Row.Cells(_statusImageColumn.Key).Appearance.Image = Nothing
         End If
     End Sub
 #End Region
