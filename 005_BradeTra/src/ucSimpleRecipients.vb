@@ -125,7 +125,7 @@ Public Class ucSimpleRecipients
             RaiseEvent AddContacts(contacts.grid)
         ElseIf e.Data.GetDataPresent(GetType(GroupDragContainer)) Then
             Dim groups As GroupDragContainer = CType(e.Data.GetData(GetType(GroupDragContainer)), GroupDragContainer)
-            Dim node As TreeNode = CType(groups.tree, TreeView).SelectedNode
+            Dim node As TreeNode = groups.tree.SelectedNode
             If Not node Is Nothing AndAlso TypeOf node.Tag Is GroupNode Then
                 RaiseEvent AddRecipients(CType(node.Tag, GroupNode).GetRecipients())
             End If
