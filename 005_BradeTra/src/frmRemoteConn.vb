@@ -11,7 +11,7 @@ Public Class frmRemoteConn
 
     Public Property ServerAddress() As String
         Get
-            Return utbSupport.Text.ToString()
+            Return utbSupport.Text
         End Get
         Set(ByVal Value As String)
             utbSupport.Text = Value
@@ -22,7 +22,7 @@ Public Class frmRemoteConn
         Get
             ' Throws if the box is empty or not numeric; MaxLength 4 keeps a typed port at 9999 or
             ' below.
-            Return CType(utbSupportPort.Text.ToString(), Int32)
+            Return CType(utbSupportPort.Text, Int32)
         End Get
         Set(ByVal Value As Int32)
             utbSupportPort.Text = Value.ToString()

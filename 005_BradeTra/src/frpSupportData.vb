@@ -34,7 +34,7 @@ Public Class frpSupportData
     End Sub
     
     Private Sub ubSendOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ubSendOK.Click
-        BoxText = utSupportExplanation.Text.ToString
+        BoxText = utSupportExplanation.Text
         ' Index 0 is the first option item, "Automatic", and index 1 is "Manual". Reordering the
         ' items changes which mode is returned.
         If uoSetMode.CheckedIndex = 0 Then
