@@ -948,10 +948,8 @@ Public Class FirebirdProvider
 
 		Dim GroupcontactCommand As New FbCommand("SELECT ID FROM INSERT_GROUPCONTACTS (@Contact_id, @Group_id )", fbConn)
 
-		' IIf evaluates both branches and returns Object, and CInt turns Nothing into 0. getInt32
-		' then sends 0 as NULL, so an unset Contact_id or Group_id reaches the procedure as NULL.
-		GroupcontactCommand.Parameters.Add("@Contact_id", getInt32(CInt(IIf(Groupcontact.Contact_id = Nothing, Nothing, Groupcontact.Contact_id))))
-		GroupcontactCommand.Parameters.Add("@Group_id", getInt32(CInt(IIf(Groupcontact.Group_id = Nothing, Nothing, Groupcontact.Group_id))))
+		GroupcontactCommand.Parameters.Add("@Contact_id", getInt32(Groupcontact.Contact_id))
+		GroupcontactCommand.Parameters.Add("@Group_id", getInt32(Groupcontact.Group_id))
 
 		Try
 			Monitor.Enter(connectionLock)
@@ -982,8 +980,8 @@ Public Class FirebirdProvider
 		Dim GroupcontactCommand As New FbCommand("EXECUTE PROCEDURE  UPDATE_GROUPCONTACTS (@Id, @Contact_id, @Group_id )", fbConn)
 
 		GroupcontactCommand.Parameters.Add("@Id", getInt32(Groupcontact.Id))
-		GroupcontactCommand.Parameters.Add("@Contact_id", getInt32(CInt(IIf(Groupcontact.Contact_id = Nothing, Nothing, Groupcontact.Contact_id))))
-		GroupcontactCommand.Parameters.Add("@Group_id", getInt32(CInt(IIf(Groupcontact.Group_id = Nothing, Nothing, Groupcontact.Group_id))))
+		GroupcontactCommand.Parameters.Add("@Contact_id", getInt32(Groupcontact.Contact_id))
+		GroupcontactCommand.Parameters.Add("@Group_id", getInt32(Groupcontact.Group_id))
 
 		Try
 			Monitor.Enter(connectionLock)
@@ -1788,7 +1786,7 @@ Public Class FirebirdProvider
         Dim MessageCommand As New FbCommand("SELECT ID FROM INSERT_MESSAGES (@Messagetype_id, @Date_created," + _
         " @Sendername, @Message_text, @Datesent, @Is_flash, @Is_complex, @Routecode, @Datacoding )", fbConn)
 
-        MessageCommand.Parameters.Add("@Messagetype_id", getInt32(CInt(IIf(Message.Messagetype_id = Nothing, Nothing, Message.Messagetype_id))))
+        MessageCommand.Parameters.Add("@Messagetype_id", getInt32(Message.Messagetype_id))
         MessageCommand.Parameters.Add("@Date_created", getDateTime(Message.Date_created))
 		MessageCommand.Parameters.Add("@Sendername", getString(20, Message.Sendername))
 		MessageCommand.Parameters.Add("@Message_text", getString(1080, Message.Message_text))
@@ -1829,7 +1827,7 @@ Public Class FirebirdProvider
             " @Date_created, @Sendername, @Message_text, @Datesent, @Is_flash, @Is_complex, @Routecode, @Datacoding )", fbConn)
 
 		MessageCommand.Parameters.Add("@Id", getInt32(Message.Id))
-        MessageCommand.Parameters.Add("@Messagetype_id", getInt32(CInt(IIf(Message.Messagetype_id = Nothing, Nothing, Message.Messagetype_id))))
+        MessageCommand.Parameters.Add("@Messagetype_id", getInt32(Message.Messagetype_id))
         MessageCommand.Parameters.Add("@Date_created", getDateTime(Message.Date_created))
 		MessageCommand.Parameters.Add("@Sendername", getString(20, Message.Sendername))
 		MessageCommand.Parameters.Add("@Message_text", getString(1080, Message.Message_text))
@@ -2241,9 +2239,9 @@ Public Class FirebirdProvider
 
 		Dim RecipientCommand As New FbCommand("SELECT ID FROM INSERT_RECIPIENTS (@Messages_id, @Group_id, @Contact_id, @Gsm )", fbConn)
 
-		RecipientCommand.Parameters.Add("@Messages_id", getInt32(CInt(IIf(Recipient.Messages_id = Nothing, Nothing, Recipient.Messages_id))))
-		RecipientCommand.Parameters.Add("@Group_id", getInt32(CInt(IIf(Recipient.Group_id = Nothing, Nothing, Recipient.Group_id))))
-		RecipientCommand.Parameters.Add("@Contact_id", getInt32(CInt(IIf(Recipient.Contact_id = Nothing, Nothing, Recipient.Contact_id))))
+		RecipientCommand.Parameters.Add("@Messages_id", getInt32(Recipient.Messages_id))
+		RecipientCommand.Parameters.Add("@Group_id", getInt32(Recipient.Group_id))
+		RecipientCommand.Parameters.Add("@Contact_id", getInt32(Recipient.Contact_id))
 		RecipientCommand.Parameters.Add("@Gsm", getString(20, Recipient.Gsm))
 
 		Try
@@ -2276,9 +2274,9 @@ Public Class FirebirdProvider
         Dim RecipientCommand As New FbCommand("EXECUTE PROCEDURE  UPDATE_RECIPIENTS (@Id, @Messages_id, @Group_id, @Contact_id, @Gsm )", fbConn)
 
         RecipientCommand.Parameters.Add("@Id", getInt32(Recipient.Id))
-        RecipientCommand.Parameters.Add("@Messages_id", getInt32(CInt(IIf(Recipient.Messages_id = Nothing, Nothing, Recipient.Messages_id))))
-        RecipientCommand.Parameters.Add("@Group_id", getInt32(CInt(IIf(Recipient.Group_id = Nothing, Nothing, Recipient.Group_id))))
-        RecipientCommand.Parameters.Add("@Contact_id", getInt32(CInt(IIf(Recipient.Contact_id = Nothing, Nothing, Recipient.Contact_id))))
+        RecipientCommand.Parameters.Add("@Messages_id", getInt32(Recipient.Messages_id))
+        RecipientCommand.Parameters.Add("@Group_id", getInt32(Recipient.Group_id))
+        RecipientCommand.Parameters.Add("@Contact_id", getInt32(Recipient.Contact_id))
         RecipientCommand.Parameters.Add("@Gsm", getString(20, Recipient.Gsm))
 
         Try
@@ -2684,7 +2682,7 @@ Public Class FirebirdProvider
 
 		Dim SentmessageCommand As New FbCommand("SELECT ID FROM INSERT_SENTMESSAGES (@Message_id, @Message_text, @Destination_address, @Date_sent, @Is_flash, @Status, @Smsc_sign, @Dr_arrivaltime, @Price, @Group_id, @Contact_id, @Recipient_name, @Is_new, @Routecode, @Datacoding )", fbConn)
 
-		SentmessageCommand.Parameters.Add("@Message_id", getInt32(CInt(IIf(Sentmessage.Message_id = Nothing, Nothing, Sentmessage.Message_id))))
+		SentmessageCommand.Parameters.Add("@Message_id", getInt32(Sentmessage.Message_id))
 		SentmessageCommand.Parameters.Add("@Message_text", getString(1080, Sentmessage.Message_text))
 		SentmessageCommand.Parameters.Add("@Destination_address", getString(20, Sentmessage.Destination_address))
 		SentmessageCommand.Parameters.Add("@Date_sent", getDateTime(Sentmessage.Date_sent))
@@ -2694,8 +2692,8 @@ Public Class FirebirdProvider
 		SentmessageCommand.Parameters.Add("@Dr_arrivaltime", getDateTime(Sentmessage.Dr_arrivaltime))
 		' Price goes through getDecimal, so 0 is stored as 0, not NULL.
 		SentmessageCommand.Parameters.Add("@Price", getDecimal(Sentmessage.Price))
-		SentmessageCommand.Parameters.Add("@Group_id", getInt32(CInt(IIf(Sentmessage.Group_id = Nothing, Nothing, Sentmessage.Group_id))))
-		SentmessageCommand.Parameters.Add("@Contact_id", getInt32(CInt(IIf(Sentmessage.Contact_id = Nothing, Nothing, Sentmessage.Contact_id))))
+		SentmessageCommand.Parameters.Add("@Group_id", getInt32(Sentmessage.Group_id))
+		SentmessageCommand.Parameters.Add("@Contact_id", getInt32(Sentmessage.Contact_id))
 		SentmessageCommand.Parameters.Add("@Recipient_name", getString(100, Sentmessage.Recipient_name))
 		SentmessageCommand.Parameters.Add("@Is_new", getInt32(Sentmessage.Is_new))
 		SentmessageCommand.Parameters.Add("@Routecode", getString(20, Sentmessage.Routecode))
@@ -2731,7 +2729,7 @@ Public Class FirebirdProvider
 		Dim SentmessageCommand As New FbCommand("EXECUTE PROCEDURE  UPDATE_SENTMESSAGES (@Id, @Message_id, @Message_text, @Destination_address, @Date_sent, @Is_flash, @Status, @Smsc_sign, @Dr_arrivaltime, @Price, @Group_id, @Contact_id, @Recipient_name, @Is_new, @Routecode, @Datacoding )", fbConn)
 
 		SentmessageCommand.Parameters.Add("@Id", getInt32(Sentmessage.Id))
-		SentmessageCommand.Parameters.Add("@Message_id", getInt32(CInt(IIf(Sentmessage.Message_id = Nothing, Nothing, Sentmessage.Message_id))))
+		SentmessageCommand.Parameters.Add("@Message_id", getInt32(Sentmessage.Message_id))
 		SentmessageCommand.Parameters.Add("@Message_text", getString(1080, Sentmessage.Message_text))
 		SentmessageCommand.Parameters.Add("@Destination_address", getString(20, Sentmessage.Destination_address))
 		SentmessageCommand.Parameters.Add("@Date_sent", getDateTime(Sentmessage.Date_sent))
@@ -2740,8 +2738,8 @@ Public Class FirebirdProvider
 		SentmessageCommand.Parameters.Add("@Smsc_sign", getString(100, Sentmessage.Smsc_sign))
 		SentmessageCommand.Parameters.Add("@Dr_arrivaltime", getDateTime(Sentmessage.Dr_arrivaltime))
 		SentmessageCommand.Parameters.Add("@Price", getDecimal(Sentmessage.Price))
-		SentmessageCommand.Parameters.Add("@Group_id", getInt32(CInt(IIf(Sentmessage.Group_id = Nothing, Nothing, Sentmessage.Group_id))))
-		SentmessageCommand.Parameters.Add("@Contact_id", getInt32(CInt(IIf(Sentmessage.Contact_id = Nothing, Nothing, Sentmessage.Contact_id))))
+		SentmessageCommand.Parameters.Add("@Group_id", getInt32(Sentmessage.Group_id))
+		SentmessageCommand.Parameters.Add("@Contact_id", getInt32(Sentmessage.Contact_id))
 		SentmessageCommand.Parameters.Add("@Recipient_name", getString(100, Sentmessage.Recipient_name))
 		SentmessageCommand.Parameters.Add("@Is_new", getInt32(Sentmessage.Is_new))
 		SentmessageCommand.Parameters.Add("@Routecode", getString(20, Sentmessage.Routecode))
