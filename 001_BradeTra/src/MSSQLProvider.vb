@@ -674,11 +674,8 @@ Public Class MSSQLProvider
 
 	Public Overrides Sub AddGroupcontact(ByVal Groupcontact As CBO_Groupcontact)
 		Dim cmdInsert As New SqlCommand("EXEC INSERT_GROUPCONTACTS @Contact_id, @Group_id ", conn)
-		' IIf returns Object. CInt(Nothing) is 0, so both branches give the same integer, and
-		' getInt32 then turns a zero id into DBNull. A membership with either id unset is written
-		' with NULL in that column.
-		cmdInsert.Parameters.Add("@Contact_id", getInt32(CInt(IIf(Groupcontact.Contact_id = 0, Nothing, Groupcontact.Contact_id))))
-		cmdInsert.Parameters.Add("@Group_id", getInt32(CInt(IIf(Groupcontact.Group_id = 0, Nothing, Groupcontact.Group_id))))
+		cmdInsert.Parameters.Add("@Contact_id", getInt32(Groupcontact.Contact_id))
+		cmdInsert.Parameters.Add("@Group_id", getInt32(Groupcontact.Group_id))
 		Try
 			Dim drTemp As SqlDataReader = cmdInsert.ExecuteReader
 			If drTemp.Read Then
@@ -703,8 +700,8 @@ Public Class MSSQLProvider
 	Public Overrides Sub UpdateGroupcontact(ByVal Groupcontact As CBO_Groupcontact)
 		Dim cmdUpdate As New SqlCommand("EXEC UPDATE_GROUPCONTACTS @Id, @Contact_id, @Group_id ", conn)
 		cmdUpdate.Parameters.Add("@Id", getInt32(Groupcontact.Id))
-		cmdUpdate.Parameters.Add("@Contact_id", getInt32(CInt(IIf(Groupcontact.Contact_id = 0, Nothing, Groupcontact.Contact_id))))
-		cmdUpdate.Parameters.Add("@Group_id", getInt32(CInt(IIf(Groupcontact.Group_id = 0, Nothing, Groupcontact.Group_id))))
+		cmdUpdate.Parameters.Add("@Contact_id", getInt32(Groupcontact.Contact_id))
+		cmdUpdate.Parameters.Add("@Group_id", getInt32(Groupcontact.Group_id))
 		Try
 			cmdUpdate.ExecuteNonQuery()
 		Catch ex As Exception
@@ -1266,7 +1263,7 @@ Public Class MSSQLProvider
 		Dim cmdInsert As New SqlCommand("EXEC INSERT_MESSAGES @Messagetype_id, @Date_created, @Sendername, @Message_text, @Datesent, @Is_flash, @Is_complex, @Routecode, @Datacoding ", conn)
 		' Same zero-to-NULL path as the other ids: a message with no type (Messagetype_id 0) is
 		' inserted with NULL there.
-		cmdInsert.Parameters.Add("@Messagetype_id", getInt32(CInt(IIf(Message.Messagetype_id = 0, Nothing, Message.Messagetype_id))))
+		cmdInsert.Parameters.Add("@Messagetype_id", getInt32(Message.Messagetype_id))
 		cmdInsert.Parameters.Add("@Date_created", GetDateTime(Message.Date_created))
 		cmdInsert.Parameters.Add("@Sendername", GetString(20, Message.Sendername))
 		' Message_text is cut to 1080 characters and Sendername and Routecode to 20; an empty text
@@ -1301,7 +1298,7 @@ Public Class MSSQLProvider
 	Public Overrides Sub UpdateMessage(ByVal Message As CBO_Message)
 		Dim cmdUpdate As New SqlCommand("EXEC UPDATE_MESSAGES @Id, @Messagetype_id, @Date_created, @Sendername, @Message_text, @Datesent, @Is_flash, @Is_complex, @Routecode, @Datacoding ", conn)
 		cmdUpdate.Parameters.Add("@Id", getInt32(Message.Id))
-		cmdUpdate.Parameters.Add("@Messagetype_id", getInt32(CInt(IIf(Message.Messagetype_id = 0, Nothing, Message.Messagetype_id))))
+		cmdUpdate.Parameters.Add("@Messagetype_id", getInt32(Message.Messagetype_id))
 		cmdUpdate.Parameters.Add("@Date_created", GetDateTime(Message.Date_created))
 		cmdUpdate.Parameters.Add("@Sendername", GetString(20, Message.Sendername))
 		cmdUpdate.Parameters.Add("@Message_text", GetString(1080, Message.Message_text))
@@ -1604,9 +1601,9 @@ Public Class MSSQLProvider
 		Dim cmdInsert As New SqlCommand("EXEC INSERT_RECIPIENTS @Messages_id, @Group_id, @Contact_id, @Gsm ", conn)
 		' Each of the three ids is independent. Any id left at 0 is stored as NULL, so a recipient
 		' may name a group, a contact, or neither, and carry only a Gsm.
-		cmdInsert.Parameters.Add("@Messages_id", getInt32(CInt(IIf(Recipient.Messages_id = 0, Nothing, Recipient.Messages_id))))
-		cmdInsert.Parameters.Add("@Group_id", getInt32(CInt(IIf(Recipient.Group_id = 0, Nothing, Recipient.Group_id))))
-		cmdInsert.Parameters.Add("@Contact_id", getInt32(CInt(IIf(Recipient.Contact_id = 0, Nothing, Recipient.Contact_id))))
+		cmdInsert.Parameters.Add("@Messages_id", getInt32(Recipient.Messages_id))
+		cmdInsert.Parameters.Add("@Group_id", getInt32(Recipient.Group_id))
+		cmdInsert.Parameters.Add("@Contact_id", getInt32(Recipient.Contact_id))
 		cmdInsert.Parameters.Add("@Gsm", GetString(20, Recipient.Gsm))
 		Try
 			Dim drTemp As SqlDataReader = cmdInsert.ExecuteReader
@@ -1632,9 +1629,9 @@ Public Class MSSQLProvider
 	Public Overrides Sub UpdateRecipient(ByVal Recipient As CBO_Recipient)
 		Dim cmdUpdate As New SqlCommand("EXEC UPDATE_RECIPIENTS @Id, @Messages_id, @Group_id, @Contact_id, @Gsm ", conn)
 		cmdUpdate.Parameters.Add("@Id", getInt32(Recipient.Id))
-		cmdUpdate.Parameters.Add("@Messages_id", getInt32(CInt(IIf(Recipient.Messages_id = 0, Nothing, Recipient.Messages_id))))
-		cmdUpdate.Parameters.Add("@Group_id", getInt32(CInt(IIf(Recipient.Group_id = 0, Nothing, Recipient.Group_id))))
-		cmdUpdate.Parameters.Add("@Contact_id", getInt32(CInt(IIf(Recipient.Contact_id = 0, Nothing, Recipient.Contact_id))))
+		cmdUpdate.Parameters.Add("@Messages_id", getInt32(Recipient.Messages_id))
+		cmdUpdate.Parameters.Add("@Group_id", getInt32(Recipient.Group_id))
+		cmdUpdate.Parameters.Add("@Contact_id", getInt32(Recipient.Contact_id))
 		cmdUpdate.Parameters.Add("@Gsm", GetString(20, Recipient.Gsm))
 		Try
 			cmdUpdate.ExecuteNonQuery()
@@ -1920,7 +1917,7 @@ Public Class MSSQLProvider
 		' Message_id, Group_id and Contact_id of 0 become NULL through getInt32, as do Status 0,
 		' Is_flash 0, Is_new 0, Datacoding 0 and Price 0. An unset Date_sent or Dr_arrivaltime
 		' (Date.MinValue) is stored as NULL.
-		cmdInsert.Parameters.Add("@Message_id", getInt32(CInt(IIf(Sentmessage.Message_id = 0, Nothing, Sentmessage.Message_id))))
+		cmdInsert.Parameters.Add("@Message_id", getInt32(Sentmessage.Message_id))
 		cmdInsert.Parameters.Add("@Message_text", GetString(1080, Sentmessage.Message_text))
 		cmdInsert.Parameters.Add("@Destination_address", GetString(20, Sentmessage.Destination_address))
 		cmdInsert.Parameters.Add("@Date_sent", GetDateTime(Sentmessage.Date_sent))
@@ -1929,8 +1926,8 @@ Public Class MSSQLProvider
 		cmdInsert.Parameters.Add("@Smsc_sign", GetString(100, Sentmessage.Smsc_sign))
 		cmdInsert.Parameters.Add("@Dr_arrivaltime", GetDateTime(Sentmessage.Dr_arrivaltime))
 		cmdInsert.Parameters.Add("@Price", getDecimal(Sentmessage.Price))
-		cmdInsert.Parameters.Add("@Group_id", getInt32(CInt(IIf(Sentmessage.Group_id = 0, Nothing, Sentmessage.Group_id))))
-		cmdInsert.Parameters.Add("@Contact_id", getInt32(CInt(IIf(Sentmessage.Contact_id = 0, Nothing, Sentmessage.Contact_id))))
+		cmdInsert.Parameters.Add("@Group_id", getInt32(Sentmessage.Group_id))
+		cmdInsert.Parameters.Add("@Contact_id", getInt32(Sentmessage.Contact_id))
 		cmdInsert.Parameters.Add("@Recipient_name", GetString(100, Sentmessage.Recipient_name))
 		cmdInsert.Parameters.Add("@Is_new", getInt32(Sentmessage.Is_new))
 		cmdInsert.Parameters.Add("@Routecode", GetString(20, Sentmessage.Routecode))
@@ -1959,7 +1956,7 @@ Public Class MSSQLProvider
 	Public Overrides Sub UpdateSentmessage(ByVal Sentmessage As CBO_Sentmessage)
 		Dim cmdUpdate As New SqlCommand("EXEC UPDATE_SENTMESSAGES @Id, @Message_id, @Message_text, @Destination_address, @Date_sent, @Is_flash, @Status, @Smsc_sign, @Dr_arrivaltime, @Price, @Group_id, @Contact_id, @Recipient_name, @Is_new, @Routecode, @Datacoding ", conn)
 		cmdUpdate.Parameters.Add("@Id", getInt32(Sentmessage.Id))
-		cmdUpdate.Parameters.Add("@Message_id", getInt32(CInt(IIf(Sentmessage.Message_id = 0, Nothing, Sentmessage.Message_id))))
+		cmdUpdate.Parameters.Add("@Message_id", getInt32(Sentmessage.Message_id))
 		cmdUpdate.Parameters.Add("@Message_text", GetString(1080, Sentmessage.Message_text))
 		cmdUpdate.Parameters.Add("@Destination_address", GetString(20, Sentmessage.Destination_address))
 		cmdUpdate.Parameters.Add("@Date_sent", GetDateTime(Sentmessage.Date_sent))
@@ -1968,8 +1965,8 @@ Public Class MSSQLProvider
 		cmdUpdate.Parameters.Add("@Smsc_sign", GetString(100, Sentmessage.Smsc_sign))
 		cmdUpdate.Parameters.Add("@Dr_arrivaltime", GetDateTime(Sentmessage.Dr_arrivaltime))
 		cmdUpdate.Parameters.Add("@Price", getDecimal(Sentmessage.Price))
-		cmdUpdate.Parameters.Add("@Group_id", getInt32(CInt(IIf(Sentmessage.Group_id = 0, Nothing, Sentmessage.Group_id))))
-		cmdUpdate.Parameters.Add("@Contact_id", getInt32(CInt(IIf(Sentmessage.Contact_id = 0, Nothing, Sentmessage.Contact_id))))
+		cmdUpdate.Parameters.Add("@Group_id", getInt32(Sentmessage.Group_id))
+		cmdUpdate.Parameters.Add("@Contact_id", getInt32(Sentmessage.Contact_id))
 		cmdUpdate.Parameters.Add("@Recipient_name", GetString(100, Sentmessage.Recipient_name))
 		cmdUpdate.Parameters.Add("@Is_new", getInt32(Sentmessage.Is_new))
 		cmdUpdate.Parameters.Add("@Routecode", GetString(20, Sentmessage.Routecode))
