@@ -11,11 +11,7 @@ Public Module Translator
     ''' or the name is unmapped.
     ''' </summary>
     Public Function GetExternalString(ByVal Name As String, Optional ByVal DefaultValue As String = "") As String
-        Dim result As String = ""
-
-        result = TranslatorFactory.getInstance.GetINITranslation(Name, DefaultValue)
-
-        Return result
+        Return TranslatorFactory.getInstance.GetINITranslation(Name, DefaultValue)
 
     End Function
 
@@ -264,8 +260,7 @@ Public Module Translator
 
 
         Public Function getResourceString(ByVal resourceName As String) As String
-            Dim val As String = getInstance.GetINITranslation(resourceName, "")
-            Return val
+            Return getInstance.GetINITranslation(resourceName, "")
         End Function
 
     End Class
