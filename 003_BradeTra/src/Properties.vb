@@ -751,8 +751,7 @@ Public Class Properties
     Public ReadOnly Property ApplicationName() As String
         Get
             ' Read from the registry on each access rather than cached by Load.
-            Dim sName As String = LoadKey("ApplicationName", "XXX_ApplicationName")
-            Return sName
+            Return LoadKey("ApplicationName", "XXX_ApplicationName")
         End Get
     End Property
 
