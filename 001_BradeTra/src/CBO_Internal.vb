@@ -60,8 +60,7 @@ Public Class CBO_Internal
 		End Get
 		Set(ByVal Value As String)
 			'new scheme: use DES3 encryption (triple des)
-			Dim enc As String = Security.DESEncryptData(Value, Security.ECryptoType.DES3)
-			Me._Pass = enc
+			Me._Pass = Security.DESEncryptData(Value, Security.ECryptoType.DES3)
 		End Set
 	End Property
 
