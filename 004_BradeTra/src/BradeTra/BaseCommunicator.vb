@@ -221,8 +221,7 @@ Public MustInherit Class BaseCommunicator
     ''' 
     Protected Function SendContents(ByVal contents As ArrayList) As wsResponseBase
         logger.Debug("Sending contents")
-        Dim req As New cynonix.wsRequest
-        req = getRequestByContents(contents)
+        Dim req As cynonix.wsRequest = getRequestByContents(contents)
         ' sendData is called with SendSMS, so a successful non-simulated call returns a
         ' wsResponse.
         Dim resp As wsResponse = (CType(sendData(req, CommunicationType.SendSMS), wsResponse))
@@ -269,14 +268,12 @@ Public MustInherit Class BaseCommunicator
 
                     smsRequest.ProcessMethod = _ProcessingMethod
 
-                    Dim resp As cynonix.wsResponse = _communicator.SendSMS(smsRequest)
-                    Return resp
+                    Return _communicator.SendSMS(smsRequest)
                 ElseIf CommType = CommunicationType.DownloadRoutes Then
                     Return _communicator.GetAvailableRoutes(CType(request, cynonix.wsRequestAuthentication))
                 Else
                     'fetch incoming
-                    Dim resp As cynonix.rssFeed = _communicator.GetIncomingMessages(CType(request, cynonix.wsRequestAuthentication))
-                    Return resp
+                    Return _communicator.GetIncomingMessages(CType(request, cynonix.wsRequestAuthentication))
 
 
                 End If
