@@ -344,33 +344,33 @@ namespace Infragistics.Win.AppStyling.Runtime
 
 		private void eddAlpha_ValueChanged(object sender, EventArgs e)
 		{
-			EnumDropDown eddPercent = sender as EnumDropDown;
+			EnumDropDown dropDown = sender as EnumDropDown;
 
-			this.RequestPropChange("ImageAlpha",eddPercent.Value);
+			this.RequestPropChange("ImageAlpha",dropDown.Value);
 		}
 
 		private void eddHAlign_ValueChanged(object sender, EventArgs e)
 		{
-			EnumDropDown eddPercent = sender as EnumDropDown;
+			EnumDropDown dropDown = sender as EnumDropDown;
 
-			this.RequestPropChange("ImageHAlign",eddPercent.Value);
+			this.RequestPropChange("ImageHAlign",dropDown.Value);
 		}
 
 		private void eddVAlign_ValueChanged(object sender, EventArgs e)
 		{
-			EnumDropDown eddPercent = sender as EnumDropDown;
+			EnumDropDown dropDown = sender as EnumDropDown;
 
-			this.RequestPropChange("ImageVAlign",eddPercent.Value);
+			this.RequestPropChange("ImageVAlign",dropDown.Value);
 		}
 
 		private void eddImage_ValueChanged(object sender, EventArgs e)
 		{
 			Image image = null;
 			bool changeImage = false;
-			EnumDropDown eddPercent = sender as EnumDropDown;
+			EnumDropDown dropDown = sender as EnumDropDown;
 			
-			ImageType val = (ImageType)eddPercent.Value;
-			switch (val)
+			ImageType imageType = (ImageType)dropDown.Value;
+			switch (imageType)
 			{
 				case ImageType.None:
 					image = null;
@@ -379,7 +379,7 @@ namespace Infragistics.Win.AppStyling.Runtime
 					break;
 				case ImageType.File :
 
-					if (eddPercent.IsDroppedDown)
+					if (dropDown.IsDroppedDown)
 					{
 						DialogResult result = this.openFileDialog1.ShowDialog(this);
 						if (result == DialogResult.OK )
