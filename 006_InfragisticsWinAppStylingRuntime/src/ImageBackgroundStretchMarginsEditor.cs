@@ -357,9 +357,9 @@ namespace Infragistics.Win.AppStyling.Runtime
 
 			// The small step is about 1% of the range and never below 1. For example, max = 69
 			// gives 69 / 100 = 0, so the step is raised to 1.
-			int lcStep = System.Math.Max(max / 100, 1);
-			int scStep = this.pnlOuter.Width;
-			this.usbHorizontal.Initialize( min, max, lcStep, scStep );
+			int smallChange = System.Math.Max(max / 100, 1);
+			int largeChange = this.pnlOuter.Width;
+			this.usbHorizontal.Initialize( min, max, smallChange, largeChange );
 			// This re-aligns the image with the scroll bar value after the range changes, so a
 			// stale offset is not left behind.
 			this.pnlInner.Left = -this.usbHorizontal.Value;
@@ -378,9 +378,9 @@ namespace Infragistics.Win.AppStyling.Runtime
 			int max = this.pnlInner.Height - this.pnlOuter.Height;
 			max = System.Math.Max( max, 0 );
 
-			int lcStep = System.Math.Max( max / 100, 1 );
-			int scStep = this.pnlOuter.Height;
-			this.usbVertical.Initialize( min, max, lcStep, scStep );
+			int smallChange = System.Math.Max( max / 100, 1 );
+			int largeChange = this.pnlOuter.Height;
+			this.usbVertical.Initialize( min, max, smallChange, largeChange );
 			this.pnlInner.Top = -this.usbVertical.Value;
 		}
 
