@@ -346,9 +346,9 @@ namespace Infragistics.Win.AppStyling.Runtime
 		/// </summary>
 		internal event ColorChangedEventHandler ColorChanged;
 
-		private void OnColorChanged( Color originalColor )
+		private void OnColorChanged( Color newColor )
 		{
-			ColorSelectionCommittedEventArgs args = new ColorSelectionCommittedEventArgs( originalColor );
+			ColorSelectionCommittedEventArgs args = new ColorSelectionCommittedEventArgs( newColor );
 			
 			if( this.ColorChanged != null )
 				this.ColorChanged( this, args );
