@@ -360,11 +360,11 @@ namespace Infragistics.Win.AppStyling.Runtime
 			// These two checks index into Items only when something is selected, so the list is
 			// non-empty. Whether the last item is selected decides if Move Down is enabled, and
 			// whether the first item is selected decides Move Up.
-			bool anySelected_l = hasSelection && this.lvResources.Items[this.lvResources.Items.Count-1].IsSelected;
-			bool anySelected_h = hasSelection && this.lvResources.Items[0].IsSelected;
+			bool lastItemSelected = hasSelection && this.lvResources.Items[this.lvResources.Items.Count-1].IsSelected;
+			bool firstItemSelected = hasSelection && this.lvResources.Items[0].IsSelected;
 			this.ultraToolbarsManager1.Tools["Remove Resource"].SharedProps.Enabled = hasSelection;
-			this.ultraToolbarsManager1.Tools["Move Selected Resource(s) Up"].SharedProps.Enabled = hasSelection && !anySelected_h;
-			this.ultraToolbarsManager1.Tools["Move Selected Resource(s) Down"].SharedProps.Enabled = hasSelection && !anySelected_l;
+			this.ultraToolbarsManager1.Tools["Move Selected Resource(s) Up"].SharedProps.Enabled = hasSelection && !firstItemSelected;
+			this.ultraToolbarsManager1.Tools["Move Selected Resource(s) Down"].SharedProps.Enabled = hasSelection && !lastItemSelected;
 		}
 
 		private bool IsResourceOnList(string resourceName)
