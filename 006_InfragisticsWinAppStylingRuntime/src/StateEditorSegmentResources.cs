@@ -444,11 +444,11 @@ namespace Infragistics.Win.AppStyling.Runtime
 				// cleared. After the list is rebuilt from State.Resources, each item whose value
 				// is in the saved list is selected again, so the same resources stay selected
 				// across an add, remove or move.
-				ArrayList savedTags = new ArrayList(lvResources.SelectedItems.Count);
-				foreach (UltraListViewItem itemA in lvResources.SelectedItems)
+				ArrayList savedResources = new ArrayList(lvResources.SelectedItems.Count);
+				foreach (UltraListViewItem item in lvResources.SelectedItems)
 				{
-					ResourceSettings rs = itemA.Value as ResourceSettings;
-					savedTags.Add(rs);
+					ResourceSettings resource = item.Value as ResourceSettings;
+					savedResources.Add(resource);
 				}
 				lvResources.Items.Clear();
 
@@ -463,8 +463,8 @@ namespace Infragistics.Win.AppStyling.Runtime
 
 				foreach (UltraListViewItem item in lvResources.Items)
 				{
-					ResourceSettings rs = item.Value as ResourceSettings;
-					if (savedTags.Contains(rs))
+					ResourceSettings resource = item.Value as ResourceSettings;
+					if (savedResources.Contains(resource))
 						lvResources.SelectedItems.Add(item);
 				}
 			}
