@@ -397,8 +397,8 @@ namespace Infragistics.Win.AppStyling.Runtime
 
 		private void PopulateResourcesMenu()
 		{
-			ListTool comboBoxTool = this.ultraToolbarsManager1.Tools["ResourcesList"] as ListTool;
-			comboBoxTool.ListToolItems.Clear();
+			ListTool resourcesListTool = this.ultraToolbarsManager1.Tools["ResourcesList"] as ListTool;
+			resourcesListTool.ListToolItems.Clear();
 
 			if (this.AppStylistSupport.ApplicationStyleLibrary == null)
 			{
@@ -408,7 +408,7 @@ namespace Infragistics.Win.AppStyling.Runtime
 			if (this.AppStylistSupport.ApplicationStyleLibrary.Resources.Count == 0)
 			{
 				string noAssignedResources = LocalizedStrings.PropertyEditor_ResourcesChunk_NoResources;
-				comboBoxTool.ListToolItems.Add(null, noAssignedResources);
+				resourcesListTool.ListToolItems.Add(null, noAssignedResources);
 			}
 			else
 			{
@@ -423,7 +423,7 @@ namespace Infragistics.Win.AppStyling.Runtime
 					// same resource cannot be added twice from here.
 					if (!IsResourceOnList(resource.Name))
 					{
-						ListToolItem listToolItem = comboBoxTool.ListToolItems.Add(null, resource.Name);
+						ListToolItem listToolItem = resourcesListTool.ListToolItems.Add(null, resource.Name);
 						listToolItem.Tag = resource;
 					}
 				}
