@@ -1251,7 +1251,7 @@ namespace Infragistics.Win.AppStyling.Runtime
             }
         }
 
-        private void PopulateRoles(TreeNodesCollection treeNodes, ComponentRoleInfoCollection componeRoleNodes)
+        private void PopulateRoles(TreeNodesCollection treeNodes, ComponentRoleInfoCollection componentRoles)
         {
             UltraTreeNode node = null;
 
@@ -1266,7 +1266,7 @@ namespace Infragistics.Win.AppStyling.Runtime
             UltraTreeNode infragisticsCompNode = treeNodes.Add(InfragisticsComponentsNodeKey, LocalizedStrings.InfragisticsComponentsNodeText);
             infragisticsCompNode.Tag = InfragisticsComponentsNodeKey;
 
-            foreach (ComponentRoleInfo componentRoleInfo in componeRoleNodes)
+            foreach (ComponentRoleInfo componentRoleInfo in componentRoles)
             {
                 // A component role goes under the Infragistics group when its type's assembly
                 // qualified name starts with "Infragistics". Every other component role goes under
