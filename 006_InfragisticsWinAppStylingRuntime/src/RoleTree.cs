@@ -1387,21 +1387,20 @@ namespace Infragistics.Win.AppStyling.Runtime
 
         private void RefreshFilter()
         {
-            UltraComboEditor comboEditor = this.cboFilter;
-            object firstItem = comboEditor.Value;
+            object selectedValue = this.cboFilter.Value;
                 // The show all item's value is the ShowAllItemKey string. Other items carry their
                 // ComponentRoleInfo as the value.
-                if (firstItem is string && (string)firstItem == ShowAllItemKey)
+                if (selectedValue is string && (string)selectedValue == ShowAllItemKey)
                 {
                 ClearFilter();
             }
-            else if (firstItem is ComponentRoleInfo)
+            else if (selectedValue is ComponentRoleInfo)
             {
-                this.FilterTree((ComponentRoleInfo)firstItem);
+                this.FilterTree((ComponentRoleInfo)selectedValue);
             }
-            else if (firstItem is SharedObjectInfo)
+            else if (selectedValue is SharedObjectInfo)
             {
-                this.FilterTree((SharedObjectInfo)firstItem);
+                this.FilterTree((SharedObjectInfo)selectedValue);
             }
         }
 
