@@ -764,10 +764,10 @@ namespace Infragistics.Win.AppStyling.Runtime
             }
             else if (selectedObject is String)
             {
-                String stateStr = (String)selectedObject;
-                if (stateStr == AllComponentsNodeKey ||
-                    stateStr == InboxComponentsNodeKey ||
-                    stateStr == InfragisticsComponentsNodeKey)
+                String nodeKey = (String)selectedObject;
+                if (nodeKey == AllComponentsNodeKey ||
+                    nodeKey == InboxComponentsNodeKey ||
+                    nodeKey == InfragisticsComponentsNodeKey)
                 {
                     col = this.componentRolesNode.Nodes;
                 }
