@@ -812,8 +812,8 @@ namespace Infragistics.Win.AppStyling.Runtime
         {
             foreach (UltraTreeNode node in nodes)
             {
-                ComponentRoleInfo roleNode = node.Tag as ComponentRoleInfo;
-                if (roleNode != null && roleNode.Name == name)
+                ComponentRoleInfo componentRole = node.Tag as ComponentRoleInfo;
+                if (componentRole != null && componentRole.Name == name)
                 {
                     return node;
                 }
