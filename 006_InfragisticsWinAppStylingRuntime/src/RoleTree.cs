@@ -547,8 +547,8 @@ namespace Infragistics.Win.AppStyling.Runtime
                     node.Key != InboxComponentsNodeKey &&
                     node.Key != InfragisticsComponentsNodeKey)
                 {
-                    bool useByStyleset = IsRoleUsedByStyleSet(styleSet, node.Tag);
-                    if (!useByStyleset)
+                    bool usedByStyleSet = IsRoleUsedByStyleSet(styleSet, node.Tag);
+                    if (!usedByStyleSet)
                     {
                         node.Visible = false;
                     }
