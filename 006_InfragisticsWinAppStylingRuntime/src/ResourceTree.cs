@@ -441,9 +441,9 @@ namespace Infragistics.Win.AppStyling.Runtime
 			string selectedResourceName = null;
 			if ( retainSelection && 1 == this.treResources.SelectedNodes.Count )
 			{
-				ResourceSettings ss = this.treResources.SelectedNodes[0].Tag as ResourceSettings;
-				if ( null != ss )
-					selectedResourceName = ss.Name;
+				ResourceSettings resource = this.treResources.SelectedNodes[0].Tag as ResourceSettings;
+				if ( null != resource )
+					selectedResourceName = resource.Name;
 			}
 
 			// The selected nodes are cleared before the nodes themselves, so the tree holds no
