@@ -9,7 +9,7 @@ namespace Infragistics.Win.AppStyling.Runtime
 	{
 		#region Private Members
 
-		TabbedColorSelector colorSelectorDropDown = null;
+		TabbedColorSelector colorSelector = null;
 		#endregion //Private Members
 
 		#region Constructor
@@ -17,9 +17,9 @@ namespace Infragistics.Win.AppStyling.Runtime
 		/// The selector is held rather than its colour, so each repaint shows whatever colour the
 		/// selector has at that moment.
 		/// </summary>
-		internal ColorPickerDrawFilter(TabbedColorSelector colorSelectorDropDown)
+		internal ColorPickerDrawFilter(TabbedColorSelector colorSelector)
 		{
-			this.colorSelectorDropDown = colorSelectorDropDown;
+			this.colorSelector = colorSelector;
 		}
 		#endregion //Constructor
 
@@ -37,7 +37,7 @@ namespace Infragistics.Win.AppStyling.Runtime
 		bool IUIElementDrawFilter.DrawElement(DrawPhase drawPhase, ref UIElementDrawParams drawParams)
 		{
 			// Paint the color inside the element
-			Utils.DrawColorBox(drawParams,this.colorSelectorDropDown.Color);
+			Utils.DrawColorBox(drawParams,this.colorSelector.Color);
 			// Returning true marks the phase as handled, so the element's own drawing is skipped
 			// and only the painted colour box shows.
 			return true;
