@@ -154,7 +154,7 @@ namespace Infragistics.Win.AppStyling.Runtime
 
 			for (int index = this.Chunks.Count - 1; index >= 0; index--)
 			{
-				Chunk chunk = (Chunk)this.Chunks[index];
+				Chunk chunk = this.Chunks[index];
 
 				if (chunk.Hidden)
 					continue;
@@ -173,7 +173,7 @@ namespace Infragistics.Win.AppStyling.Runtime
 			this.UpdateChunkSizes();
 
 			// Calculate the preferred height.
-			int startHeight = 0;
+			int maxHeight = 0;
 			int calculatedWidth = 0;
 
 			// Width assumes every visible chunk expanded; height uses each chunk's current state.
@@ -183,13 +183,13 @@ namespace Infragistics.Win.AppStyling.Runtime
 					continue;
 
 				// Height.
-				startHeight = Math.Max(chunk.GetPreferredSize().Height, startHeight);
+				maxHeight = Math.Max(chunk.GetPreferredSize().Height, maxHeight);
 
 				// Width.
 				calculatedWidth += chunk.GetPreferredSizeExpanded().Width;
 			}
 
-			return new System.Drawing.Size(calculatedWidth, startHeight);
+			return new System.Drawing.Size(calculatedWidth, maxHeight);
 		}
 
 		private void UnhookChunkEvents()
