@@ -478,26 +478,26 @@ namespace Infragistics.Win.AppStyling.Runtime
 
             // Fit to size of picDefault.
             //
-            Size cachedImageSize = this.CalcDefaultComponentListImageSize(imagesList);
+            Size imageSize = this.CalcDefaultComponentListImageSize(imagesList);
             // When the icons are wider than picDefault, an ellipsis is appended. Then the icon
             // just before it is removed until the row fits or only the ellipsis is left. Take
             // 16-pixel icons with padding 2: four icons need 70. At width 50, adding the ellipsis
             // gives 88, then 70, then 52, then 34, which leaves two icons and the ellipsis.
             int maxWidth = this.picDefault.Width;
-            if (maxWidth < cachedImageSize.Width)
+            if (maxWidth < imageSize.Width)
             {
                 imagesList.Add(this.EllipsisImage);
-                cachedImageSize = this.CalcDefaultComponentListImageSize(imagesList);
-                while (cachedImageSize.Width > maxWidth && imagesList.Count > 1)
+                imageSize = this.CalcDefaultComponentListImageSize(imagesList);
+                while (imageSize.Width > maxWidth && imagesList.Count > 1)
                 {
                     imagesList.Remove(imagesList[imagesList.Count - 2]);
-                    cachedImageSize = this.CalcDefaultComponentListImageSize(imagesList);
+                    imageSize = this.CalcDefaultComponentListImageSize(imagesList);
                 }
             }
 
             // Initialize.
             //
-            Bitmap bitmap = new Bitmap(cachedImageSize.Width, cachedImageSize.Height);
+            Bitmap bitmap = new Bitmap(imageSize.Width, imageSize.Height);
             Graphics g = Graphics.FromImage(bitmap);
 
             // Draw Images.
@@ -550,15 +550,15 @@ namespace Infragistics.Win.AppStyling.Runtime
 
             foreach (StyleSetSettings styleSet in this.ApplicationStyleLibrary.StyleSets)
             {
-                string key = styleSet.Key;
+                string text = styleSet.Key;
                 // The default set is matched by key. Its item gets a " (Default)" suffix in the
                 // text and the bold appearance. Every other item has its appearance reset, so bold
                 // never carries over to it.
                 bool isDefaultStyleSet = this.ApplicationStyleLibrary.DefaultStyleSet == styleSet.Key;
                 if (isDefaultStyleSet)
-                    key += " (Default)";
+                    text += " (Default)";
 
-                ValueListItem item = this.cboStyleSet.Items.Add(styleSet, key);
+                ValueListItem item = this.cboStyleSet.Items.Add(styleSet, text);
                 if (isDefaultStyleSet)
                     item.Appearance = this.DefaultStyleSetNodeAppearance;
                 else
