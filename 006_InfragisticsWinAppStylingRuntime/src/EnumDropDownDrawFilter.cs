@@ -60,12 +60,11 @@ namespace Infragistics.Win.AppStyling.Runtime
 			switch (this.enumDropDown.EnumImageContext)
 			{
 				case EnumImageContext.Gradient:
-					// The cast goes through object because enumVal is typed System.Enum. It throws
-					// if the value is of another enum type.
-					Utils.DrawGradientBox(drawParams, enumDropDown.Color1, enumDropDown.Color2, (Infragistics.Win.GradientStyle)(object)enumVal);
+					// The cast throws if the value is of another enum type.
+					Utils.DrawGradientBox(drawParams, enumDropDown.Color1, enumDropDown.Color2, (Infragistics.Win.GradientStyle)enumVal);
 					break;
 				case EnumImageContext.Hatch:
-					Utils.DrawHatchBox(drawParams, enumDropDown.Color1, enumDropDown.Color2, (Infragistics.Win.BackHatchStyle)(object)enumVal);
+					Utils.DrawHatchBox(drawParams, enumDropDown.Color1, enumDropDown.Color2, (Infragistics.Win.BackHatchStyle)enumVal);
 					break;
 
 				default:
