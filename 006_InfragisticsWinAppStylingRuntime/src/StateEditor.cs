@@ -159,12 +159,7 @@ namespace Infragistics.Win.AppStyling.Runtime
 		protected override AppStylingControlBase[] GetAppStylingControls()
 		{
 			// There is only one AppStylingControlBase control in the state editor, the ChunkContainer.
-			//
-			// ----------------------------------------------------------------------------------------
-			AppStylingControlBase[] baseControls = new AppStylingControlBase[] { this.ChunkContainer };
-			// ----------------------------------------------------------------------------------------
-			
-			return baseControls;
+			return new AppStylingControlBase[] { this.ChunkContainer };
 		}
 
 		#endregion GetAppStylingControls
