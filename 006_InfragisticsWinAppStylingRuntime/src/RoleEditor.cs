@@ -803,9 +803,7 @@ namespace Infragistics.Win.AppStyling.Runtime
 		#region ultraToolbarsManager1_ToolClick
 		private void ultraToolbarsManager1_ToolClick(object sender, ToolClickEventArgs e)
 		{
-			string key;
-
-			key = e.Tool.Key;
+			string key = e.Tool.Key;
 
 			if (key == "Reset Current State")
 			{
@@ -833,9 +831,7 @@ namespace Infragistics.Win.AppStyling.Runtime
 		#region ultraToolbarsManager1_BeforeToolDropdown
 		private void ultraToolbarsManager1_BeforeToolDropdown(object sender, BeforeToolDropdownEventArgs e)
 		{
-			string key;
-
-			key = e.Tool.Key;
+			string key = e.Tool.Key;
 
 			if (key == "Reset States")
 			{
