@@ -160,8 +160,7 @@ namespace Infragistics.Win.AppStyling.Runtime
 			Size stateEditorPreferredSize = this.StateEditor.GetPreferredSize();
 
 			// The nesting adds two tab borders, the category tabs and the state tabs around the
-			// editor, so the non-client size is counted twice. As written, tabNonClientSize is
-			// only ever Size.Empty, so the result equals the StateEditor's size.
+			// editor, so the non-client size is counted twice.
 			Size preferredSize = new Size(
 				stateEditorPreferredSize.Width + this.tabNonClientSize.Width * 2,
 				stateEditorPreferredSize.Height + this.tabNonClientSize.Height * 2);
