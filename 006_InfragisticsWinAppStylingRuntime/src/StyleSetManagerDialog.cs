@@ -24,8 +24,8 @@ namespace Infragistics.Win.AppStyling.Runtime
 		private System.Windows.Forms.Splitter splitter1;
 		private Infragistics.Win.Misc.UltraButton btnOK;
 		private Infragistics.Win.Misc.UltraButton btnCancel;
-		private Infragistics.Win.Misc.UltraGroupBox grpBackgroundImage;
-		private Infragistics.Win.Misc.UltraLabel lblTextTrimming;
+		private Infragistics.Win.Misc.UltraGroupBox grpSelectedStyleSet;
+		private Infragistics.Win.Misc.UltraLabel lblSelectedStyleSet;
 		private Infragistics.Win.UltraWinListView.UltraListView lvComponentRoles;
 		private Infragistics.Win.UltraWinEditors.UltraComboEditor cboBasedOn;
 		private Infragistics.Win.UltraWinEditors.UltraTextEditor txtStyleSetName;
@@ -104,7 +104,7 @@ namespace Infragistics.Win.AppStyling.Runtime
 			Infragistics.Win.UltraWinToolbars.ButtonTool buttonTool10 = new Infragistics.Win.UltraWinToolbars.ButtonTool("Make Default");
 			this.StyleSetPropertiesDialog_Fill_Panel = new System.Windows.Forms.Panel();
 			this.lblExistingStyleSets = new Infragistics.Win.Misc.UltraLabel();
-			this.grpBackgroundImage = new Infragistics.Win.Misc.UltraGroupBox();
+			this.grpSelectedStyleSet = new Infragistics.Win.Misc.UltraGroupBox();
 			this.lblBasedOn = new Infragistics.Win.Misc.UltraLabel();
 			this.lblStyleSetName = new Infragistics.Win.Misc.UltraLabel();
 			this.ultraGroupBox1 = new Infragistics.Win.Misc.UltraGroupBox();
@@ -113,7 +113,7 @@ namespace Infragistics.Win.AppStyling.Runtime
 			this.lvComponentRoles = new Infragistics.Win.UltraWinListView.UltraListView();
 			this.cboBasedOn = new Infragistics.Win.UltraWinEditors.UltraComboEditor();
 			this.txtStyleSetName = new Infragistics.Win.UltraWinEditors.UltraTextEditor();
-			this.lblTextTrimming = new Infragistics.Win.Misc.UltraLabel();
+			this.lblSelectedStyleSet = new Infragistics.Win.Misc.UltraLabel();
 			this.splitter1 = new System.Windows.Forms.Splitter();
 			this.pnlStyleSetList = new System.Windows.Forms.Panel();
 			this.btnCancel = new Infragistics.Win.Misc.UltraButton();
@@ -124,8 +124,8 @@ namespace Infragistics.Win.AppStyling.Runtime
 			this._StyleSetListDropDown_Toolbars_Dock_Area_Left = new Infragistics.Win.UltraWinToolbars.UltraToolbarsDockArea();
 			this._StyleSetListDropDown_Toolbars_Dock_Area_Right = new Infragistics.Win.UltraWinToolbars.UltraToolbarsDockArea();
 			this.StyleSetPropertiesDialog_Fill_Panel.SuspendLayout();
-			((System.ComponentModel.ISupportInitialize)(this.grpBackgroundImage)).BeginInit();
-			this.grpBackgroundImage.SuspendLayout();
+			((System.ComponentModel.ISupportInitialize)(this.grpSelectedStyleSet)).BeginInit();
+			this.grpSelectedStyleSet.SuspendLayout();
 			((System.ComponentModel.ISupportInitialize)(this.ultraGroupBox1)).BeginInit();
 			this.ultraGroupBox1.SuspendLayout();
 			((System.ComponentModel.ISupportInitialize)(this.lvComponentRoles)).BeginInit();
@@ -139,7 +139,7 @@ namespace Infragistics.Win.AppStyling.Runtime
 			this.StyleSetPropertiesDialog_Fill_Panel.BackColor = System.Drawing.Color.FromArgb(((System.Byte)(200)), ((System.Byte)(202)), ((System.Byte)(206)));
 			this.StyleSetPropertiesDialog_Fill_Panel.Controls.AddRange(new System.Windows.Forms.Control[] {
 																											  this.lblExistingStyleSets,
-																											  this.grpBackgroundImage,
+																											  this.grpSelectedStyleSet,
 																											  this.splitter1,
 																											  this.pnlStyleSetList});
 			this.StyleSetPropertiesDialog_Fill_Panel.Cursor = System.Windows.Forms.Cursors.Default;
@@ -163,26 +163,26 @@ namespace Infragistics.Win.AppStyling.Runtime
 			this.lblExistingStyleSets.TabIndex = 51;
 			this.lblExistingStyleSets.Text = "Existing StyleSets";
 			// 
-			// grpBackgroundImage
+			// grpSelectedStyleSet
 			// 
 			appearance2.BackColor = System.Drawing.Color.Transparent;
 			appearance2.ImageBackground = ((System.Drawing.Image)(resources.GetObject("appearance2.ImageBackground")));
 			appearance2.ImageBackgroundStretchMargins = new Infragistics.Win.ImageBackgroundStretchMargins(6, 21, 6, 6);
 			appearance2.ImageBackgroundStyle = Infragistics.Win.ImageBackgroundStyle.Stretched;
-			this.grpBackgroundImage.Appearance = appearance2;
-			this.grpBackgroundImage.BorderStyle = Infragistics.Win.Misc.GroupBoxBorderStyle.Rounded4Edge;
-			this.grpBackgroundImage.Controls.AddRange(new System.Windows.Forms.Control[] {
+			this.grpSelectedStyleSet.Appearance = appearance2;
+			this.grpSelectedStyleSet.BorderStyle = Infragistics.Win.Misc.GroupBoxBorderStyle.Rounded4Edge;
+			this.grpSelectedStyleSet.Controls.AddRange(new System.Windows.Forms.Control[] {
 																							  this.lblBasedOn,
 																							  this.lblStyleSetName,
 																							  this.ultraGroupBox1,
 																							  this.lvComponentRoles,
 																							  this.cboBasedOn,
 																							  this.txtStyleSetName,
-																							  this.lblTextTrimming});
-			this.grpBackgroundImage.Location = new System.Drawing.Point(205, 12);
-			this.grpBackgroundImage.Name = "grpBackgroundImage";
-			this.grpBackgroundImage.Size = new System.Drawing.Size(308, 323);
-			this.grpBackgroundImage.TabIndex = 50;
+																							  this.lblSelectedStyleSet});
+			this.grpSelectedStyleSet.Location = new System.Drawing.Point(205, 12);
+			this.grpSelectedStyleSet.Name = "grpSelectedStyleSet";
+			this.grpSelectedStyleSet.Size = new System.Drawing.Size(308, 323);
+			this.grpSelectedStyleSet.TabIndex = 50;
 			// 
 			// lblBasedOn
 			// 
@@ -298,7 +298,7 @@ namespace Infragistics.Win.AppStyling.Runtime
 			this.txtStyleSetName.TabIndex = 53;
 			this.txtStyleSetName.Validating += new System.ComponentModel.CancelEventHandler(this.txtStyleSetName_Validating);
 			// 
-			// lblTextTrimming
+			// lblSelectedStyleSet
 			// 
 			appearance8.BackColor = System.Drawing.Color.Transparent;
 			appearance8.FontData.BoldAsString = "True";
@@ -306,12 +306,12 @@ namespace Infragistics.Win.AppStyling.Runtime
 			appearance8.FontData.SizeInPoints = 9F;
 			appearance8.ForeColor = System.Drawing.Color.FromArgb(((System.Byte)(68)), ((System.Byte)(73)), ((System.Byte)(119)));
 			appearance8.TextHAlignAsString = "Left";
-			this.lblTextTrimming.Appearance = appearance8;
-			this.lblTextTrimming.Location = new System.Drawing.Point(0, 2);
-			this.lblTextTrimming.Name = "lblTextTrimming";
-			this.lblTextTrimming.Size = new System.Drawing.Size(109, 18);
-			this.lblTextTrimming.TabIndex = 49;
-			this.lblTextTrimming.Text = "Selected StyleSet";
+			this.lblSelectedStyleSet.Appearance = appearance8;
+			this.lblSelectedStyleSet.Location = new System.Drawing.Point(0, 2);
+			this.lblSelectedStyleSet.Name = "lblSelectedStyleSet";
+			this.lblSelectedStyleSet.Size = new System.Drawing.Size(109, 18);
+			this.lblSelectedStyleSet.TabIndex = 49;
+			this.lblSelectedStyleSet.Text = "Selected StyleSet";
 			// 
 			// splitter1
 			// 
@@ -502,8 +502,8 @@ namespace Infragistics.Win.AppStyling.Runtime
 			this.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent;
 			this.Text = "StyleSet Manager";
 			this.StyleSetPropertiesDialog_Fill_Panel.ResumeLayout(false);
-			((System.ComponentModel.ISupportInitialize)(this.grpBackgroundImage)).EndInit();
-			this.grpBackgroundImage.ResumeLayout(false);
+			((System.ComponentModel.ISupportInitialize)(this.grpSelectedStyleSet)).EndInit();
+			this.grpSelectedStyleSet.ResumeLayout(false);
 			((System.ComponentModel.ISupportInitialize)(this.ultraGroupBox1)).EndInit();
 			this.ultraGroupBox1.ResumeLayout(false);
 			((System.ComponentModel.ISupportInitialize)(this.lvComponentRoles)).EndInit();
@@ -577,7 +577,7 @@ namespace Infragistics.Win.AppStyling.Runtime
 			this.lblStyleSetName.Text       = SR.GetString( "StyleSetManager_StyleSetName_Label" );
 			this.lblInstructions.Text       = SR.GetString( "StyleSetManager_ControlDefaultInfo_Label" );
 			this.lblControlDefaults.Text    = SR.GetString( "StyleSetManager_ControlDefaults_Label" );
-			this.lblTextTrimming.Text       = SR.GetString( "StyleSetManager_SelectedStyleSet_Label" );
+			this.lblSelectedStyleSet.Text       = SR.GetString( "StyleSetManager_SelectedStyleSet_Label" );
 
 			this.btnCancel.Text             = SR.GetString( "StyleSetManager_Button_Cancel" );
 			this.btnOK.Text                 = SR.GetString( "StyleSetManager_Button_OK" );
