@@ -16,9 +16,9 @@ namespace Infragistics.Win.AppStyling.Runtime
 	internal class AppearanceSegmentImage : AppearanceEditorSegmentBase
 	{
 		private System.Windows.Forms.Panel _eddImagePlaceHolder;
-		private System.Windows.Forms.Panel _eddBackColorAlphaPlaceholder;
+		private System.Windows.Forms.Panel _eddImageAlphaPlaceholder;
 		private System.Windows.Forms.OpenFileDialog openFileDialog1;
-		private Infragistics.Win.Misc.UltraGroupBox grpBackgroundImage;
+		private Infragistics.Win.Misc.UltraGroupBox grpAlignment;
 		private Infragistics.Win.Misc.UltraLabel lblAlignment;
 		private System.Windows.Forms.Panel _eddHAlignPlaceholder;
 		private System.Windows.Forms.Panel _eddVAlignPlaceholder;
@@ -77,10 +77,10 @@ namespace Infragistics.Win.AppStyling.Runtime
 			Infragistics.Win.Appearance appearance3 = new Infragistics.Win.Appearance();
 			Infragistics.Win.Appearance appearance4 = new Infragistics.Win.Appearance();
 			Infragistics.Win.Appearance appearance5 = new Infragistics.Win.Appearance();
-			this._eddBackColorAlphaPlaceholder = new System.Windows.Forms.Panel();
+			this._eddImageAlphaPlaceholder = new System.Windows.Forms.Panel();
 			this._eddImagePlaceHolder = new System.Windows.Forms.Panel();
 			this.openFileDialog1 = new System.Windows.Forms.OpenFileDialog();
-			this.grpBackgroundImage = new Infragistics.Win.Misc.UltraGroupBox();
+			this.grpAlignment = new Infragistics.Win.Misc.UltraGroupBox();
 			this._eddHAlignPlaceholder = new System.Windows.Forms.Panel();
 			this._eddVAlignPlaceholder = new System.Windows.Forms.Panel();
 			this.lblAlignment = new Infragistics.Win.Misc.UltraLabel();
@@ -88,16 +88,16 @@ namespace Infragistics.Win.AppStyling.Runtime
 			this.lblImage = new Infragistics.Win.Misc.UltraLabel();
 			this.ultraLabel1 = new Infragistics.Win.Misc.UltraLabel();
 			this.helpProvider1 = new System.Windows.Forms.HelpProvider();
-			((System.ComponentModel.ISupportInitialize)(this.grpBackgroundImage)).BeginInit();
-			this.grpBackgroundImage.SuspendLayout();
+			((System.ComponentModel.ISupportInitialize)(this.grpAlignment)).BeginInit();
+			this.grpAlignment.SuspendLayout();
 			this.SuspendLayout();
 			// 
-			// _eddBackColorAlphaPlaceholder
+			// _eddImageAlphaPlaceholder
 			// 
-			this._eddBackColorAlphaPlaceholder.Location = new System.Drawing.Point(59, 144);
-			this._eddBackColorAlphaPlaceholder.Name = "_eddBackColorAlphaPlaceholder";
-			this._eddBackColorAlphaPlaceholder.Size = new System.Drawing.Size(39, 26);
-			this._eddBackColorAlphaPlaceholder.TabIndex = 20;
+			this._eddImageAlphaPlaceholder.Location = new System.Drawing.Point(59, 144);
+			this._eddImageAlphaPlaceholder.Name = "_eddImageAlphaPlaceholder";
+			this._eddImageAlphaPlaceholder.Size = new System.Drawing.Size(39, 26);
+			this._eddImageAlphaPlaceholder.TabIndex = 20;
 			// 
 			// _eddImagePlaceHolder
 			// 
@@ -113,22 +113,22 @@ namespace Infragistics.Win.AppStyling.Runtime
 				".ico)|*.bmp;*.gif;*.jpg;*.jpeg;*.png;*.ico|Metafiles (*.emf;*.wmf)|*.emf;*.wmf";
 			this.openFileDialog1.Title = "Open";
 			// 
-			// grpBackgroundImage
+			// grpAlignment
 			// 
 			appearance1.BackColor = System.Drawing.Color.Transparent;
 			appearance1.ImageBackground = ((System.Drawing.Image)(resources.GetObject("appearance1.ImageBackground")));
 			appearance1.ImageBackgroundStretchMargins = new Infragistics.Win.ImageBackgroundStretchMargins(6, 21, 6, 6);
 			appearance1.ImageBackgroundStyle = Infragistics.Win.ImageBackgroundStyle.Stretched;
-			this.grpBackgroundImage.Appearance = appearance1;
-			this.grpBackgroundImage.BorderStyle = Infragistics.Win.Misc.GroupBoxBorderStyle.Office2003Ribbon;
-			this.grpBackgroundImage.Controls.AddRange(new System.Windows.Forms.Control[] {
+			this.grpAlignment.Appearance = appearance1;
+			this.grpAlignment.BorderStyle = Infragistics.Win.Misc.GroupBoxBorderStyle.Office2003Ribbon;
+			this.grpAlignment.Controls.AddRange(new System.Windows.Forms.Control[] {
 																							 this._eddHAlignPlaceholder,
 																							 this._eddVAlignPlaceholder,
 																							 this.lblAlignment});
-			this.grpBackgroundImage.Location = new System.Drawing.Point(5, 71);
-			this.grpBackgroundImage.Name = "grpBackgroundImage";
-			this.grpBackgroundImage.Size = new System.Drawing.Size(102, 62);
-			this.grpBackgroundImage.TabIndex = 50;
+			this.grpAlignment.Location = new System.Drawing.Point(5, 71);
+			this.grpAlignment.Name = "grpAlignment";
+			this.grpAlignment.Size = new System.Drawing.Size(102, 62);
+			this.grpAlignment.TabIndex = 50;
 			// 
 			// _eddHAlignPlaceholder
 			// 
@@ -197,16 +197,16 @@ namespace Infragistics.Win.AppStyling.Runtime
 																		  this.ultraLabel1,
 																		  this.lblImage,
 																		  this.lblAlpha,
-																		  this.grpBackgroundImage,
+																		  this.grpAlignment,
 																		  this._eddImagePlaceHolder,
-																		  this._eddBackColorAlphaPlaceholder});
+																		  this._eddImageAlphaPlaceholder});
 			this.helpProvider1.SetHelpKeyword(this, "AppStyling_Image_Pane.html");
 			this.helpProvider1.SetHelpNavigator(this, System.Windows.Forms.HelpNavigator.Topic);
 			this.Name = "AppearanceSegmentImage";
 			this.helpProvider1.SetShowHelp(this, true);
 			this.Size = new System.Drawing.Size(113, 169);
-			((System.ComponentModel.ISupportInitialize)(this.grpBackgroundImage)).EndInit();
-			this.grpBackgroundImage.ResumeLayout(false);
+			((System.ComponentModel.ISupportInitialize)(this.grpAlignment)).EndInit();
+			this.grpAlignment.ResumeLayout(false);
 			this.ResumeLayout(false);
 
 		}
@@ -216,7 +216,7 @@ namespace Infragistics.Win.AppStyling.Runtime
 		{
 			this.eddAlpha = new EnumDropDown();
 			this.eddAlpha.FillFromEnum(Infragistics.Win.Alpha.Default);
-			Utils.ReplacePlaceHolderControl(_eddBackColorAlphaPlaceholder, this.eddAlpha);
+			Utils.ReplacePlaceHolderControl(_eddImageAlphaPlaceholder, this.eddAlpha);
 
 			this.eddVAlign = new EnumDropDown();
 			this.eddVAlign.FillFromEnum(Infragistics.Win.VAlign.Default);
