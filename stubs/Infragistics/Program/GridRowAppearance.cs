@@ -16,8 +16,8 @@ namespace Infragistics.Win.UltraWinGrid
 			if (e.RowIndex < 0 || e.RowIndex >= _rows.Count || e.ColumnIndex < 0 || e.ColumnIndex >= Band0.Columns.Count)
 				return;
 			UltraGridRow row = _rows[e.RowIndex];
-			Appearance cell = row.Cells.IfAny(e.ColumnIndex)?.AppearanceIfAny;
-			DefaultableBoolean bold = cell == null ? DefaultableBoolean.Default : cell.FontData.Bold;
+			Appearance cellAppearance = row.Cells.IfAny(e.ColumnIndex)?.AppearanceIfAny;
+			DefaultableBoolean bold = cellAppearance == null ? DefaultableBoolean.Default : cellAppearance.FontData.Bold;
 			if (bold == DefaultableBoolean.Default && row.AppearanceIfAny != null)
 				bold = row.AppearanceIfAny.FontData.Bold;
 			if (bold != DefaultableBoolean.True)
