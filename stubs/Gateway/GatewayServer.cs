@@ -145,9 +145,9 @@ namespace Gateway
         XElement Check(XElement req)
         {
             if (req == null) return Status("ErrorMissingParameters");
-            if (V(req, "Username") != Username || V(req, "Password") != Password) return Status("ErrorNotAuthenticated");
+            if (ChildValue(req, "Username") != Username || ChildValue(req, "Password") != Password) return Status("ErrorNotAuthenticated");
             Version client;
-            if (MinVersion != "" && (!Version.TryParse(V(req, "ClientVersion") ?? "", out client) || client < Version.Parse(MinVersion)))
+            if (MinVersion != "" && (!Version.TryParse(ChildValue(req, "ClientVersion") ?? "", out client) || client < Version.Parse(MinVersion)))
                 return new XElement("r", new XElement(S + "value", "ErrorWrongVersion"), new XElement(S + "ServerVersion", ServerVersion != "" ? ServerVersion : MinVersion));
             return null;
         }
@@ -174,19 +174,19 @@ namespace Gateway
             XElement refusal = Check(req);
             if (refusal != null) return refusal;
             List<XElement> contents = Children(req, "Contents", "content");
-            if (contents.Count == 0 || contents.Any(c => string.IsNullOrEmpty(V(c, "Text")) || Children(c, "Destinations", "destination").Count == 0))
+            if (contents.Count == 0 || contents.Any(c => string.IsNullOrEmpty(ChildValue(c, "Text")) || Children(c, "Destinations", "destination").Count == 0))
                 return Status("ErrorMissingParameters");
             if (contents.Count > MaxContents) return Status("ErrorTooManyContents");
             if (contents.Any(c => Children(c, "Destinations", "destination").Count > MaxDestinations)) return Status("ErrorTooManyDestinations");
 
-            bool fast = V(req, "ProcessMethod") == "Fast";
+            bool fast = ChildValue(req, "ProcessMethod") == "Fast";
             var results = new XElement(S + "Results");
             foreach (XElement c in contents)
             {
-                string route = V(c, "Route") ?? "";
+                string route = ChildValue(c, "Route") ?? "";
                 foreach (XElement d in Children(c, "Destinations", "destination"))
                 {
-                    string number = V(d, "Number") ?? "", clientId = V(d, "ClientId"), smscId = null;
+                    string number = ChildValue(d, "Number") ?? "", clientId = ChildValue(d, "ClientId"), smscId = null;
                     int status = Sent;
                     decimal charged = 0;
                     string digits = number.StartsWith("+") ? number.Substring(1) : number;
@@ -199,8 +199,8 @@ namespace Gateway
                         Cash -= Price;
                         TotalSent++;
                         smscId = Guid.NewGuid().ToString("N");
-                        File.AppendAllText(Path.Combine(Folder, "sent.txt"), string.Join("\t", DateTime.Now.ToString("s"), smscId, V(c, "Sender"),
-                            number, route, V(c, "Flash"), V(c, "DataCoding"), charged.ToString(CultureInfo.InvariantCulture), V(c, "Text").Replace("\n", " ")) + "\n");
+                        File.AppendAllText(Path.Combine(Folder, "sent.txt"), string.Join("\t", DateTime.Now.ToString("s"), smscId, ChildValue(c, "Sender"),
+                            number, route, ChildValue(c, "Flash"), ChildValue(c, "DataCoding"), charged.ToString(CultureInfo.InvariantCulture), ChildValue(c, "Text").Replace("\n", " ")) + "\n");
                     }
                     XElement result = Item("destinationResult", null, clientId, status, smscId, charged, DateTime.Now);
                     if (fast)
@@ -251,7 +251,7 @@ namespace Gateway
             File.WriteAllText(stateFile, "cash=" + Cash.ToString(CultureInfo.InvariantCulture) + "\nsent=" + TotalSent + "\nreceived=" + TotalReceived + "\n");
         }
 
-        static string V(XElement e, string name)
+        static string ChildValue(XElement e, string name)
         {
             XElement child = e.Elements().FirstOrDefault(x => x.Name.LocalName == name);
             return child == null ? null : child.Value;
