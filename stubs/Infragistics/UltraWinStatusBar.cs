@@ -27,23 +27,22 @@ namespace Infragistics.Win.UltraWinStatusBar
 			Items.Clear();
 			foreach (var panel in Panels.List)
 			{
-				var p = panel;
-				ToolStripItem item = p.Style == PanelStyle.Progress ? (ToolStripItem)new ToolStripProgressBar() : new ToolStripStatusLabel();
+				ToolStripItem item = panel.Style == PanelStyle.Progress ? (ToolStripItem)new ToolStripProgressBar() : new ToolStripStatusLabel();
 				if (item is ToolStripStatusLabel label)
 				{
-					label.BorderSides = p.Style == PanelStyle.Button ? ToolStripStatusLabelBorderSides.All : ToolStripStatusLabelBorderSides.None;
-					label.Spring = p.SizingMode == PanelSizingMode.Spring;
+					label.BorderSides = panel.Style == PanelStyle.Button ? ToolStripStatusLabelBorderSides.All : ToolStripStatusLabelBorderSides.None;
+					label.Spring = panel.SizingMode == PanelSizingMode.Spring;
 				}
-				if (p.Width > 0 && p.SizingMode != PanelSizingMode.Automatic)
+				if (panel.Width > 0 && panel.SizingMode != PanelSizingMode.Automatic)
 				{
 					item.AutoSize = false;
-					item.Width = p.Width;
+					item.Width = panel.Width;
 				}
 				item.DoubleClickEnabled = true;
-				item.Click += (s, e) => { if (p.Style == PanelStyle.Button) ButtonClick?.Invoke(this, new PanelEventArgs(p)); };
-				item.DoubleClick += (s, e) => PanelDoubleClick?.Invoke(this, new PanelClickEventArgs(p));
-				p.Item = item;
-				p.Apply();
+				item.Click += (s, e) => { if (panel.Style == PanelStyle.Button) ButtonClick?.Invoke(this, new PanelEventArgs(panel)); };
+				item.DoubleClick += (s, e) => PanelDoubleClick?.Invoke(this, new PanelClickEventArgs(panel));
+				panel.Item = item;
+				panel.Apply();
 				Items.Add(item);
 			}
 			ResumeLayout();

@@ -68,11 +68,10 @@ namespace Infragistics.Win.UltraWinToolbars
 				{
 					foreach (ListToolItem listItem in list.ListToolItems)
 					{
-						ListToolItem clicked = listItem;
 						ToolStripMenuItem entry = new ToolStripMenuItem(listItem.Text) { Enabled = shared.SharedProps.Enabled };
 						entry.Click += (s, e) =>
 						{
-							list.SelectedItem = clicked;
+							list.SelectedItem = listItem;
 							PerformToolClick(tool);
 						};
 						items.Add(entry);
