@@ -7,10 +7,10 @@
 set -euo pipefail
 cd "$(dirname "$0")"
 PORT="${GATEWAY_PORT:-8088}"
-OUT=005_BradeTra/src/bin/Debug/net48
+OUT=BradeTra/src/bin/Debug/net48
 GATEWAY=stubs/Gateway/bin/Debug/net48
 
-dotnet build 005_BradeTra/src/BradeTra.vbproj -nologo -v q
+dotnet build BradeTra/src/BradeTra.vbproj -nologo -v q
 dotnet build stubs/Gateway/Gateway.csproj -nologo -v q
 
 sed -i "s#<add key=\"GatewayUrl\" value=\"[^\"]*\"#<add key=\"GatewayUrl\" value=\"http://127.0.0.1:$PORT/\"#" "$OUT/BradeTra.exe.config"

@@ -9,10 +9,10 @@ Imports System.Threading
 Public Class StartTests
 
 	Private Shared Function ProgramFolder() As String
-		' tests/Program.Tests/bin/<configuration>/net48 -> 005_BradeTra/src/bin/<configuration>/net48
+		' tests/Program.Tests/bin/<configuration>/net48 -> BradeTra/src/bin/<configuration>/net48
 		Dim here As New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory.TrimEnd(Path.DirectorySeparatorChar))
 		Dim root As DirectoryInfo = here.Parent.Parent.Parent.Parent.Parent
-		Return Path.Combine(root.FullName, "005_BradeTra", "src", "bin", here.Parent.Name, "net48")
+		Return Path.Combine(root.FullName, "BradeTra", "src", "bin", here.Parent.Name, "net48")
 	End Function
 
 	Private Shared Function Start(ByVal copy As ProgramCopy, ByVal program As String, ByVal args As String, Optional ByVal input As Boolean = False) As Process
