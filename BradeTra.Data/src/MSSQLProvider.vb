@@ -190,12 +190,12 @@ Public Class MSSQLProvider
 	End Function
 
 	''' <summary>
-	''' DataTable variant. Columns are named after the query text rather than read by position. On a
+	''' DataTable variant. Columns are named as the procedure returns them rather than read by position. On a
 	''' swallowed error the table may be empty or only partly filled.
 	''' </summary>
 	Public Overrides Function GetAllAo_countriesDT() As DataTable
 		Dim Ao_countries As DataTable = Nothing
-		Dim sqlDataAdapter As New SqlDataAdapter("SELECT Id, Code, Prefix, Name, Localname, Priority FROM LOAD_ALL_AO_COUNTRIES", conn)
+		Dim sqlDataAdapter As New SqlDataAdapter("EXEC LOAD_ALL_AO_COUNTRIES", conn)
 		Try
 			Ao_countries = New DataTable("AO_COUNTRIES")
 			sqlDataAdapter.Fill(Ao_countries)
@@ -354,7 +354,7 @@ Public Class MSSQLProvider
 
 	Public Overrides Function GetAllContactsDT() As DataTable
 		Dim Contacts As DataTable = Nothing
-		Dim sqlDataAdapter As New SqlDataAdapter("SELECT Id, Name, Surname, Gsm, Sex, Dateofbirth, Description, Date_inserted, Nickname, Gsm_corrected FROM LOAD_ALL_CONTACTS", conn)
+		Dim sqlDataAdapter As New SqlDataAdapter("EXEC LOAD_ALL_CONTACTS", conn)
 		Try
 			Contacts = New DataTable("CONTACTS")
 			sqlDataAdapter.Fill(Contacts)
@@ -373,7 +373,7 @@ Public Class MSSQLProvider
 	''' No Try block here: errors always reach the caller, whatever handleExceptions says.
 	''' </summary>
 	Public Overrides Sub DeleteContactFromGroup(ByVal ContactId As Integer, ByVal GroupId As Integer)
-		Dim cmdDelete As New SqlCommand("EXECUTE PROCEDURE DELETE_CONTACT_FROM_GROUP (@contactId, @groupId)", conn)
+		Dim cmdDelete As New SqlCommand("EXEC DELETE_CONTACT_FROM_GROUP @contactId, @groupId", conn)
 		cmdDelete.Parameters.Add("@contactId", ContactId)
 		cmdDelete.Parameters.Add("@groupId", GroupId)
 		cmdDelete.ExecuteNonQuery()
@@ -628,7 +628,7 @@ Public Class MSSQLProvider
 
 	Public Overrides Function GetAllGroupcontactsDT() As DataTable
 		Dim Groupcontacts As DataTable = Nothing
-		Dim sqlDataAdapter As New SqlDataAdapter("SELECT Id, Contact_id, Group_id FROM LOAD_ALL_GROUPCONTACTS", conn)
+		Dim sqlDataAdapter As New SqlDataAdapter("EXEC LOAD_ALL_GROUPCONTACTS", conn)
 		Try
 			Groupcontacts = New DataTable("GROUPCONTACTS")
 			sqlDataAdapter.Fill(Groupcontacts)
@@ -770,7 +770,7 @@ Public Class MSSQLProvider
 
 	Public Overrides Function GetAllGroupsDT() As DataTable
 		Dim Groups As DataTable = Nothing
-		Dim sqlDataAdapter As New SqlDataAdapter("SELECT Id, Name, Description, Ccount FROM LOAD_ALL_GROUPS", conn)
+		Dim sqlDataAdapter As New SqlDataAdapter("EXEC LOAD_ALL_GROUPS", conn)
 		Try
 			Groups = New DataTable("GROUPS")
 			sqlDataAdapter.Fill(Groups)
@@ -1041,7 +1041,7 @@ Public Class MSSQLProvider
 
 	Public Overrides Function GetAllInternalsDT() As DataTable
 		Dim Internals As DataTable = Nothing
-		Dim sqlDataAdapter As New SqlDataAdapter("SELECT Id, Username, Pass, Ver FROM LOAD_ALL_INTERNALS", conn)
+		Dim sqlDataAdapter As New SqlDataAdapter("EXEC LOAD_ALL_INTERNALS", conn)
 		Try
 			Internals = New DataTable("INTERNALS")
 			sqlDataAdapter.Fill(Internals)
@@ -1185,7 +1185,7 @@ Public Class MSSQLProvider
 
 	Public Overrides Function GetAllMessagesDT() As DataTable
 		Dim Messages As DataTable = Nothing
-		Dim sqlDataAdapter As New SqlDataAdapter("SELECT Id, Messagetype_id, Date_created, Sendername, Message_text, Datesent, Is_flash, Is_complex, Routecode, Datacoding FROM LOAD_ALL_MESSAGES", conn)
+		Dim sqlDataAdapter As New SqlDataAdapter("EXEC LOAD_ALL_MESSAGES", conn)
 		Try
 			Messages = New DataTable("MESSAGES")
 			sqlDataAdapter.Fill(Messages)
@@ -1374,7 +1374,7 @@ Public Class MSSQLProvider
 
 	Public Overrides Function GetAllMessagetypesDT() As DataTable
 		Dim Messagetypes As DataTable = Nothing
-		Dim sqlDataAdapter As New SqlDataAdapter("SELECT Id, Name FROM LOAD_ALL_MESSAGETYPES", conn)
+		Dim sqlDataAdapter As New SqlDataAdapter("EXEC LOAD_ALL_MESSAGETYPES", conn)
 		Try
 			Messagetypes = New DataTable("MESSAGETYPES")
 			sqlDataAdapter.Fill(Messagetypes)
@@ -1511,7 +1511,7 @@ Public Class MSSQLProvider
 
 	Public Overrides Function GetAllRecipientsDT() As DataTable
 		Dim Recipients As DataTable = Nothing
-		Dim sqlDataAdapter As New SqlDataAdapter("SELECT Id, Messages_id, Group_id, Contact_id, Gsm FROM LOAD_ALL_RECIPIENTS", conn)
+		Dim sqlDataAdapter As New SqlDataAdapter("EXEC LOAD_ALL_RECIPIENTS", conn)
 		Try
 			Recipients = New DataTable("RECIPIENTS")
 			sqlDataAdapter.Fill(Recipients)
@@ -1701,7 +1701,7 @@ Public Class MSSQLProvider
 
 	Public Overrides Function GetAllRoutesDT() As DataTable
 		Dim Routes As DataTable = Nothing
-		Dim sqlDataAdapter As New SqlDataAdapter("SELECT Id, Code, Descr FROM LOAD_ALL_ROUTES", conn)
+		Dim sqlDataAdapter As New SqlDataAdapter("EXEC LOAD_ALL_ROUTES", conn)
 		Try
 			Routes = New DataTable("ROUTES")
 			sqlDataAdapter.Fill(Routes)
@@ -1841,7 +1841,7 @@ Public Class MSSQLProvider
 
 	Public Overrides Function GetAllSentmessagesDT() As DataTable
 		Dim Sentmessages As DataTable = Nothing
-		Dim sqlDataAdapter As New SqlDataAdapter("SELECT Id, Message_id, Message_text, Destination_address, Date_sent, Is_flash, Status, Smsc_sign, Dr_arrivaltime, Price, Group_id, Contact_id, Recipient_name, Is_new, Routecode, Datacoding FROM LOAD_ALL_SENTMESSAGES", conn)
+		Dim sqlDataAdapter As New SqlDataAdapter("EXEC LOAD_ALL_SENTMESSAGES", conn)
 		Try
 			Sentmessages = New DataTable("SENTMESSAGES")
 			sqlDataAdapter.Fill(Sentmessages)
@@ -2028,6 +2028,8 @@ Public Class MSSQLProvider
 			If Not handleExceptions Then
 				Throw ex
 			End If
+		Finally
+			If Not drTemp Is Nothing Then drTemp.Close()
 		End Try
 		drTemp = Nothing
 		' Cleanup runs after the Catch here, so the command is disposed even when the error is
@@ -2041,7 +2043,7 @@ Public Class MSSQLProvider
 	''' No Try block: a failure always reaches the caller, whatever handleExceptions says.
 	''' </summary>
 	Public Overrides Sub PrepareOutbox(ByVal messageID As Integer)
-		Dim cmdInsert As New SqlCommand("EXECUTE PROCEDURE PREPARE_OUTBOX (@msgId)", conn)
+		Dim cmdInsert As New SqlCommand("EXEC PREPARE_OUTBOX @msgId", conn)
 		cmdInsert.Parameters.Add("@msgId", messageID)
 		cmdInsert.ExecuteNonQuery()
 		cmdInsert.Dispose()
