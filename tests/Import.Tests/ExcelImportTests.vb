@@ -43,6 +43,26 @@ Public Class ExcelImportTests
 	End Sub
 
 	<Fact>
+	Public Sub MappedRowsAreAllKeptWhenMappedAgainOrNamedByNumber()
+		Using db As New TestDatabase()
+			Dim source As New ExcelImport()
+			source.SetProvider = db.Provider
+			source.OpenSource(XlsPath)
+			source.OpenSourceTable("Kontakti$")
+			' Names from a column with an empty cell, which takes the phone number; the step passed again,
+			' as after going back in the wizard, keeps that row.
+			Dim mapping As New DataMapping With {.Name = "Opis", .Surname = "", .PhoneNo = "GSM", .BirthDate = "", .Sex = "", .Description = ""}
+			source.SetColumnMappings(mapping)
+			source.SetColumnMappings(mapping)
+			Assert.Equal(4, source.PreviewDestinationData.Rows.Count)
+
+			' Names generated from a start number, with no name column chosen.
+			source.SetColumnMappings(New DataMapping With {.Name = "", .Surname = "", .PhoneNo = "GSM", .BirthDate = "", .Sex = "", .Description = "", .StartNumber = 100})
+			Assert.Equal(New Object() {"C100", "C101", "C102", "C103"}, source.PreviewDestinationData.Rows.Cast(Of DataRow)().Select(Function(r) r(0)).ToArray())
+		End Using
+	End Sub
+
+	<Fact>
 	Public Sub EmptyOrMissingFileIsRefused()
 		Dim source As New ExcelImport()
 		Assert.Throws(Of IOException)(Sub() source.OpenSource(""))

@@ -147,8 +147,8 @@ Namespace ImportData
                 If (Not SourceTable Is Nothing AndAlso SourceTable.Length > 0) Then
                     SourceData = ExcelSheetReader.ReadSheet(ExcelFile, SourceTable, HeaderRow, NumberOfRows)
 
-                    ' Deleted rows stay in the table with state Deleted. ApplyMappings takes only
-                    ' Unchanged rows, so these are skipped.
+                    ' Deleted rows stay in the table with state Deleted. ApplyMappings skips
+                    ' Deleted rows.
                     RemoveEmptyRows()
                 End If
             Catch ex As System.Exception
@@ -189,9 +189,9 @@ Namespace ImportData
 
             For Each tmpRow As DataRow In SourceData.Rows
                 ' Rows removed by RemoveEmptyRows are in state Deleted and never pass this test.
-                If tmpRow.RowState = DataRowState.Unchanged Then
+                If tmpRow.RowState <> DataRowState.Deleted Then
                     'Prepare mappings
-                    If Mappings.StartNumber < 0 And tmpRow(Mappings.Name) Is DBNull.Value Then
+                    If Mappings.StartNumber < 0 AndAlso tmpRow(Mappings.Name) Is DBNull.Value Then
                         'Subsitute the name from the phone column
                         tmpRow(Mappings.Name) = tmpRow(Mappings.PhoneNo)
                     End If
