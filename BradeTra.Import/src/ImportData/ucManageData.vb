@@ -51,7 +51,6 @@ Public Class ucManageData
         End If
     End Sub
     Public Overrides Function ValidateData() As Boolean
-        oDataMapping = New DataMapping
         ' A name column is required only when names are not generated from a start number.
         If comboName1.SelectedIndex = 0 And chkBoxGeneriraj1.Checked = False Then
             frmMessageBox.MsgBox(Translator.GetExternalString("must_choose_name_column", "Morate odabrati stupac imena!"), MsgBoxStyle.OkOnly, "SMS Messenger", True)
@@ -64,6 +63,7 @@ Public Class ucManageData
             Return False
         End If
 
+        oDataMapping = New DataMapping
         oDataMapping.Name = SelectedComboItem(comboName1)
         oDataMapping.Surname = SelectedComboItem(comboSurname1)
         oDataMapping.PhoneNo = SelectedComboItem(comboPhone1)
