@@ -27,5 +27,6 @@ Public Class frmResults
         frmResults.lblUnImp.Text = notImported.Rows.Count
 
         frmResults.ShowDialog()
+        frmResults.Dispose()
     End Sub
 End Class

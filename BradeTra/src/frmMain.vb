@@ -792,6 +792,7 @@ Public Class frmMain
                     advancedSentItems.SetupOptions()
                     Me.Cursor = Cursors.Default
                 End If
+                optForm.Dispose()
 
             Case "import"
 

@@ -18,6 +18,7 @@ Namespace ImportData
             SetControl(1)
 
             iw.Start(Me)
+            iw.Dispose()
         End Sub
 
         Public Shared Function Start(ByRef Provider As DataProvider) As Boolean

@@ -76,6 +76,7 @@ Public Class ucSelectWorksheet
 
                 Dim previewform As New frmPreview
                 previewform.Start(oSource)
+                previewform.Dispose()
 
             End If
 
