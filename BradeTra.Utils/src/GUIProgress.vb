@@ -197,10 +197,10 @@ Public Class GUIProgress
         Me.Width = w
         Me.Height = h
         screenArea = System.Windows.Forms.Screen.GetWorkingArea(Me)
-        ' Centres the form in the working area. For example, a 1920-wide area and a 360-wide form
-        ' give 960 - 180 = 780.
-        Me.Left = screenArea.Width / 2 - Me.Width / 2
-        Me.Top = screenArea.Height / 2 - Me.Height / 2
+        ' Centres the form in the working area. For example, a 1920-wide area at the origin and a
+        ' 360-wide form give 960 - 180 = 780.
+        Me.Left = screenArea.Left + screenArea.Width / 2 - Me.Width / 2
+        Me.Top = screenArea.Top + screenArea.Height / 2 - Me.Height / 2
     End Sub
 
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As EventArgs) Handles btnCancel1.Click

@@ -24,8 +24,8 @@ Public Class Notifier
         message_form.LinkLabel1.Text = message
         ' Starts at zero height on the bottom edge so the slide grows upward.
         message_form.Height = 0
-        message_form.Left = Screen.PrimaryScreen.WorkingArea.Width - message_form.Width
-        message_form.Top = Screen.PrimaryScreen.WorkingArea.Height - message_form.Height
+        message_form.Left = Screen.PrimaryScreen.WorkingArea.Right - message_form.Width
+        message_form.Top = Screen.PrimaryScreen.WorkingArea.Bottom - message_form.Height
 
         'Me clased to mean show non-modally
         message_form.Show()
@@ -41,8 +41,8 @@ Public Class Notifier
                     Me.Height = 110
                 End If
 
-                Me.Left = Screen.PrimaryScreen.WorkingArea.Width - Me.Width
-                Me.Top = Screen.PrimaryScreen.WorkingArea.Height - Me.Height
+                Me.Left = Screen.PrimaryScreen.WorkingArea.Right - Me.Width
+                Me.Top = Screen.PrimaryScreen.WorkingArea.Bottom - Me.Height
             Else
                 started = True
                 Timer1.Stop()
