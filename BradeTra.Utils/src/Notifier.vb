@@ -62,7 +62,7 @@ Public Class Notifier
             Me.Opacity -= 0.05 'make it a percent
         Else
             Timer1.Stop()
-            Me.Hide()
+            Me.Close()
         End If
     End Sub
 
@@ -93,6 +93,7 @@ Public Class Notifier
         If (Not _method Is Nothing) Then
             _method.Invoke(Me, New EventArgs)
         End If
+        Me.Close()
     End Sub
 
 End Class
