@@ -121,7 +121,9 @@ Public Class ProgressDialog
     Private Sub UpdateStatusText()
         ' Example: Value 50 with range 0 to 200 gives 50 * 100 / 200 = 25, so the caption becomes
         ' Title - 25%. The caption is rewritten only when this number changes.
-        Dim nextPostotak As Integer = pbProgress1.Value * 100 / (pbProgress1.Maximum - pbProgress1.Minimum)
+        Dim range As Integer = pbProgress1.Maximum - pbProgress1.Minimum
+        Dim nextPostotak As Integer = 100
+        If range <> 0 Then nextPostotak = (pbProgress1.Value - pbProgress1.Minimum) * 100 / range
         If nextPostotak <> postotak Then
             postotak = nextPostotak
             Me.Text = Title & String.Format(" - {0}% ", postotak)
@@ -160,6 +162,7 @@ Public Class ProgressDialog
         ' closes.
         Threading.ThreadPool.QueueUserWorkItem(method, pd)
         pd.ShowDialog()
+        pd.Dispose()
     End Sub
 
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
