@@ -108,7 +108,7 @@ Public Class ResizerCaption
     End Sub
     Public Property Caption() As String
         Get
-            Return Me.lblCaption.Text.Substring(3, Me.lblCaption.Text.Length - 3)
+            Return Me.lblCaption.Text.Substring(4, Me.lblCaption.Text.Length - 4)
         End Get
         Set(ByVal Value As String)
             Me.lblCaption.Text = "    " & Value
@@ -167,6 +167,7 @@ Public Class ResizerCaption
 
         'Apply complex region path created above
         Me.ParentForm.Region = New Region(NonCaptionRegionPath)
+        NonCaptionRegionPath.Dispose()
     End Sub
     Protected Sub clearRegion()
         ' A Nothing region makes the whole window rectangle visible again.
