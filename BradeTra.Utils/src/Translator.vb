@@ -56,6 +56,7 @@ Public Module Translator
             If (Not (str Is Nothing)) Then
                 _TranslatorINIFile = New Nini.Config.IniConfigSource()
                 _TranslatorINIFile.Load(str)
+                str.Close()
             End If
 
 
