@@ -20,11 +20,15 @@ Public Class frmInputBox : Inherits frmBaseForm
         f.txt.Text = DefaultResponse
         ' Any close other than OK, including Esc, returns DefaultResponse, so cancelling and
         ' accepting the unchanged default look the same to the caller.
-        If f.ShowDialog = System.Windows.Forms.DialogResult.OK Then
-            Return f.txt.Text
-        Else
-            Return DefaultResponse
-        End If
+        Try
+            If f.ShowDialog = System.Windows.Forms.DialogResult.OK Then
+                Return f.txt.Text
+            Else
+                Return DefaultResponse
+            End If
+        Finally
+            f.Dispose()
+        End Try
     End Function
 
 End Class
