@@ -91,6 +91,7 @@ Public Class frmMessageBox : Inherits frmBaseForm
         newWidth = sizeF.Width + 10
         sizeF = gfx.MeasureString(f.UltraLabel1.Text, f.UltraLabel1.Font)
         newHeight = sizeF.Height + 10
+        gfx.Dispose()
 
         ' Over-wide text is capped at form width less 20 and its height scaled by estimated lines;
         ' e.g. 710 px on a 362 px form: floor(710/342)=2, so three lines tall.
@@ -108,7 +109,9 @@ Public Class frmMessageBox : Inherits frmBaseForm
         ' Centres the label in the space above the button row, whose Top btn1 shares even when
         ' hidden.
         f.UltraLabel1.Top = (f.btn1.Top - newHeight) / 2
-        Return f.ShowDialog()
+        Dim result As DialogResult = f.ShowDialog()
+        f.Dispose()
+        Return result
     End Function
 
   
