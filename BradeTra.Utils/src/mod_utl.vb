@@ -320,7 +320,7 @@ Public Class CountryTemplator
     End Function
 
     Private Sub Load(ByVal path As String)
-        Dim s As New System.IO.StreamReader(path)
+        Using s As New System.IO.StreamReader(path)
         Dim line As String
 
         Dim countryName, countryShortcut As String
@@ -329,7 +329,7 @@ Public Class CountryTemplator
 
         line = s.ReadLine
         header = ""
-        While line <> Nothing
+        While line IsNot Nothing
             line = line.Trim
 
             If line.StartsWith("[") Then
@@ -341,12 +341,13 @@ Public Class CountryTemplator
                 ct = New CountryTemplate(countryShortcut, countryName)
 
                 _Templates.Add(ct)
-            Else
+            ElseIf line.Length > 0 Then
                 ct.Countries.Add(line.ToUpper)
             End If
 
             line = s.ReadLine
         End While
+        End Using
 
     End Sub
 
