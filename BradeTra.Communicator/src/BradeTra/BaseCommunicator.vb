@@ -222,9 +222,9 @@ Public MustInherit Class BaseCommunicator
     Protected Function SendContents(ByVal contents As ArrayList) As wsResponseBase
         logger.Debug("Sending contents")
         Dim req As cynonix.wsRequest = getRequestByContents(contents)
-        ' sendData is called with SendSMS, so a successful non-simulated call returns a
-        ' wsResponse.
-        Dim resp As wsResponse = (CType(sendData(req, CommunicationType.SendSMS), wsResponse))
+        ' A successful non-simulated call returns a wsResponse, a simulated one a plain
+        ' wsResponseBase.
+        Dim resp As wsResponseBase = sendData(req, CommunicationType.SendSMS)
         LoadResponse(resp)
         Return resp
     End Function
