@@ -665,8 +665,8 @@ Public Module DataModule
                         If Not progress Is Nothing Then
                                 progress.EndProgress()
                         End If
+                        addComplexRecipientsEvent.Set()
                 End Try
-                addComplexRecipientsEvent.Set()
         End Sub
 
         Public Sub DeleteSimpleRecipients(ByVal msgId As Integer)
