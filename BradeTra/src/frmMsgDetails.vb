@@ -13,9 +13,10 @@ Public Class frmMsgDetails
     ''' Builds a new modal form on each call and returns only after the user closes it.
     ''' </summary>
     Public Shared Sub ShowMessageDetail(ByVal sender As String, ByVal recipient As String, ByVal text As String, ByVal status As String, ByVal price As String)
-        Dim theForm As New frmMsgDetails
-        theForm.UcMsgDetails1.setData(sender, recipient, text, status, price)
-        theForm.ShowDialog()
+        Using theForm As New frmMsgDetails
+            theForm.UcMsgDetails1.setData(sender, recipient, text, status, price)
+            theForm.ShowDialog()
+        End Using
     End Sub
 
 End Class
