@@ -117,7 +117,9 @@ Partial Class SentItems
         'udsHeaders
         '
         HDataColumn0.DataType = GetType(Integer)
+        HDataColumn1.DataType = GetType(Date)
         HDataColumn5.DataType = GetType(Integer)
+        HDataColumn6.DataType = GetType(Date)
         HDataColumn7.DataType = GetType(Integer)
         HDataColumn8.DataType = GetType(Decimal)
         Me.udsHeaders.Band.Columns.AddRange(New Object() {HDataColumn0, HDataColumn1, HDataColumn2, HDataColumn3, HDataColumn4, HDataColumn5, HDataColumn6, HDataColumn7, HDataColumn8})
@@ -175,6 +177,7 @@ Partial Class SentItems
         '
         DDataColumn0.DataType = GetType(Integer)
         DDataColumn3.DataType = GetType(Integer)
+        DDataColumn5.DataType = GetType(Date)
         DDataColumn6.DataType = GetType(Decimal)
         DDataColumn8.DataType = GetType(Integer)
         Me.udsDetails.Band.Columns.AddRange(New Object() {DDataColumn0, DDataColumn1, DDataColumn2, DDataColumn3, DDataColumn4, DDataColumn5, DDataColumn6, DDataColumn7, DDataColumn8})

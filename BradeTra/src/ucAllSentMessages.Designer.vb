@@ -142,8 +142,10 @@ Partial Class ucAllSentMessages
         '
         ultraDataColumn1.DataType = GetType(Integer)
         ultraDataColumn8.DataType = GetType(Integer)
+        ultraDataColumn11.DataType = GetType(Date)
         ultraDataColumn12.DataType = GetType(Integer)
         ultraDataColumn13.DataType = GetType(Integer)
+        ultraDataColumn14.DataType = GetType(Date)
         ultraDataColumn15.DataType = GetType(Decimal)
         ultraDataColumn4.DataType = GetType(Integer)
         Me.uds.Band.Columns.AddRange(New Object() {ultraDataColumn1, ultraDataColumn8, ultraDataColumn9, ultraDataColumn10, ultraDataColumn11, ultraDataColumn12, ultraDataColumn13, ultraDataColumn14, ultraDataColumn15, ultraDataColumn2, ultraDataColumn3, ultraDataColumn4, ultraDataColumn5, ultraDataColumn6})

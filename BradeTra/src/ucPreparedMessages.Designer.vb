@@ -90,7 +90,9 @@ Partial Class ucPreparedMessages
         'dsPrepared
         '
         PDataColumn0.DataType = GetType(Integer)
+        PDataColumn1.DataType = GetType(Date)
         PDataColumn5.DataType = GetType(Integer)
+        PDataColumn6.DataType = GetType(Date)
         PDataColumn7.DataType = GetType(Integer)
         PDataColumn8.DataType = GetType(Decimal)
         Me.dsPrepared.Band.Columns.AddRange(New Object() {PDataColumn0, PDataColumn1, PDataColumn2, PDataColumn3, PDataColumn4, PDataColumn5, PDataColumn6, PDataColumn7, PDataColumn8})
