@@ -125,6 +125,7 @@ Public Class ucAllSentMessages
         If argsKey = "mark_read" Then
             provider.SetAllSentMessagesNotNew()
             ' reload() does nothing unless ReloadNeeded is set.
+            ReloadNeeded = True
             reload()
         ElseIf (argsKey = "delete") Then
             ' Deletes the selected rows, which fires BeforeDetailsDeleted for the provider-side

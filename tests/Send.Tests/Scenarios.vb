@@ -281,6 +281,9 @@ Public Class Scenarios
 		Assert.Equal(3, advanced.ugSent.Rows.Count)
 		Assert.Equal("3 / 3", advanced.lblCount.Text)
 		Assert.Equal(T("msgstatus_5") & " (bold)", Status(Row(advanced.ugSent, "destination_address", "385913333333")))
+		' Marked as read from the context menu, the records are read again, none of them bold.
+		advanced.utMan.PerformToolClick(advanced.utMan.Tools("mark_read"))
+		Assert.Equal(T("msgstatus_5"), Status(Row(advanced.ugSent, "destination_address", "385913333333")))
 
 		' With the row filter, a record deleted from the context menu goes, and the rows the filter
 		' hides stay listed and hidden; the simple archive's count goes down.
