@@ -321,32 +321,32 @@ Public Class CountryTemplator
 
     Private Sub Load(ByVal path As String)
         Using s As New System.IO.StreamReader(path)
-        Dim line As String
+            Dim line As String
 
-        Dim countryName, countryShortcut As String
-        Dim header As String
-        Dim ct As CountryTemplate = Nothing
-
-        line = s.ReadLine
-        header = ""
-        While line IsNot Nothing
-            line = line.Trim
-
-            If line.StartsWith("[") Then
-                header = line.Substring(1, Len(line) - 2)
-                countryShortcut = header.Split()(0)
-
-                countryName = header.Substring(countryShortcut.Length + 1, header.Length - countryShortcut.Length - 1)
-
-                ct = New CountryTemplate(countryShortcut, countryName)
-
-                _Templates.Add(ct)
-            ElseIf line.Length > 0 Then
-                ct.Countries.Add(line.ToUpper)
-            End If
+            Dim countryName, countryShortcut As String
+            Dim header As String
+            Dim ct As CountryTemplate = Nothing
 
             line = s.ReadLine
-        End While
+            header = ""
+            While line IsNot Nothing
+                line = line.Trim
+
+                If line.StartsWith("[") Then
+                    header = line.Substring(1, Len(line) - 2)
+                    countryShortcut = header.Split()(0)
+
+                    countryName = header.Substring(countryShortcut.Length + 1, header.Length - countryShortcut.Length - 1)
+
+                    ct = New CountryTemplate(countryShortcut, countryName)
+
+                    _Templates.Add(ct)
+                ElseIf line.Length > 0 Then
+                    ct.Countries.Add(line.ToUpper)
+                End If
+
+                line = s.ReadLine
+            End While
         End Using
 
     End Sub
