@@ -2022,7 +2022,6 @@ Public Class MSSQLProvider
 			While drTemp.Read
 				recipients.Add(drTemp.GetString(0))
 			End While
-			drTemp.Close()
 		Catch ex As Exception
 			logger.Error(ex)
 			If Not handleExceptions Then
