@@ -519,7 +519,7 @@ Public Class frmMain
         ' column, or for complex contact messages, using the flattened recipient table's
         ' GSM_CORRECTED column. A plain contact message gets no preparer.
         If Me.UcComplexRecipients1.Visible Then
-            msgPreparer = New MessagePreparator(Me.SmsSend1.txtSender.Text, Me.SmsSend1.txtText.Text, CType(Me.UcComplexRecipients1.RecipientsGrid.DataSource, System.Data.DataTable), UcComplexRecipients1.GSMColumnIndex, False)
+            msgPreparer = New MessagePreparator(Me.SmsSend1.txtSender.Text, Text, CType(Me.UcComplexRecipients1.RecipientsGrid.DataSource, System.Data.DataTable), UcComplexRecipients1.GSMColumnIndex, False)
         ElseIf Me.currentMessage.Is_complex = 1 Then
             Dim gsmColumnNo As Integer
             Dim flatTable As DataTable = provider.GetFlatRecipientsDT(Me.currentMessage.Id)

@@ -115,6 +115,19 @@ Public Class Scenarios
 		Assert.False(send.txtText.Enabled)
 		Assert.Equal("0", Form.UcRecipientCount1.lblRecipients.Text)
 		Assert.Equal(0, provider.GetMessagesByMessageTypeId(MessageTypes.UnpreparedMessage).Count)
+
+		' Recipients from a sheet get their texts with those characters taken out as well, data coding off.
+		Properties.Container.UseDataCoding = False
+		Dim sheet As New DataTable()
+		sheet.Columns.Add("NAME")
+		sheet.Columns.Add("GSM")
+		sheet.Rows.Add("Iva", "385915555555")
+		Form.AddFromIMport(New DragDropContainer(New UltraGrid() With {.DataSource = sheet}, "GSM", False))
+		send.txtSender.Text = "Shop"
+		send.txtText.Text = "Bok <NAME>, čestitka ✓"
+		Form.SmsToolbar.btnSend.PerformClick()
+		msg = provider.GetMessagesByMessageTypeId(MessageTypes.PreparedMessage).Cast(Of CBO_Message)().OrderBy(Function(m) m.Id).Last()
+		Assert.Equal({"Bok Iva, cestitka "}, SentOf(msg.Id).Select(Function(s) s.Message_text))
 	End Sub
 
 	''' <summary>
