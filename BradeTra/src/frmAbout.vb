@@ -197,17 +197,17 @@ Public Class frmAbout
                 bodymsg = bodymsg & lineBreak & lineBreak
                 bodymsg = bodymsg & dlg.MsgSupportText
 
-                ' Keeps SupportData matching the choice: a database copy left from an earlier
-                ' request is deleted when it is not wanted.
-                If dlg.SendDatabase Then
-                    System.IO.File.Copy(startUpPath & "\firebird.fdb", startUpPath & "\SupportData\Firebird.fdb", True)
-                Else
-                    If System.IO.File.Exists(startUpPath & "\SupportData\Firebird.fdb") Then
-                        System.IO.File.Delete(startUpPath & "\SupportData\Firebird.fdb")
-                    End If
-                End If
-
                 Try
+                    ' Keeps SupportData matching the choice: a database copy left from an earlier
+                    ' request is deleted when it is not wanted.
+                    If dlg.SendDatabase Then
+                        System.IO.File.Copy(startUpPath & "\firebird.fdb", startUpPath & "\SupportData\Firebird.fdb", True)
+                    Else
+                        If System.IO.File.Exists(startUpPath & "\SupportData\Firebird.fdb") Then
+                            System.IO.File.Delete(startUpPath & "\SupportData\Firebird.fdb")
+                        End If
+                    End If
+
                     Dim midmail As New System.IO.StreamWriter(startUpPath & "\SupportData\mail.txt")
                     midmail.Write(bodymsg)
                     midmail.Close()

@@ -84,7 +84,7 @@ Public Class Scenarios
 		Assert.Equal({False, True}, buttons)
 	End Sub
 
-	''' <summary>A receive where no gateway answers writes the comm log; then support data is sent twice.</summary>
+	''' <summary>A receive where no gateway answers writes the comm log; then support data is sent three times, the last without its database file.</summary>
 	Public Shared Sub SupportData()
 		Tool("receive")
 		WaitFor(Function() Not GUICommunicator.getInstance().IsExecuting, "the exchange")
@@ -100,8 +100,24 @@ Public Class Scenarios
 									  d.uoSetMode.CheckedIndex = 1
 									  d.ubSendOK.PerformClick()
 								  End Sub)
+		' By hand with the database while its file can't be read: the error is shown, not thrown.
+		Dim database As String = Path.Combine(Application.StartupPath, "firebird.fdb")
+		Expect(Of frmAbout)(Sub(a)
+								File.Move(database, database & ".away")
+								Try
+									a.ubDebug.PerformClick()
+								Finally
+									File.Move(database & ".away", database)
+								End Try
+							End Sub)
+		Expect(Of frpSupportData)(Sub(d)
+									  d.uoSetMode.CheckedIndex = 1
+									  d.ucbSendDatabase.Checked = True
+									  d.ubSendOK.PerformClick()
+								  End Sub)
 		Expect(Of frmAbout)(Sub(a) a.ubOk.PerformClick())
 		Tool("menuAbout")
+		Assert.Contains(Messages, Function(m) m.StartsWith("Greška! System.IO.FileNotFoundException"))
 	End Sub
 
 	''' <summary>
