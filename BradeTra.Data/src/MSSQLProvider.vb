@@ -32,7 +32,7 @@ Public Class MSSQLProvider
 		' This inherited field is read by every Catch block below. True means log and continue;
 		' False means log and rethrow.
 		Me.handleExceptions = handleExceptions
-		conn = New SqlConnection("Persist Security Info=False;User ID=sa;Initial Catalog=BradeTra;Data Source=dbserver.example")
+		conn = New SqlConnection("Persist Security Info=False;Integrated Security=SSPI;Initial Catalog=BradeTra;Data Source=dbserver.example")
 		' The connection is opened once and stays open for the life of the provider. The methods
 		' below never open or close it themselves.
 		conn.Open()
